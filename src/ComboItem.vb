@@ -1,0 +1,17 @@
+Public Class ComboItem
+    Public Value As String
+    Public Key As Integer
+
+    Public Sub New(V As String, K As Integer)
+        Value = V
+        Key = K
+    End Sub
+
+    ''' <summary>
+    ''' ComboBox shows each item's ToString unless DisplayMember is set, so Value is displayed.
+    ''' </summary>
+    Public Overrides Function ToString() As String
+        Return Value
+    End Function
+
+End Class

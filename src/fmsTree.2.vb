@@ -1,0 +1,4 @@
+Partial Public Class fmsTree
+    Inherits TORTERIO.PlugInLib.AbstractPlugInUC
+
+End Class
