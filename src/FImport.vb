@@ -194,7 +194,7 @@ Public Class FImport
                                     Dim newNummer As String = GetNextNumberTDWG(CStr(Me.cbLiegenschaft.SelectedValue))
                                     Try
                                         'überprüfen, ob der Liegenschaftsordner den Unterordner Scanpläne überhaupt beinhaltet
-                                        Dim strScanPlanPfad As String = System.IO.Path.Combine(strLiegenschaftspfad, Setting_FOLDER_PLANARCHIV & "\" & Setting_FOLDER_SCANPLAENE & "\")
+                                        Dim strScanPlanPfad As String = System.IO.Path.Combine(strLiegenschaftspfad, Infrastructure_Settings.Setting_FOLDER_PLANARCHIV & "\" & Infrastructure_Settings.Setting_FOLDER_SCANPLAENE & "\")
                                         ' Creates the plan-archive scan subfolder on the first
                                         ' import for a property.
                                         If Not System.IO.Directory.Exists(strScanPlanPfad) Then

@@ -22,7 +22,7 @@ Partial Class FVorlagenVorlagen
     'Das Bearbeiten mit dem Code-Editor ist nicht möglich.
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
-        Me.dgvVorlagen = New ISH.ISH_DataGridView
+        Me.dgvVorlagen = New TORTERIO.TORTERIO_DataGridView
         Me.colVorlage = New System.Windows.Forms.DataGridViewCheckBoxColumn
         Me.colExpression = New System.Windows.Forms.DataGridViewTextBoxColumn
         Me.colEnabled = New System.Windows.Forms.DataGridViewCheckBoxColumn
@@ -179,7 +179,7 @@ Partial Class FVorlagenVorlagen
         Me.ResumeLayout(False)
 
     End Sub
-    Friend WithEvents dgvVorlagen As ISH.ISH_DataGridView
+    Friend WithEvents dgvVorlagen As TORTERIO.TORTERIO_DataGridView
     Friend WithEvents cmdClose As System.Windows.Forms.Button
     Friend WithEvents bUse As System.Windows.Forms.Button
     Friend WithEvents colVorlage As System.Windows.Forms.DataGridViewCheckBoxColumn

@@ -1,12 +1,12 @@
-Imports ISH
+Imports TORTERIO
 
 
 Public Class FVorlagenVorlagen
-    Private m_ds As ISH.XMLStructure.ISHDataSource
+    Private m_ds As TORTERIO.XMLStructure.TORTERIODataSource
     Private m_NodeId As Integer
 
 #Region " Constructor"
-    Sub New(ByVal ds As ISH.XMLStructure.ISHDataSource, ByVal nodeId As Integer)
+    Sub New(ByVal ds As TORTERIO.XMLStructure.TORTERIODataSource, ByVal nodeId As Integer)
         InitializeComponent()
         ' Must be set before LoadVorlagen binds the table, or the grid adds a column for every
         ' queried field beside the designer columns.

@@ -28,7 +28,7 @@ Partial Class FfmsProjekt
         Dim DataGridViewCellStyle2 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
         Dim DataGridViewCellStyle3 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
         Dim DataGridViewCellStyle4 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
-        Me.trv1 = New ISH.ISH_TreeView()
+        Me.trv1 = New TORTERIO.TORTERIO_TreeView()
         Me.imgDataTree = New System.Windows.Forms.ImageList(Me.components)
         Me.cmdclose = New System.Windows.Forms.Button()
         Me.cms = New System.Windows.Forms.ContextMenuStrip(Me.components)
@@ -39,14 +39,14 @@ Partial Class FfmsProjekt
         Me.cmsDel = New System.Windows.Forms.ToolStripMenuItem()
         Me.cmsAlleloeschen = New System.Windows.Forms.ToolStripMenuItem()
         Me.chkOnTop = New System.Windows.Forms.CheckBox()
-        Me.pgProperty = New ISH.ISH_PropertyGrid()
+        Me.pgProperty = New TORTERIO.TORTERIO_PropertyGrid()
         Me.SplitContainer1 = New System.Windows.Forms.SplitContainer()
         Me.TabControl1 = New System.Windows.Forms.TabControl()
         Me.TabPage1 = New System.Windows.Forms.TabPage()
         Me.TabPage2 = New System.Windows.Forms.TabPage()
         Me.bRefresh = New System.Windows.Forms.Button()
-        Me.dgfbLieg = New ISH.DataGridFilterBox()
-        Me.dgvLig = New ISH.ISH_DataGridView()
+        Me.dgfbLieg = New TORTERIO.DataGridFilterBox()
+        Me.dgvLig = New TORTERIO.TORTERIO_DataGridView()
         Me.colLiegID = New System.Windows.Forms.DataGridViewTextBoxColumn()
         Me.colWirt = New System.Windows.Forms.DataGridViewTextBoxColumn()
         Me.colObject = New System.Windows.Forms.DataGridViewTextBoxColumn()
@@ -374,7 +374,7 @@ Partial Class FfmsProjekt
         Me.PerformLayout()
 
     End Sub
-    Friend WithEvents trv1 As ISH.ISH_TreeView
+    Friend WithEvents trv1 As TORTERIO.TORTERIO_TreeView
     Friend WithEvents cms As System.Windows.Forms.ContextMenuStrip
     Friend WithEvents cmsAdd As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents cmsDel As System.Windows.Forms.ToolStripMenuItem
@@ -389,14 +389,14 @@ Partial Class FfmsProjekt
     Friend WithEvents TabControl1 As System.Windows.Forms.TabControl
     Friend WithEvents TabPage1 As System.Windows.Forms.TabPage
     Friend WithEvents TabPage2 As System.Windows.Forms.TabPage
-    Friend WithEvents dgvLig As ISH.ISH_DataGridView
+    Friend WithEvents dgvLig As TORTERIO.TORTERIO_DataGridView
     Friend WithEvents colLiegID As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents colWirt As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents colObject As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents colAddress As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents colFill As System.Windows.Forms.DataGridViewTextBoxColumn
 
-    Friend WithEvents dgfbLieg As ISH.DataGridFilterBox
+    Friend WithEvents dgfbLieg As TORTERIO.DataGridFilterBox
     Friend WithEvents bRefresh As System.Windows.Forms.Button
     Friend WithEvents tsmiAddPlaene As System.Windows.Forms.ToolStripMenuItem
 

@@ -1,14 +1,14 @@
 Imports System.IO
-Imports ISH
-Imports ISH.BLL
-Imports ISH.BLL.FmsTreeNodes
-Imports ISH.PlugInLib
-Imports ISH.XMLStructure
+Imports TORTERIO
+Imports TORTERIO.BLL
+Imports TORTERIO.BLL.FmsTreeNodes
+Imports TORTERIO.PlugInLib
+Imports TORTERIO.XMLStructure
 
 Public Class FfmsProjekt
 
 #Region "Declarations"
-    Private m_datasource As ISHDataSource
+    Private m_datasource As TORTERIODataSource
     Private m_datatable As DataTable
     ''' <summary>
     ''' Maps each fmsproject ID to its tree node. It is used to find parents, and loadtree clears
@@ -22,7 +22,7 @@ Public Class FfmsProjekt
 #End Region
 
 #Region "Constructor"
-    Public Sub New(ByVal ds As ISHDataSource, ByVal pluginManager As PlugInManager)
+    Public Sub New(ByVal ds As TORTERIODataSource, ByVal pluginManager As PlugInManager)
         ' Dieser Aufruf ist für den Designer erforderlich.
         InitializeComponent()
         m_datasource = ds
@@ -78,7 +78,7 @@ Public Class FfmsProjekt
 
 
             For Each row As DataRow In m_datatable.Rows
-                Dim item As New ISH.BLL.FmsTreeNodes.fmsNode(CInt(row("ID")), CInt(row("ParentId")), row)
+                Dim item As New TORTERIO.BLL.FmsTreeNodes.fmsNode(CInt(row("ID")), CInt(row("ParentId")), row)
                 AddTreeProperties(item)
                 ' Dictionary.Add throws on a duplicate ID. The catch below then reports a failed
                 ' load and the tree stays partly built.

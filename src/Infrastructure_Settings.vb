@@ -1,4 +1,4 @@
-Imports ISH
+Imports TORTERIO
 
 ''' <summary>
 ''' Read-only access to the folder browser settings; each property names its settings key and the

@@ -210,7 +210,7 @@ Partial Public Class fmsTree
 
 			' Kart FF 25 + Kart FF 42 (#8358 + #8367) DWF Historie des Dokumentencontainers im Kontextmenü anzeigen
 			Dim mnuDWF As ToolStripMenuItem = Nothing
-			If classId = FMSClassIds.DokumentenContainer AndAlso m_NodesByHistorie.ContainsKey(node.RKVId) Then
+			If classId = TORTERIO.BLL.FmsTreeNodes.FMSClassIds.DokumentenContainer AndAlso m_NodesByHistorie.ContainsKey(node.RKVId) Then
 				For Each i As ToolStripItem In cn.Items
 					If TypeOf i Is ToolStripMenuItem AndAlso i.Name = "mnuDWFHistorie" Then
 						mnuDWF = CType(i, ToolStripMenuItem)

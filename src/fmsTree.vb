@@ -152,7 +152,7 @@ Partial Public Class fmsTree
     Friend WithEvents tsmiVorlage As ToolStripMenuItem
     Friend WithEvents tsmiOpenExplorer As ToolStripMenuItem
     Friend WithEvents tsmiOpenExplorerPlan As ToolStripMenuItem
-    Friend WithEvents ExpandTimer As Timer
+    Friend WithEvents ExpandTimer As System.Windows.Forms.Timer
     Friend WithEvents tsmiImWebÖffnen As ToolStripMenuItem
     Friend WithEvents ImageList1 As ImageList
     Friend WithEvents tsbIfcModels As ToolStripButton

@@ -188,3 +188,19 @@ Partial Friend NotInheritable Class MySettings
     End Property
 End Class
 End Namespace
+
+Namespace My
+    
+    <Global.Microsoft.VisualBasic.HideModuleNameAttribute(),  _
+     Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+     Global.System.Runtime.CompilerServices.CompilerGeneratedAttribute()>  _
+    Friend Module MySettingsProperty
+        
+        <Global.System.ComponentModel.Design.HelpKeywordAttribute("My.Settings")>  _
+        Friend ReadOnly Property Settings() As Global.GarlaRen.My.MySettings
+            Get
+                Return Global.GarlaRen.My.MySettings.Default
+            End Get
+        End Property
+    End Module
+End Namespace

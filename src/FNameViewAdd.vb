@@ -1,0 +1,3 @@
+Public Class FNameViewAdd
+
+End Class

@@ -1,4 +1,0 @@
-Partial Public Class fmsTree
-    Inherits TORTERIO.PlugInLib.AbstractPlugInUC
-
-End Class

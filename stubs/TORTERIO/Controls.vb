@@ -1,0 +1,189 @@
+' Stand-ins for the host's controls and theming (TORTERIO.*): not the host's code. Plain
+' subclasses with the properties the plug-in's designers set; DataGridFilterBox really filters.
+Namespace TORTERIO.TORTERIO_Theming.Themes
+    Public Class DefaultTheme
+        Public Property AccentColor As Color = Color.FromArgb(0, 120, 215)
+        Public Property AccentColorBabyLight As Color = Color.FromArgb(204, 228, 247)
+        Public Property InfoColor As Color = Color.FromArgb(255, 255, 225)
+    End Class
+End Namespace
+
+Namespace TORTERIO.TORTERIO_Theming
+    Public NotInheritable Class Theming
+        Public Shared Property CurrentTheme As New Themes.DefaultTheme
+    End Class
+End Namespace
+
+Namespace TORTERIO
+
+    Public Class TORTERIO_TreeView
+        Inherits TreeView
+        Public Property Theme As TORTERIO_Theming.Themes.DefaultTheme
+    End Class
+
+    Public Class TORTERIO_PropertyGrid
+        Inherits PropertyGrid
+        Public Property Theme As TORTERIO_Theming.Themes.DefaultTheme
+    End Class
+
+    Public Class TORTERIO_DataGridView
+        Inherits DataGridView
+        Public Property Theme As TORTERIO_Theming.Themes.DefaultTheme
+    End Class
+
+    Public Class TORTERIO_ListView
+        Inherits ListView
+    End Class
+
+    Public Class TORTERIO_LinkColumn
+        Inherits DataGridViewLinkColumn
+    End Class
+
+    Public Class TORTERIO_DefaultCellStyleDG
+        Inherits DataGridViewCellStyle
+        Public Property Theme As TORTERIO_Theming.Themes.DefaultTheme
+    End Class
+
+    Public Class TORTERIO_AlternatingRowsDefaultCellStyleDG
+        Inherits TORTERIO_DefaultCellStyleDG
+    End Class
+
+    Public Class TORTERIO_ColumnHeadersDefaultCellStyleDG
+        Inherits TORTERIO_DefaultCellStyleDG
+    End Class
+
+    Public Class TORTERIO_RowHeadersDefaultCellStyleDG
+        Inherits TORTERIO_DefaultCellStyleDG
+    End Class
+
+    ''' <summary>
+    ''' A text box that filters the DataTable bound to Datagrid: each typed word must appear in one
+    ''' of the string columns (not in ExcludeColumns), AND ManualFilter; FilterLabel shows the count.
+    ''' </summary>
+    Public Class DataGridFilterBox
+        Inherits UserControl
+
+        Private WithEvents m_Text As New TextBox With {.Dock = DockStyle.Fill}
+        Private WithEvents m_Timer As New Timer
+        Private WithEvents m_Grid As DataGridView
+        Private m_ManualFilter As String
+
+        Public Property ExcludeColumns As String() = New String() {}
+        Public Property FilterLabel As Label
+        Public Property FilterPrefix As String
+        Public Property FilterPrefixOr As Boolean
+        Public Property ManualFilterOr As Boolean
+
+        Public Sub New()
+            Controls.Add(m_Text)
+            m_Timer.Interval = 250
+        End Sub
+
+        Public Property Datagrid As DataGridView
+            Get
+                Return m_Grid
+            End Get
+            Set(value As DataGridView)
+                m_Grid = value
+            End Set
+        End Property
+
+        Public Property FilterDelay As Integer
+            Get
+                Return m_Timer.Interval
+            End Get
+            Set(value As Integer)
+                m_Timer.Interval = Math.Max(1, value)
+            End Set
+        End Property
+
+        Public Property SetFiltertext As String
+            Get
+                Return m_Text.Text
+            End Get
+            Set(value As String)
+                m_Text.Text = value
+            End Set
+        End Property
+
+        Public Property ManualFilter As String
+            Get
+                Return m_ManualFilter
+            End Get
+            Set(value As String)
+                m_ManualFilter = value
+                ApplyFilter()
+            End Set
+        End Property
+
+        Private Sub m_Text_TextChanged(sender As Object, e As EventArgs) Handles m_Text.TextChanged
+            m_Timer.Stop()
+            m_Timer.Start()
+        End Sub
+
+        Private Sub m_Timer_Tick(sender As Object, e As EventArgs) Handles m_Timer.Tick
+            m_Timer.Stop()
+            ApplyFilter()
+        End Sub
+
+        Private Sub m_Grid_DataSourceChanged(sender As Object, e As EventArgs) Handles m_Grid.DataSourceChanged
+            ApplyFilter()
+        End Sub
+
+        Private Function BoundView() As DataView
+            If m_Grid Is Nothing Then Return Nothing
+            Dim src As Object = m_Grid.DataSource
+            If TypeOf src Is BindingSource Then src = CType(src, BindingSource).List
+            If TypeOf src Is DataTable Then Return CType(src, DataTable).DefaultView
+            Return TryCast(src, DataView)
+        End Function
+
+        ''' <summary>Sets the RowFilter of the bound view and the count label.</summary>
+        Public Sub ApplyFilter()
+            Dim dv As DataView = BoundView()
+            If dv Is Nothing Then Return
+            Dim parts As New List(Of String)
+            For Each word As String In m_Text.Text.Split(New Char() {" "c}, StringSplitOptions.RemoveEmptyEntries)
+                Dim w As String = word.Replace("'", "''").Replace("[", "[[]").Replace("*", "[*]").Replace("%", "[%]")
+                Dim ors = From c As DataColumn In dv.Table.Columns
+                          Where c.DataType Is GetType(String) AndAlso Not ExcludeColumns.Contains(c.ColumnName)
+                          Select "[" & c.ColumnName & "] LIKE '%" & w & "%'"
+                If ors.Any() Then parts.Add("(" & String.Join(" OR ", ors) & ")")
+            Next
+            If Not String.IsNullOrWhiteSpace(m_ManualFilter) Then parts.Add("(" & m_ManualFilter & ")")
+            dv.RowFilter = String.Join(" AND ", parts)
+            If FilterLabel IsNot Nothing Then FilterLabel.Text = dv.Count.ToString()
+        End Sub
+    End Class
+
+End Namespace
+
+Namespace TORTERIO.ADGV
+    Public Enum ADGVColumnHeaderCellBehavior
+        DisabledHidden
+        SortingFiltering
+        AutoApplyFilter
+    End Enum
+
+    Public Enum ADGVFilterMenuDateTimeGrouping
+        Year
+        Month
+        Day
+        DayAndAbove
+    End Enum
+
+    Public Class AdvancedDataGridView
+        Inherits DataGridView
+        Public Property DefaultCellBehavior As ADGVColumnHeaderCellBehavior
+        Public Property DefaultDateTimeGrouping As ADGVFilterMenuDateTimeGrouping
+    End Class
+End Namespace
+
+Namespace TORTERIO.BLL
+    Public Class TORTERIOHelpProvider
+        Inherits HelpProvider
+
+        Public Sub InitializeHelpNamespaceFromType(t As Type)
+        End Sub
+    End Class
+End Namespace
