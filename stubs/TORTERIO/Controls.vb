@@ -24,6 +24,10 @@ Namespace TORTERIO
     Public Class TORTERIO_PropertyGrid
         Inherits PropertyGrid
         Public Property Theme As TORTERIO_Theming.Themes.DefaultTheme
+        ' colours the designer sets that Mono's PropertyGrid does not have
+        Public Shadows Property DisabledItemForeColor As Color
+        Public Shadows Property HelpBorderColor As Color
+        Public Shadows Property ViewBorderColor As Color
     End Class
 
     Public Class TORTERIO_DataGridView

@@ -14,6 +14,12 @@ Namespace TORTERIO.BLL.FmsTreeNodes
     <Serializable>
     Public Class cFMSTreeNodeBase
         Inherits TreeNode
+        Implements ISerializable
+
+        ' Mono's TreeNode does not hand GetObjectData on to the overridable Serialize
+        Private Sub GetObjectDataFMS(info As SerializationInfo, context As StreamingContext) Implements ISerializable.GetObjectData
+            Serialize(info, context)
+        End Sub
 
         Protected m_Data As New Dictionary(Of String, Object)(StringComparer.OrdinalIgnoreCase)
 
@@ -247,6 +253,12 @@ Namespace TORTERIO.BLL.FmsTreeNodes
     <Serializable>
     Public Class cFMSViewNode
         Inherits TreeNode
+        Implements ISerializable
+
+        ' Mono's TreeNode does not hand GetObjectData on to the overridable Serialize
+        Private Sub GetObjectDataFMS(info As SerializationInfo, context As StreamingContext) Implements ISerializable.GetObjectData
+            Serialize(info, context)
+        End Sub
 
         Public Property Id As Integer
         Public Property NodeId As Integer

@@ -2,7 +2,7 @@
 # Stand-in for the SQL Server: starts MariaDB (SQL Server mode is set per connection by the data
 # source stand-in) in DB_DIR on 127.0.0.1:DB_PORT, unless it runs there already, and creates the
 # database DB_NAME with the plug-in's schema, the stand-in's tables and the T-SQL functions.
-# Usage: stubs/db/start-db.sh [DB_NAME]     (env: DB_DIR, DB_PORT)
+# Usage: stubs/db/start-db.sh [DB_NAME]     (env: DB_DIR, DB_PORT; DB_RESET=1 drops DB_NAME first)
 set -euo pipefail
 here=$(cd "$(dirname "$0")" && pwd)
 top=$(cd "$here/../.." && pwd)
@@ -22,6 +22,7 @@ if ! client -e "SELECT 1" >/dev/null 2>&1; then
   for _ in $(seq 1 60); do client -e "SELECT 1" >/dev/null 2>&1 && break; sleep 0.5; done
   client -e "CREATE USER IF NOT EXISTS 'rkv'@'127.0.0.1' IDENTIFIED BY 'rkv'; GRANT ALL ON *.* TO 'rkv'@'127.0.0.1'; FLUSH PRIVILEGES;"
 fi
+[ "${DB_RESET:-}" = 1 ] && client -e "DROP DATABASE IF EXISTS \`$DB_NAME\`"
 client -e "CREATE DATABASE IF NOT EXISTS \`$DB_NAME\` CHARACTER SET utf8mb4"
 cat "$top/src/schema.sql" "$here/stub-tables.sql" | client "$DB_NAME"
 client "$DB_NAME" < "$here/functions.sql"
