@@ -41,7 +41,7 @@ Partial Public Class fmsTree
                             If (p.Contains("{")) Then
                                 tmpP = p.Substring(0, tmpP.IndexOf("{"))
                             End If
-                            If dirInfo.Name.ToLower() Like p.ToLower() Then
+                            If dirInfo.Name.ToLower() Like tmpP.ToLower() Then
                                 ' An object pattern without "{n}" takes the full width of 10, and
                                 ' a match here skips the property patterns.
                                 length = CInt(GetPatternLength(p, 10))

@@ -458,7 +458,7 @@ Partial Public Class fmsTree
                 ' then "*text*".
                 While lFound = 0 AndAlso lSearchKind <= 4
                     For Each cNode As System.Windows.Forms.TreeNode In Me.trvFMS.Nodes
-                        SearchTree(cNode, lSearchString)
+                        lFound += SearchTree(cNode, lSearchString)
                     Next
                     lSearchKind += 1
                     If lFound = 0 Then

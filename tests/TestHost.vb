@@ -18,6 +18,8 @@ Public Class TestHost
     Public Window As RKVView.MainWindow
     Public ReadOnly Messages As New List(Of String)
     Public Answer As DialogResult = DialogResult.Yes
+    ''' <summary>Called with each other modal form that opens; when it returns True the form is closed.</summary>
+    Public OnDialog As Func(Of Form, Boolean) = Function(f) False
     Private WithEvents m_BoxTimer As New Timer With {.Interval = 100}
 
     Public Sub New(Optional extraProperties As String = "")
@@ -36,6 +38,7 @@ Public Class TestHost
         XMLProject.ActiveProject = Nothing
         XMLStructure.XMLDocument.XMLDoc.CurrentXMLDoc = New XMLStructure.XMLDocument.XMLDoc
         Ds = XMLProject.ActiveProject.GetDataSource("DRARALIO_SQLServer")
+        GarlaRen.My.MySettings.Default.Reset()
         m_BoxTimer.Start()
     End Sub
 
@@ -71,7 +74,12 @@ Public Class TestHost
     Public Function Start() As GarlaRen.fmsTree
         Window = New RKVView.MainWindow
         Window.Show()
-        WaitFor(Function() CBool(Field(Tree, "m_TreeDataBuilt")))
+        Try
+            WaitFor(Function() CBool(Field(Tree, "m_TreeDataBuilt")))
+        Catch ex As TimeoutException
+            Dim log As String = Path.Combine(AppData, "log.txt")
+            Throw New TimeoutException(Tree.lblProgress.Text & " | " & String.Join(" | ", Messages) & " | " & If(File.Exists(log), File.ReadAllText(log), ""))
+        End Try
         Pump(200)
         Return Tree
     End Function
@@ -106,7 +114,7 @@ Public Class TestHost
         End While
     End Sub
 
-    Public Shared Sub WaitFor(condition As Func(Of Boolean), Optional seconds As Integer = 60)
+    Public Shared Sub WaitFor(condition As Func(Of Boolean), Optional seconds As Integer = 20)
         Dim until = Now.AddSeconds(seconds)
         While Not condition()
             If Now > until Then Throw New TimeoutException()
@@ -139,6 +147,8 @@ Public Class TestHost
             If f.GetType().Name = "MessageBoxForm" Then
                 Messages.Add(CStr(f.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(f)))
                 f.DialogResult = Answer
+                f.Close()
+            ElseIf f.Modal AndAlso OnDialog(f) Then
                 f.Close()
             End If
         Next

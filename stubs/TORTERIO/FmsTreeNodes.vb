@@ -11,10 +11,65 @@ Namespace TORTERIO.BLL.FmsTreeNodes
         DokumentenContainer = 4
     End Enum
 
+    ''' <summary>A plain TreeNode below a tree node, as it is written into the cache.</summary>
+    <Serializable>
+    Friend Class PlainNode
+        Public Text, Name, ImageKey, SelectedImageKey, ToolTipText As String
+        Public Tag As Object
+        Public Children As Object()
+    End Class
+
+    ''' <summary>
+    ''' Writes and reads a node with its subtree. Mono's TreeNode keeps neither Name, ImageKey nor the
+    ''' children through serialisation, so the nodes here do it themselves; plain TreeNodes below them
+    ''' travel as PlainNode. Children are attached once the whole graph is read.
+    ''' </summary>
+    Friend Module NodeSerializer
+        Public Sub Write(node As TreeNode, si As SerializationInfo)
+            si.AddValue("N.Text", node.Text) : si.AddValue("N.Name", node.Name) : si.AddValue("N.ToolTip", node.ToolTipText)
+            si.AddValue("N.ImageKey", node.ImageKey) : si.AddValue("N.SelectedImageKey", node.SelectedImageKey)
+            si.AddValue("N.Tag", Storable(node.Tag))
+            si.AddValue("N.Children", Pack(node.Nodes))
+        End Sub
+
+        Private Function Storable(tag As Object) As Object
+            Return If(tag IsNot Nothing AndAlso tag.GetType().IsSerializable, tag, Nothing)
+        End Function
+
+        Private Function Pack(nodes As TreeNodeCollection) As Object()
+            Return nodes.Cast(Of TreeNode).Select(Function(n) If(n.GetType() IsNot GetType(TreeNode), CObj(n),
+                New PlainNode With {.Text = n.Text, .Name = n.Name, .ImageKey = n.ImageKey, .SelectedImageKey = n.SelectedImageKey,
+                                    .ToolTipText = n.ToolTipText, .Tag = Storable(n.Tag), .Children = Pack(n.Nodes)})).ToArray()
+        End Function
+
+        Public Function Read(node As TreeNode, si As SerializationInfo) As Object()
+            node.Text = si.GetString("N.Text") : node.Name = si.GetString("N.Name") : node.ToolTipText = si.GetString("N.ToolTip")
+            node.ImageKey = si.GetString("N.ImageKey") : node.SelectedImageKey = si.GetString("N.SelectedImageKey")
+            node.Tag = si.GetValue("N.Tag", GetType(Object))
+            Return CType(si.GetValue("N.Children", GetType(Object())), Object())
+        End Function
+
+        Public Sub AddChildren(node As TreeNode, children As Object())
+            If children Is Nothing Then Return
+            For Each c As Object In children
+                If TypeOf c Is PlainNode Then
+                    Dim p As PlainNode = CType(c, PlainNode)
+                    Dim n As New TreeNode(p.Text) With {.Name = p.Name, .ImageKey = p.ImageKey, .SelectedImageKey = p.SelectedImageKey, .ToolTipText = p.ToolTipText, .Tag = p.Tag}
+                    AddChildren(n, p.Children)
+                    node.Nodes.Add(n)
+                Else
+                    node.Nodes.Add(CType(c, TreeNode))
+                End If
+            Next
+        End Sub
+    End Module
+
     <Serializable>
     Public Class cFMSTreeNodeBase
         Inherits TreeNode
-        Implements ISerializable
+        Implements ISerializable, IDeserializationCallback
+
+        Private m_Children As Object()
 
         ' Mono's TreeNode does not hand GetObjectData on to the overridable Serialize
         Private Sub GetObjectDataFMS(info As SerializationInfo, context As StreamingContext) Implements ISerializable.GetObjectData
@@ -27,13 +82,18 @@ Namespace TORTERIO.BLL.FmsTreeNodes
         End Sub
 
         Protected Sub New(info As SerializationInfo, context As StreamingContext)
-            MyBase.New(info, context)
             m_Data = CType(info.GetValue("FMSData", GetType(Dictionary(Of String, Object))), Dictionary(Of String, Object))
+            m_Children = NodeSerializer.Read(Me, info)
         End Sub
 
         Protected Overrides Sub Serialize(si As SerializationInfo, context As StreamingContext)
-            MyBase.Serialize(si, context)
             si.AddValue("FMSData", m_Data)
+            NodeSerializer.Write(Me, si)
+        End Sub
+
+        Private Sub OnDeserialization(sender As Object) Implements IDeserializationCallback.OnDeserialization
+            NodeSerializer.AddChildren(Me, m_Children)
+            m_Children = Nothing
         End Sub
 
         Protected Function GetData(Of T)(key As String, Optional defaultValue As T = Nothing) As T
@@ -253,7 +313,14 @@ Namespace TORTERIO.BLL.FmsTreeNodes
     <Serializable>
     Public Class cFMSViewNode
         Inherits TreeNode
-        Implements ISerializable
+        Implements ISerializable, IDeserializationCallback
+
+        Private m_Children As Object()
+
+        Private Sub OnDeserialization(sender As Object) Implements IDeserializationCallback.OnDeserialization
+            NodeSerializer.AddChildren(Me, m_Children)
+            m_Children = Nothing
+        End Sub
 
         ' Mono's TreeNode does not hand GetObjectData on to the overridable Serialize
         Private Sub GetObjectDataFMS(info As SerializationInfo, context As StreamingContext) Implements ISerializable.GetObjectData
@@ -272,20 +339,20 @@ Namespace TORTERIO.BLL.FmsTreeNodes
         End Sub
 
         Protected Sub New(info As SerializationInfo, context As StreamingContext)
-            MyBase.New(info, context)
+            m_Children = NodeSerializer.Read(Me, info)
             Id = info.GetInt32("VId") : NodeId = info.GetInt32("VNodeId") : Desc = info.GetString("VDesc")
             X = info.GetDouble("VX") : Y = info.GetDouble("VY") : DX = info.GetDouble("VDX") : DY = info.GetDouble("VDY")
         End Sub
 
         Protected Overrides Sub Serialize(si As SerializationInfo, context As StreamingContext)
-            MyBase.Serialize(si, context)
+            NodeSerializer.Write(Me, si)
             si.AddValue("VId", Id) : si.AddValue("VNodeId", NodeId) : si.AddValue("VDesc", Desc)
             si.AddValue("VX", X) : si.AddValue("VY", Y) : si.AddValue("VDX", DX) : si.AddValue("VDY", DY)
         End Sub
 
         Public Sub New(id As Integer, nodeId As Integer, name As String, desc As String, x As Double, y As Double, dx As Double, dy As Double)
             Me.Id = id : Me.NodeId = nodeId : Me.Desc = desc
-            Me.Name = "VIEW_" & id
+            Me.Name = name
             Text = name
             ToolTipText = desc
             UpdateViewCoords(x, y, dx, dy)

@@ -134,6 +134,7 @@ Namespace TORTERIO.Localization
 
         Private Sub New()
             Dim f As String = Path.Combine(Path.GetDirectoryName(GetType(ResourceManager).Assembly.Location), "texts.properties")
+            If Not File.Exists(f) Then f = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "texts.properties")
             If File.Exists(f) Then
                 For Each line As String In File.ReadAllLines(f, Text.Encoding.UTF8)
                     Dim i As Integer = line.IndexOf("="c)
