@@ -242,7 +242,15 @@ Partial Public Class fmsTree
     End Sub
 
     Private Sub AddExtensionPoint()
-
+        ' The sub-item names "plan", "lieg" and "obj" pick the scope in mnuGetView_OnClick.
+        m_ExtmnuGetView = New ToolStripMenuItem("Ansicht im Plan speichern")
+        For Each scope As String() In {New String() {"plan", "mnuNVStd_AP"}, New String() {"lieg", "mnuNVStd_LIEG"}, New String() {"obj", "mnuNVStd_OBJ"}}
+            Dim mnuScope As New ToolStripMenuItem(ResourceManager.Instance.GetResource("GarlaRen.fmsTree.MenuItem$" & scope(1)))
+            mnuScope.Name = scope(0)
+            AddHandler mnuScope.Click, AddressOf mnuGetView_OnClick
+            m_ExtmnuGetView.DropDownItems.Add(mnuScope)
+        Next
+        PlugInManager.AddExtensionPoint("RKVView.ViewerContextMenu", m_ExtmnuGetView)
     End Sub
 
 #End Region

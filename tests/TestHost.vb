@@ -34,6 +34,8 @@ Public Class TestHost
         File.WriteAllText(Path.Combine(AppData, "RKVView.properties"),
                           "RKVView.FMSTree.LiegRootPath=" & Root & vbLf & "RKVView.DataSource.DRARALIO_SQLServer=" & cs & vbLf & extraProperties & vbLf)
         Environment.SetEnvironmentVariable("RKVVIEW_APPDATA", AppData)
+        Dim bin As String = Path.Combine(Top, "stubs", "bin")
+        If Not Environment.GetEnvironmentVariable("PATH").Contains(bin) Then Environment.SetEnvironmentVariable("PATH", bin & ":" & Environment.GetEnvironmentVariable("PATH"))
         PropertyService.Reload()
         XMLProject.ActiveProject = Nothing
         XMLStructure.XMLDocument.XMLDoc.CurrentXMLDoc = New XMLStructure.XMLDocument.XMLDoc
@@ -121,6 +123,19 @@ Public Class TestHost
             Application.DoEvents()
             Threading.Thread.Sleep(20)
         End While
+    End Sub
+
+    ''' <summary>What the shell stand-ins in stubs/bin were asked to open.</summary>
+    Public ReadOnly Property ShellLog As String
+        Get
+            Dim f As String = Path.Combine(AppData, "shell.log")
+            Return If(File.Exists(f), File.ReadAllText(f), "")
+        End Get
+    End Property
+
+    ''' <summary>Double-clicks the node as the tree's handler receives it.</summary>
+    Public Sub DoubleClick(node As TreeNode, Optional handler As String = "trvFMS_NodeMouseDoubleClick")
+        CallPrivate(Tree, handler, TreeView, New TreeNodeMouseClickEventArgs(node, MouseButtons.Left, 2, 0, 0))
     End Sub
 
     ''' <summary>A private field of the object or its base types.</summary>

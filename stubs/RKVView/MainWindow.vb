@@ -87,6 +87,7 @@ Public Class MainWindow
 
     Private Sub ViewerMenu_Opening(sender As Object, e As System.ComponentModel.CancelEventArgs)
         ViewerMenu.Items.Clear()
+        If Manager.ExtensionItems.ContainsKey("RKVView.ViewerContextMenu") Then ViewerMenu.Items.AddRange(Manager.ExtensionItems("RKVView.ViewerContextMenu").ToArray())
         PlugInManager.RaiseExtensionPointChanged(Me, New ExtensionPointChangedEventArgs("RKVView.ViewerContextMenu", ViewerMenu))
         e.Cancel = ViewerMenu.Items.Count = 0
     End Sub

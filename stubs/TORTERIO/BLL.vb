@@ -342,13 +342,13 @@ End Namespace
 
 Namespace TORTERIO.BLL.Documents
     Public NotInheritable Class DocumentHelper
-        ''' <summary>Writes the document's bytes (T_DOC_BIN) to a temp file and opens it through the shell.</summary>
+        ''' <summary>Writes the document's bytes (T_DOC_BIN) to a temp file and opens it with the desktop's opener.</summary>
         Public Shared Sub OpenDocument(docId As Integer, ds As TORTERIODataSource)
-            Dim dt = ds.RunQuery("SELECT d.DOC_NAME, b.DOC_BIN FROM ixDoc d JOIN T_DOC_BIN b ON b.DOC_ID = d.DOC_ID WHERE d.DOC_ID=@id", ds.GetNewParameter("id", docId))
+            Dim dt = ds.RunQuery("SELECT d.Name, d.Ext, b.Bin FROM ixDoc d JOIN T_DOC_BIN b ON b.DocId = d.ID WHERE d.ID=@id", ds.GetNewParameter("id", docId))
             If dt.Rows.Count = 0 Then Throw New FileNotFoundException("DocID:" & docId)
-            Dim f As String = Path.Combine(Path.GetTempPath(), docId & "_" & Path.GetFileName(Convert.ToString(dt.Rows(0)("DOC_NAME"))))
-            File.WriteAllBytes(f, CType(dt.Rows(0)("DOC_BIN"), Byte()))
-            Process.Start(f)
+            Dim f As String = Path.Combine(Path.GetTempPath(), docId & "_" & Path.GetFileName(Convert.ToString(dt.Rows(0)("Name"))) & "." & Convert.ToString(dt.Rows(0)("Ext")))
+            File.WriteAllBytes(f, CType(dt.Rows(0)("Bin"), Byte()))
+            Process.Start("xdg-open", """" & f & """")
         End Sub
     End Class
 End Namespace

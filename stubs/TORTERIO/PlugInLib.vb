@@ -96,6 +96,14 @@ Namespace TORTERIO.PlugInLib
             Return m_Views(n)
         End Function
 
+        ''' <summary>Menu items the plug-ins hand to an extension point of the host (by its name).</summary>
+        Public ReadOnly Property ExtensionItems As New Dictionary(Of String, List(Of ToolStripItem))
+
+        Public Sub AddExtensionPoint(name As String, item As ToolStripItem)
+            If Not ExtensionItems.ContainsKey(name) Then ExtensionItems(name) = New List(Of ToolStripItem)
+            ExtensionItems(name).Add(item)
+        End Sub
+
         Public Sub RefreshDWFView()
             RaiseEvent ViewerChanged(Me, EventArgs.Empty)
         End Sub
