@@ -21,6 +21,7 @@ Public Class TestHost
     ''' <summary>Called with each other modal form that opens; when it returns True the form is closed.</summary>
     Public OnDialog As Func(Of Form, Boolean) = Function(f) False
     Private WithEvents m_BoxTimer As New Timer With {.Interval = 100}
+    Private ReadOnly m_Seen As New HashSet(Of Form)
 
     Public Sub New(Optional extraProperties As String = "")
         AppData = Path.Combine(Path.GetTempPath(), "garlaren-" & Guid.NewGuid.ToString("N"))
@@ -163,14 +164,22 @@ Public Class TestHost
                 Messages.Add(CStr(f.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(f)))
                 f.DialogResult = Answer
                 f.Close()
-            ElseIf f.Modal AndAlso OnDialog(f) Then
-                f.Close()
+            ElseIf f.Modal AndAlso Not m_Seen.Contains(f) Then
+                ' run outside this tick, so that message boxes the dialog opens are answered too
+                m_Seen.Add(f)
+                Dim dialog As Form = f
+                f.BeginInvoke(New MethodInvoker(Sub() If OnDialog(dialog) Then dialog.Close()))
             End If
         Next
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
         m_BoxTimer.Stop()
+        ' the host's shared events would otherwise still call the trees of earlier tests
+        For Each ev In {GetType(SessionService).GetField("SessionValueChangedEvent", BindingFlags.Static Or BindingFlags.NonPublic),
+                        GetType(TORTERIO.PlugInLib.PlugInManager).GetField("ExtensionPointChangedEventEvent", BindingFlags.Static Or BindingFlags.NonPublic)}
+            ev.SetValue(Nothing, Nothing)
+        Next
         If Window IsNot Nothing Then
             Window.Close()
             Window.Dispose()

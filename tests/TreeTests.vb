@@ -99,17 +99,12 @@ Public Class TreeTests
             Assert.NotNull(h.FindNode("Neu"))
             Assert.True(tree.tsbRefreshTree.Available)
 
-            ' the table lock holds the rebuild at its query until the abort is given
-            Using con As IDbConnection = h.Ds.CreateConnection(), cmd = con.CreateCommand()
-                cmd.CommandText = "LOCK TABLES fmsProject WRITE"
-                cmd.ExecuteNonQuery()
-                tree.tsbRefreshTree.PerformClick()
-                TestHost.WaitFor(Function() TestHost.Field(tree, "m_FillTreeThread") IsNot Nothing)
-                TestHost.Pump(500)
-                tree.tsbAbortTree.PerformClick()
-                cmd.CommandText = "UNLOCK TABLES"
-                cmd.ExecuteNonQuery()
-            End Using
+            ' without messages pumped, the rebuild waits at its first progress report when the abort comes
+            Dim built = TestHost.Field(tree, "m_FillTreeThread")
+            tree.tsbRefreshTree.PerformClick()
+            TestHost.WaitFor(Function() TestHost.Field(tree, "m_FillTreeThread") IsNot Nothing AndAlso TestHost.Field(tree, "m_FillTreeThread") IsNot built)
+            Threading.Thread.Sleep(300)
+            tree.tsbAbortTree.PerformClick()
             TestHost.WaitFor(Function() tree.tsbRefreshTree.Available)
             Assert.True(tree.lblProgress.Text.Contains("Abbruch"), tree.lblProgress.Text)
         End Using

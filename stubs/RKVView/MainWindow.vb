@@ -69,8 +69,9 @@ Public Class MainWindow
                                              Manager.PlugIns.Remove(name)
                                          End Sub
         Controls.Add(container)
-        container.BringToFront()
+        ' docking runs from the back: the menu first, the viewer (Fill) last
         m_Menu.SendToBack()
+        Viewer.BringToFront()
         container.Show()
         Return uc
     End Function
