@@ -20,6 +20,8 @@ Public Class TestHost
     Public Answer As DialogResult = DialogResult.Yes
     ''' <summary>Called with each other modal form that opens; when it returns True the form is closed.</summary>
     Public OnDialog As Func(Of Form, Boolean) = Function(f) False
+    ''' <summary>What OnDialog threw, if anything.</summary>
+    Public DialogError As Exception
     Private WithEvents m_BoxTimer As New Timer With {.Interval = 100}
     Private ReadOnly m_Seen As New HashSet(Of Form)
 
@@ -160,7 +162,11 @@ Public Class TestHost
     ' Message boxes are answered with Answer and their texts recorded in Messages.
     Private Sub m_BoxTimer_Tick(sender As Object, e As EventArgs) Handles m_BoxTimer.Tick
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
-            If f.GetType().Name = "MessageBoxForm" Then
+            If f.GetType().Name = "ThreadExceptionDialog" Then
+                ' an exception the form did not catch: recorded, so that the test fails instead of waiting
+                DialogError = New Exception(String.Join(" ", f.Controls.Cast(Of Control).Select(Function(c) c.Text)))
+                f.Close()
+            ElseIf f.GetType().Name = "MessageBoxForm" Then
                 Messages.Add(CStr(f.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(f)))
                 f.DialogResult = Answer
                 f.Close()
@@ -168,7 +174,14 @@ Public Class TestHost
                 ' run outside this tick, so that message boxes the dialog opens are answered too
                 m_Seen.Add(f)
                 Dim dialog As Form = f
-                f.BeginInvoke(New MethodInvoker(Sub() If OnDialog(dialog) Then dialog.Close()))
+                f.BeginInvoke(New MethodInvoker(Sub()
+                                                    Try
+                                                        If OnDialog(dialog) Then dialog.Close()
+                                                    Catch ex As Exception
+                                                        DialogError = ex
+                                                        dialog.Close()
+                                                    End Try
+                                                End Sub))
             End If
         Next
     End Sub

@@ -57,15 +57,10 @@ Namespace TORTERIO.XMLStructure
         End Function
 
         Public Function RunQuery(sql As String, ParamArray params As IDataParameter()) As DataTable
-            Using con = CreateConnection(), cmd = NewCommand(con, sql, params), rd = cmd.ExecuteReader()
+            ' filled as a data adapter fills: plain columns, no keys or identity of the table
+            Using con = CreateConnection(), cmd = NewCommand(con, sql, params), da As New MySqlDataAdapter(cmd)
                 Dim dt As New DataTable
-                dt.Load(rd)
-                ' the grids edit the rows they show
-                For Each col As DataColumn In dt.Columns
-                    col.ReadOnly = False
-                    col.AllowDBNull = True
-                    If col.MaxLength >= 0 Then col.MaxLength = -1
-                Next
+                da.Fill(dt)
                 Return dt
             End Using
         End Function
