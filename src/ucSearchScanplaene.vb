@@ -129,10 +129,10 @@ Public Class ucSearchScanplaene
             ' lower.
             If m_SecPolicyPDFImport.GroupLevel <= 500 Then
                 cmdImport.Enabled = True
-                dgScanplaene.Columns("colRKVViewPlanart").Visible = True
+                dgScanplaene.Columns("colRKVVIEWPlanart").Visible = True
             Else
                 cmdImport.Enabled = False
-                dgScanplaene.Columns("colRKVViewPlanart").Visible = False
+                dgScanplaene.Columns("colRKVVIEWPlanart").Visible = False
             End If
             ' This runs after the GroupLevel 100 check. Whether colDelete is finally visible
             ' depends on the edit policy, so changing the order of these checks changes who sees

@@ -121,6 +121,7 @@ Namespace TORTERIO.BLL
         End Function
 
         Public Shared Sub DirectoryCopy(source As String, target As String, copySubDirs As Boolean)
+            target = target.Replace("\"c, Path.DirectorySeparatorChar)
             Directory.CreateDirectory(target)
             For Each f As String In Directory.GetFiles(source)
                 File.Copy(f, Path.Combine(target, Path.GetFileName(f)), True)
