@@ -1,0 +1,121 @@
+Imports GarlaRen
+
+''' <summary>Web plans (FMSWebPlaene, FEditAdditional) and IFC models (FIfcModels, FCreateIfcProject).</summary>
+Public Class WebIfcTests
+
+    Private Shared Function WebPlans(h As TestHost) As Dictionary(Of String, Integer)
+        Dim ids = TreeTests.Sample(h)
+        h.Sql("INSERT INTO FMS_WEBPLAN (ID, PLAN_ID, UebDateTime, CHDAT) VALUES (" & ids("eg") & ", '11111111-1111-1111-1111-111111111111', '2024-05-01', '2024-01-01'), (" & ids("og") & ", '22222222-2222-2222-2222-222222222222', '2023-01-01', '2024-01-01')")
+        h.Sql("INSERT INTO WEB_CONFIG VALUES ('RKVView_URL', 'http://127.0.0.1:8080'), ('IFC_BetaEnabled', '1')")
+        Return ids
+    End Function
+
+    <Fact>
+    Public Sub WebPlansAreListedFilteredAndRetired()
+        Using h As New TestHost
+            Dim ids = WebPlans(h)
+            Dim tree = h.Start()
+            Dim shown As Integer = -1
+            h.OnDialog = Function(f)
+                             If TypeOf f Is FMSWebPlaene Then shown = CType(CType(f, FMSWebPlaene).dgWebPlaene.DataSource, DataTable).Rows.Count
+                             Return True
+                         End Function
+            tree.tsbWebPlaene.PerformClick()
+            Assert.Equal(2, shown)
+            Using f As New FMSWebPlaene(h.Ds)
+                f.Show()
+                Dim view = CType(f.dgWebPlaene.DataSource, DataTable).DefaultView
+                Assert.Equal("Musterhaus", view(0)("Wirtschaftskoerper"))
+                f.cbOutofDate.Checked = True
+                Assert.Equal(1, view.Count)
+                Assert.Equal("EG", view(0)("Name"))
+                f.cbOutofDate.Checked = False
+                Dim og = f.dgWebPlaene.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells("colName").Value) = "OG")
+                f.dgWebPlaene.ClearSelection()
+                og.Selected = True
+                f.mnuWebplaeneEntfernen.PerformClick()
+                Assert.Contains("Sollen die Webpläne wirklich gelöscht werden?", h.Messages)
+                Assert.False(IsDBNull(h.Sql("SELECT End_Date FROM FMS_WEBPLAN WHERE ID=" & ids("og")).Rows(0)(0)))
+                Assert.Equal(1, view.Count)
+                f.chkInaktiveWebplaene.Checked = True
+                Assert.Equal(2, view.Count)
+            End Using
+            Assert.Equal("http://127.0.0.1:8080/plan/11111111-1111-1111-1111-111111111111", TORTERIO.BLL.FMFmsTree.GetWebPlanLink(h.Ds, ids("eg")))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub LayersAreAddedAndTheirExtentEdited()
+        Using h As New TestHost
+            Dim ids = WebPlans(h)
+            h.Start()
+            Using f As New FMSWebPlaene(h.Ds)
+                f.Show()
+                f.dgWebPlaene.CurrentCell = f.dgWebPlaene.Rows(0).Cells("colRKVKEY")
+                f.dgWebPlaene.Rows(0).Selected = True
+                f.tsmiBaseMapSatellit.PerformClick()
+                Dim layers = CType(f.dgvAdditional.DataSource, DataTable)
+                Assert.Equal(2, layers.Rows.Count)
+            End Using
+            Dim layer = h.Sql("SELECT LAYER_ID FROM FMS_WEBPLAN_LAYER ORDER BY LAYER_DISPLAYNAME").Rows(0)(0).ToString()
+            Assert.Equal(2, h.Sql("SELECT * FROM FMS_WEBPLAN_LAYER_PARAM WHERE LAYER_ID='" & layer & "'").Rows.Count)
+            h.Sql("UPDATE FMS_WEBPLAN_LAYER SET VIEW_LEFT=100, VIEW_BOTTOM=50, VIEW_RIGHT=300, VIEW_TOP=150 WHERE LAYER_ID='" & layer & "'")
+            Using f As New FEditAdditional(h.Ds, layer)
+                f.Show()
+                Assert.Equal(2, f.dgAdditional.Rows.Count)
+                Dim row = f.dgView.Rows(0)
+                Assert.Equal(100.0, CDbl(row.Cells("colBereich").Value))
+                row.Cells("colBereich").Value = 40.0
+                TestHost.CallPrivate(f, "dgView_CellContentClick", f.dgView, New DataGridViewCellEventArgs(f.dgView.Columns("colSave").Index, 0))
+                Dim ext = h.Sql("SELECT VIEW_LEFT, VIEW_BOTTOM, VIEW_RIGHT, VIEW_TOP FROM FMS_WEBPLAN_LAYER WHERE LAYER_ID='" & layer & "'").Rows(0)
+                Assert.Equal({160.0, 60.0, 240.0, 140.0}, ext.ItemArray.Select(Function(v) CDbl(v)).ToArray())
+
+                f.btnAddAdditionalParams.PerformClick()
+                Assert.Equal(3, CType(f.dgAdditional.DataSource, DataTable).Rows.Count)
+                Clipboard.SetText("kein Wert")
+                TestHost.CallPrivate(f, "tstmiEinfuegen_Click", f, EventArgs.Empty)
+                Assert.Contains("Ungültiges Format in der Zwischenablage.", h.Messages)
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub IfcProjectsAreCreatedAndNodesAssigned()
+        Using h As New TestHost
+            Dim ids = WebPlans(h)
+            Dim tree = h.Start()
+            Assert.True(tree.tsbIfcModels.Available)
+            Using f As New FIfcModels(h.Ds)
+                f.Show()
+                h.OnDialog = Function(d)
+                                 Dim c = TryCast(d, FCreateIfcProject)
+                                 If c Is Nothing Then Return False
+                                 c.tbProjectName.Text = "Neubau"
+                                 c.tbDescription.Text = "Halle"
+                                 c.bSave.PerformClick()
+                                 Return False
+                             End Function
+                f.bAddProject.PerformClick()
+                Assert.Equal("Neubau", CType(f.dgIfcProjects.DataSource, DataTable).Rows(0)("NAME"))
+                f.dgIfcProjects.Rows(0).Selected = True
+                h.OnDialog = Function(d)
+                                 Dim trv = d.Controls.OfType(Of TreeView).FirstOrDefault()
+                                 If trv Is Nothing Then Return False
+                                 Dim walk As Func(Of TreeNodeCollection, TreeNode) = Function(nodes)
+                                                                                         For Each n As TreeNode In nodes
+                                                                                             If n.Text = "Haus" Then Return n
+                                                                                             Dim c = walk(n.Nodes)
+                                                                                             If c IsNot Nothing Then Return c
+                                                                                         Next
+                                                                                         Return Nothing
+                                                                                     End Function
+                                 walk(trv.Nodes).Checked = True
+                                 Return True
+                             End Function
+                f.bAssignProjects.PerformClick()
+            End Using
+            Assert.Equal(ids("obj"), CInt(h.Sql("SELECT FMS_PROJECT_ID FROM IFC_PROJECT_FMS").Rows(0)(0)))
+        End Using
+    End Sub
+
+End Class
