@@ -321,7 +321,7 @@ Public Class FIfcModels
         Dim selectSQL As String = "Select * From Web_LoginToken Where UID = @userId And OneTimeUse = 0"
         Dim TokenTable = ds.RunQuery(selectSQL, ds.GetNewParameter("@userid", userId))
 
-        If TokenTable?.Rows?.Count > 1 Then
+        If TokenTable?.Rows?.Count > 0 Then
             Return TokenTable.Rows(0)("LoginToken")
         End If
 

@@ -118,4 +118,26 @@ Public Class WebIfcTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub ExportNeedsTheConverterAndReusesTheToken()
+        Dim cwd = Environment.CurrentDirectory
+        Using h As New TestHost
+            WebPlans(h)
+            h.Start()
+            Using f As New FIfcModels(h.Ds)
+                f.Show()
+                Environment.CurrentDirectory = h.AppData
+                f.bExportIFC.PerformClick()
+                Assert.StartsWith("Cant Find IFC Tool", h.Messages.Single())
+                ' the converter's run itself: Mono cannot enter the Windows working directory the code gives it
+                Dim first = TestHost.CallPrivate(f, "GetBearerToken", h.Ds, 1)
+                Assert.Equal(first, TestHost.CallPrivate(f, "GetBearerToken", h.Ds, 1))
+                Assert.NotEqual(first, TestHost.CallPrivate(f, "GetBearerToken", h.Ds, 2))
+                Environment.CurrentDirectory = cwd
+            End Using
+            Assert.Equal(2, h.Sql("SELECT * FROM Web_LoginToken").Rows.Count)
+        End Using
+        Environment.CurrentDirectory = cwd
+    End Sub
+
 End Class
