@@ -6,7 +6,7 @@ set -euo pipefail
 top=$(cd "$(dirname "$0")" && pwd)
 export RKVVIEW_APPDATA=${RKVVIEW_APPDATA:-$top/.appdata}
 export MONO_IOMAP=all
-export PATH="$top/stubs/bin:$PATH"
+export PATH="$top/stubs/shell:$PATH"
 exe="$top/stubs/RKVView/bin/Debug/net48/RKVView.exe"
 [ -f "$exe" ] || dotnet build "$top/GarlaRen.sln" -v q -nologo
 cs=$("$top/stubs/db/start-db.sh" garlaren | tail -n 1)

@@ -59,7 +59,7 @@ Public Class PlanTests
             Assert.Equal("inhalt", File.ReadAllText(Path.Combine(Path.GetTempPath(), "3_statik.pdf")))
 
             h.Sql("DELETE FROM T_DOC_BIN")
-            h.Tree.tsbRefreshTree.PerformClick()
+            TestHost.Click(h.Tree.tsbRefreshTree)
             TestHost.WaitFor(Function() CBool(TestHost.Field(h.Tree, "m_TreeDataBuilt")))
             other = h.FindNode("Sonstiges")
             other.Expand()
@@ -169,7 +169,7 @@ Public Class PlanTests
         Using h As New TestHost
             TreeTests.Sample(h)
             Dim tree = h.Start()
-            tree.tsbFavoriten.PerformClick()
+            TestHost.Click(tree.tsbFavoriten)
             Assert.False(tree.splMain.Panel2Collapsed)
             GarlaRen.My.MySettings.Default.Reload()
             Assert.True(GarlaRen.My.MySettings.Default.ShowFavoriten)
@@ -285,7 +285,7 @@ Public Class PlanTests
         Using h As New TestHost("RKVView.FMSTree.ExpandTreeTillFull=True")
             TreeTests.Sample(h)
             Dim tree = h.Start()
-            tree.tsbHelp.PerformClick()
+            TestHost.Click(tree.tsbHelp)
             Assert.Contains("Hilfe: ms-its:hilfesystem.chm::/fms-baum.chm::/fmsbaum.htm#FMSBaumUeberschrift", File.ReadAllText(Path.Combine(h.AppData, "log.txt")))
             TestHost.CallPrivate(tree, "ExpandTimer_Tick", tree.ExpandTimer, EventArgs.Empty)
             Assert.True(h.FindNode("Organisation").IsExpanded)

@@ -50,7 +50,7 @@ Public Class ProjectEditorTests
 
     ''' <summary>Opens the editor from the tree's toolbar button.</summary>
     Private Shared Function OpenEditor(h As TestHost) As FfmsProjekt
-        h.Tree.tsbFmsProject.PerformClick()
+        TestHost.Click(h.Tree.tsbFmsProject)
         Return CType(TestHost.Field(h.Tree, "m_FMSEditWindows"), FfmsProjekt)
     End Function
 

@@ -13,7 +13,7 @@ Public Class ScanTests
 
     ''' <summary>The search control as tsb1 opens it.</summary>
     Private Shared Function OpenSearch(h As TestHost) As ucSearchScanplaene
-        h.Tree.tsb1.PerformClick()
+        TestHost.Click(h.Tree.tsb1)
         Dim frm = Application.OpenForms.Cast(Of Form).Last(Function(f) f.Controls.OfType(Of ucSearchScanplaene).Any())
         Return frm.Controls.OfType(Of ucSearchScanplaene).Single()
     End Function

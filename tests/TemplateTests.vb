@@ -29,7 +29,7 @@ Public Class TemplateTests
             h.Sql("INSERT INTO fmsProjectTemplate (Name, ClassId, Expression, IsEnabled, NodeId, SORT) VALUES ('Knoten', 2, 'x', 1, " & ids("lieg") & ", 2)")
             Dim tree = h.Start()
             Dim listed As String() = Nothing
-            WithDialog(Of FVorlagen)(h, Sub() tree.tsbVorlagen.PerformClick(),
+            WithDialog(Of FVorlagen)(h, Sub() TestHost.Click(tree.tsbVorlagen),
                 Sub(f) listed = CType(f.dgvVorlagen.DataSource, DataTable).Rows.Cast(Of DataRow).Select(Function(r) CStr(r("Name"))).ToArray())
             Assert.Equal({"Bericht"}, listed)
             Using f As New FVorlagen(h.Ds)
@@ -60,7 +60,7 @@ Public Class TemplateTests
             Assert.True(IsDBNull(rows.Rows(0)("Icon")))
             Assert.False(IsDBNull(rows.Rows(2)("Icon")))
 
-            tree.tsbRefreshTree.PerformClick()
+            TestHost.Click(tree.tsbRefreshTree)
             TestHost.WaitFor(Function() CBool(TestHost.Field(tree, "m_TreeDataBuilt")))
             Dim eg = h.FindNode("EG")
             Dim planLink = eg.Nodes.Cast(Of TreeNode).OfType(Of cFMSTreeLinkNode).Single()
@@ -105,7 +105,7 @@ Public Class TemplateTests
             h.AddNode("Ohne Ordner", ids("org"), 2, "300100")
             h.MakeFile("200100_Ohne_Archiv/Akte/a.txt")
             Dim tree = h.Start()
-            WithDialog(Of FOrdnerkontrolle)(h, Sub() tree.tsbOrdner.PerformClick(),
+            WithDialog(Of FOrdnerkontrolle)(h, Sub() TestHost.Click(tree.tsbOrdner),
                 Sub(f)
                     Assert.Equal({"200100"}, f.dgStammdaten.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("colrkvkey").Value)).ToArray())
                     Assert.False(f.cmdAgleich.Enabled)

@@ -37,7 +37,7 @@ Public Class TestHost
         File.WriteAllText(Path.Combine(AppData, "RKVView.properties"),
                           "RKVView.FMSTree.LiegRootPath=" & Root & vbLf & "RKVView.DataSource.DRARALIO_SQLServer=" & cs & vbLf & extraProperties & vbLf)
         Environment.SetEnvironmentVariable("RKVVIEW_APPDATA", AppData)
-        Dim bin As String = Path.Combine(Top, "stubs", "bin")
+        Dim bin As String = Path.Combine(Top, "stubs", "shell")
         If Not Environment.GetEnvironmentVariable("PATH").Contains(bin) Then Environment.SetEnvironmentVariable("PATH", bin & ":" & Environment.GetEnvironmentVariable("PATH"))
         PropertyService.Reload()
         XMLProject.ActiveProject = Nothing
@@ -135,6 +135,11 @@ Public Class TestHost
             Return If(File.Exists(f), File.ReadAllText(f), "")
         End Get
     End Property
+
+    ''' <summary>Clicks a toolbar button as the toolbar does, also when it sits in the overflow.</summary>
+    Public Shared Sub Click(item As ToolStripItem)
+        GetType(ToolStripItem).GetMethod("OnClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(item, {EventArgs.Empty})
+    End Sub
 
     ''' <summary>Double-clicks the node as the tree's handler receives it.</summary>
     Public Sub DoubleClick(node As TreeNode, Optional handler As String = "trvFMS_NodeMouseDoubleClick")

@@ -93,7 +93,7 @@ Public Class TreeTests
             Sample(h)
             Dim tree = h.Start()
             h.AddNode("Neu", 1, 30, "ORG2", h.MakeFile("neu.dwf"))
-            tree.tsbRefreshTree.PerformClick()
+            TestHost.Click(tree.tsbRefreshTree)
             Assert.True(tree.tsbAbortTree.Available)
             TestHost.WaitFor(Function() CBool(TestHost.Field(tree, "m_TreeDataBuilt")))
             Assert.NotNull(h.FindNode("Neu"))
@@ -101,10 +101,10 @@ Public Class TreeTests
 
             ' without messages pumped, the rebuild waits at its first progress report when the abort comes
             Dim built = TestHost.Field(tree, "m_FillTreeThread")
-            tree.tsbRefreshTree.PerformClick()
+            TestHost.Click(tree.tsbRefreshTree)
             TestHost.WaitFor(Function() TestHost.Field(tree, "m_FillTreeThread") IsNot Nothing AndAlso TestHost.Field(tree, "m_FillTreeThread") IsNot built)
             Threading.Thread.Sleep(300)
-            tree.tsbAbortTree.PerformClick()
+            TestHost.Click(tree.tsbAbortTree)
             TestHost.WaitFor(Function() tree.tsbRefreshTree.Available)
             Assert.True(tree.lblProgress.Text.Contains("Abbruch"), tree.lblProgress.Text)
         End Using
@@ -148,7 +148,7 @@ Public Class TreeTests
             Assert.NotEqual(Color.LightGreen, h.FindNode("Haus").BackColor)
 
             tree.tscSearch.Text = "muster"
-            tree.tsbSearch.PerformClick()
+            TestHost.Click(tree.tsbSearch)
             Assert.Equal("Musterhaus", h.TreeView.SelectedNode.Text)
         End Using
     End Sub
@@ -172,10 +172,10 @@ Public Class TreeTests
                              End If
                              Return False
                          End Function
-            tree.tsbInfo.PerformClick()
+            TestHost.Click(tree.tsbInfo)
             Assert.Equal("6", items("Elemente"))
             Assert.Equal("2", items("Scanpläne"))
-            tree.tspConfig.PerformClick()
+            TestHost.Click(tree.tspConfig)
             GarlaRen.My.MySettings.Default.Reload()
             Assert.Equal("Test;", GarlaRen.My.MySettings.Default.ExcludeFolder)
             GarlaRen.My.MySettings.Default.ExcludeFolder = ""
@@ -191,7 +191,7 @@ Public Class TreeTests
             Assert.False(tree.tsbFindAllPlansNotFound.Available)
             TestHost.CallPrivate(tree, "toolTree_MouseDoubleClick", tree.toolTree, New MouseEventArgs(MouseButtons.Left, 2, 5, 5, 0))
             Assert.True(tree.tsbFindAllPlansNotFound.Available)
-            tree.tsbFindAllPlansNotFound.PerformClick()
+            TestHost.Click(tree.tsbFindAllPlansNotFound)
             Assert.Equal(Color.LightCoral, h.FindNode("OG").BackColor)
             Assert.NotEqual(Color.LightCoral, h.FindNode("EG").BackColor)
             Assert.StartsWith("Anzahl der Knoten im Baum: ", tree.tsbFindAllPlansNotFound.ToolTipText)
@@ -269,7 +269,7 @@ Public Class TreeTests
             Assert.Null(h.FindNode("Leer"))
             GarlaRen.My.MySettings.Default.DoFixups = False
             Try
-                h.Tree.tsbRefreshTree.PerformClick()
+                TestHost.Click(h.Tree.tsbRefreshTree)
                 TestHost.WaitFor(Function() CBool(TestHost.Field(h.Tree, "m_TreeDataBuilt")))
                 Assert.NotNull(h.FindNode("Leer"))
                 Assert.Equal("Waise", h.TreeView.Nodes(1).Text)

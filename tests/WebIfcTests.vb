@@ -20,7 +20,7 @@ Public Class WebIfcTests
                              If TypeOf f Is FMSWebPlaene Then shown = CType(CType(f, FMSWebPlaene).dgWebPlaene.DataSource, DataTable).Rows.Count
                              Return True
                          End Function
-            tree.tsbWebPlaene.PerformClick()
+            TestHost.Click(tree.tsbWebPlaene)
             Assert.Equal(2, shown)
             Using f As New FMSWebPlaene(h.Ds)
                 f.Show()
