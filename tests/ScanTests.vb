@@ -74,6 +74,26 @@ Public Class ScanTests
     End Sub
 
     <Fact>
+    Public Sub PlansAreCheckedOpenedAndDeleted()
+        Using h As New TestHost
+            TreeTests.Sample(h)
+            h.Start()
+            Dim uc = OpenSearch(h)
+            uc.cmdCheckDrawings.PerformClick()
+            Dim dt = CType(uc.dgScanplaene.DataSource, DataTable)
+            Assert.Equal({True, False}, dt.Rows.Cast(Of DataRow).Select(Function(r) CBool(r("PlanAv"))).ToArray())
+            Dim click = Sub(col As String, row As Integer) TestHost.CallPrivate(uc, "dgScanplaene_CellContentClick", uc.dgScanplaene, New DataGridViewCellEventArgs(uc.dgScanplaene.Columns(col).Index, row))
+            click("colPRJNummer", 1)
+            Assert.Equal({"Datei nicht vorhanden"}, h.Messages)
+            Dim file = Path.Combine(h.Root, "123456_Musterhaus/PLANARCHIV/SCANPLAENE/123456-0001.pdf")
+            click("colDelete", 0)
+            Assert.False(IO.File.Exists(file))
+            Assert.Equal({"0002"}, h.Sql("SELECT DWG_NUMMER FROM T_DWG").Rows.Cast(Of DataRow).Select(Function(r) CStr(r(0))).ToArray())
+            Assert.Contains("Eintrag erfolgreich entfernt", h.Messages)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ImportCopiesFilesWithTheNextNumbers()
         Using h As New TestHost
             TreeTests.Sample(h)
