@@ -567,7 +567,7 @@ Public Class FAddEintrag
 
             Case FMSClassIds.Aussenanlageplan
                 If m_ParentRKVId.Length = 10 Then
-                    Me.cmbRKVId.Items.Add(m_ParentRKVId & "-000-000")
+                    Me.cmbRKVId.Items.Add(m_ParentRKVId & "-000")
                 ElseIf m_ParentRKVId.Length = 6 Then
                     Me.cmbRKVId.Items.Add(m_ParentRKVId & "-000")
                 End If

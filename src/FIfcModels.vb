@@ -167,7 +167,7 @@ Public Class FIfcModels
             If System.Windows.MessageBox.Show(Localization.ResourceManager.Instance.GetResource("GarlaRen.fmsTree.MessageBox$msgbConfirmationText"), "Sind Sie sicher ?", System.Windows.MessageBoxButton.YesNo) = System.Windows.MessageBoxResult.Yes Then
 
                 For Each selRow As DataGridViewRow In dgIfcProjects.SelectedRows
-                    DeleteIfcProject(_Ds, selRow.Cells(0).Value)
+                    DeleteIfcProject(_Ds, selRow.Cells("dgtbcIfcProjectIDProject").Value)
                 Next
                 LoadIfcProjects()
             End If

@@ -99,8 +99,8 @@ Public Class FMSWebPlaene
 
             FMCommon.AddTextboxColumnToDG(dgWebPlaene, "colDWF", "DWF", "DWF", 10, 195, DataGridViewAutoSizeColumnsMode.Fill, True, True, "", DataGridViewContentAlignment.MiddleLeft, Nothing)
 
-            FMCommon.AddTextboxColumnToDG(dgWebPlaene, "colUEBDATE", "Plandatum", "UebDateTime", 10, 110, DataGridViewAutoSizeColumnsMode.None, True, True, "dd.MM.yyyy hh:mm:ss", DataGridViewContentAlignment.MiddleLeft, Nothing)
-            FMCommon.AddTextboxColumnToDG(dgWebPlaene, "colCHDAT", "Webplandatum", "CHDAT", 10, 110, DataGridViewAutoSizeColumnsMode.None, True, True, "dd.MM.yyyy hh:mm:ss", DataGridViewContentAlignment.MiddleLeft, Nothing)
+            FMCommon.AddTextboxColumnToDG(dgWebPlaene, "colUEBDATE", "Plandatum", "UebDateTime", 10, 110, DataGridViewAutoSizeColumnsMode.None, True, True, "dd.MM.yyyy HH:mm:ss", DataGridViewContentAlignment.MiddleLeft, Nothing)
+            FMCommon.AddTextboxColumnToDG(dgWebPlaene, "colCHDAT", "Webplandatum", "CHDAT", 10, 110, DataGridViewAutoSizeColumnsMode.None, True, True, "dd.MM.yyyy HH:mm:ss", DataGridViewContentAlignment.MiddleLeft, Nothing)
 
             FMCommon.AddTextboxColumnToDG(dgWebPlaene, "colID", "ID", "ID", 10, 100, DataGridViewAutoSizeColumnsMode.None, True, False, "", DataGridViewContentAlignment.MiddleLeft, Nothing)
             FMCommon.AddTextboxColumnToDG(dgWebPlaene, "colEndDate", "Enddatum", "End_Date", 10, 95, DataGridViewAutoSizeColumnsMode.None, True, True, "", DataGridViewContentAlignment.MiddleLeft, Nothing)

@@ -282,6 +282,11 @@ Public Class FRKVCopy
         Me.Close()
     End Sub
 
+    Private Sub FRKVCopy_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs) Handles Me.FormClosed
+        ' Also closed with the window's X: the watcher then opens a new form.
+        m_FormFRKVCopy = Nothing
+    End Sub
+
     
     ''' <summary>
     ''' Watcher initialisieren

@@ -390,10 +390,10 @@ Public Class FfmsProjekt
                 Dim targetNode As TreeNode = _
                     myTreeView.GetNodeAt(clientPoint)
                 ' DragDrop takes its target from SelectedNode, so this selection is what decides
-                ' where the node lands. The ancestor walk runs only when the node under the cursor
-                ' changes.
+                ' where the node lands. The ancestor walk runs on every DragOver.
                 If myTreeView.SelectedNode IsNot targetNode Then
                     myTreeView.SelectedNode = targetNode
+                End If
 
                     ' Check that the node at the current location is selected
                     ' and is not an ancestor of the dragged node.
@@ -409,7 +409,6 @@ Public Class FfmsProjekt
                     Loop
 
 
-                End If
                 e.Effect = DragDropEffects.Move
 
 

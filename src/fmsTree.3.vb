@@ -234,7 +234,7 @@ Partial Public Class fmsTree
             tsmiOpenExplorerPlan.Visible = m_SecPolicy.GroupLevel <= 500 And m_SecPolicy.AllowRead
             ' This applies the same exact-500 rule as the line above, on top of the read
             ' check.
-            tsmiOpenExplorerPlan.Visible = tsmiOpenExplorerPlan.Visible AndAlso Not m_SecPolicyImExplorerOeffnenUnsichtbar.GroupLevel.Equals(500)
+            tsmiOpenExplorerPlan.Visible = tsmiOpenExplorerPlan.Available AndAlso Not m_SecPolicyImExplorerOeffnenUnsichtbar.GroupLevel.Equals(500)
 
         Catch ex As Exception
             LogHandler.ShowError(GetType(fmsTree), "Fehler beim Laden der Berechtigung" & vbCrLf & ex.Message, ex)

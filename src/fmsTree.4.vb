@@ -473,6 +473,7 @@ Partial Public Class fmsTree
         Else
             SetFmsTreeVisibility(False, "FillTreeThreadWorkCompleted Exception")
             lblProgress.Text = "Fehler beim Aufbau!"
+            lblProgress.Visible = True
             prgTreeProgess.Visible = False
             ' The full exception text goes to the clipboard and the label, so it can be passed
             ' on.

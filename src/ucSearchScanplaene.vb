@@ -738,14 +738,6 @@ Public Class ucSearchScanplaene
     Private Sub cmdCheckDrawings_Click(sender As Object, e As EventArgs) Handles cmdCheckDrawings.Click
         Try
             If dgScanplaene.Columns.Contains("colPlanAv") = False Then
-                Dim col As New DataGridViewCheckBoxColumn
-                col.HeaderText = "Plan vorhanden"
-                col.Name = "colPlanAv"
-                col.DataPropertyName = "PlanAv"
-                col.SortMode = DataGridViewColumnSortMode.Automatic
-                ' The column is inserted before the last column so that colFill remains last.
-                dgScanplaene.Columns.Insert(dgScanplaene.Columns.Count - 1, col)
-
                 Dim dt As DataTable
                 ' The grid can be bound to a DataTable or to a DataView over one. The new column
                 ' must go into the underlying table.
@@ -757,6 +749,14 @@ Public Class ucSearchScanplaene
                 ' The table column is added only together with the grid column, so "PlanAv" is
                 ' never added twice.
                 dt.Columns.Add("PlanAv", GetType(Boolean))
+
+                Dim col As New DataGridViewCheckBoxColumn
+                col.HeaderText = "Plan vorhanden"
+                col.Name = "colPlanAv"
+                col.DataPropertyName = "PlanAv"
+                col.SortMode = DataGridViewColumnSortMode.Automatic
+                ' The column is inserted before the last column so that colFill remains last.
+                dgScanplaene.Columns.Insert(dgScanplaene.Columns.Count - 1, col)
 
             End If
 

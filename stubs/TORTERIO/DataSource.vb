@@ -18,7 +18,8 @@ Namespace TORTERIO.XMLStructure
 
         ''' <summary>A new open connection in SQL Server mode.</summary>
         Public Function CreateConnection() As MySqlConnection
-            Dim con As New MySqlConnection(ConnectionString)
+            ' the connector must not escape parameter values with backslashes either
+            Dim con As New MySqlConnection(New MySqlConnectionStringBuilder(ConnectionString) With {.NoBackslashEscapes = True}.ConnectionString)
             con.Open()
             Using cmd As New MySqlCommand("SET SESSION sql_mode='MSSQL,NO_BACKSLASH_ESCAPES'", con)
                 cmd.ExecuteNonQuery()
