@@ -268,6 +268,7 @@ Public Class PlanTests
         Using h As New TestHost
             TreeTests.Sample(h)
             Dim tree = h.Start()
+            Assert.True(tree.tsmiOpenExplorerPlan.Available)
             Dim eg = ExpandPlans(h)
             h.TreeView.SelectedNode = eg
             tree.tsmiOpenExplorerPlan.PerformClick()

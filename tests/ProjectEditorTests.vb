@@ -5,48 +5,20 @@ Imports TORTERIO.BLL.FmsTreeNodes
 ''' <summary>The FMS project editor: FfmsProjekt, FAddEintrag and TreeProperties.</summary>
 Public Class ProjectEditorTests
 
-    ''' <summary>A changed row of the property grid, as PropertyValueChanged hands it on.</summary>
-    Private Class ChangedItem
-        Inherits GridItem
-        Private ReadOnly m_Name As String
-        Private ReadOnly m_Value As Object
-        Public Sub New(name As String, value As Object)
-            m_Name = name : m_Value = value
-        End Sub
-        Public Overrides ReadOnly Property GridItems As GridItemCollection
-            Get
-                Return Nothing
-            End Get
-        End Property
-        Public Overrides ReadOnly Property GridItemType As GridItemType
-            Get
-                Return GridItemType.Property
-            End Get
-        End Property
-        Public Overrides ReadOnly Property Label As String
-            Get
-                Return m_Name
-            End Get
-        End Property
-        Public Overrides ReadOnly Property Parent As GridItem
-            Get
-                Return Nothing
-            End Get
-        End Property
-        Public Overrides ReadOnly Property PropertyDescriptor As PropertyDescriptor
-            Get
-                Return TypeDescriptor.GetProperties(GetType(TreeProperties))(m_Name)
-            End Get
-        End Property
-        Public Overrides ReadOnly Property Value As Object
-            Get
-                Return m_Value
-            End Get
-        End Property
-        Public Overrides Function [Select]() As Boolean
-            Return True
-        End Function
-    End Class
+    ''' <summary>Sets a property through its row of the property grid, as the grid's text box does.</summary>
+    Private Shared Function SetInGrid(grid As PropertyGrid, name As String, value As Object) As GridItem
+        Dim root = grid.SelectedGridItem
+        While root.Parent IsNot Nothing
+            root = root.Parent
+        End While
+        Dim find As Func(Of GridItem, GridItem) = Function(item)
+                                                     If item.PropertyDescriptor?.Name = name Then Return item
+                                                     Return item.GridItems.Cast(Of GridItem).Select(find).FirstOrDefault(Function(x) x IsNot Nothing)
+                                                 End Function
+        Dim entry = find(root)
+        entry.GetType().GetMethod("SetValue", {GetType(Object), GetType(String).MakeByRefType()}).Invoke(entry, {value, Nothing})
+        Return entry
+    End Function
 
     ''' <summary>Opens the editor from the tree's toolbar button.</summary>
     Private Shared Function OpenEditor(h As TestHost) As FfmsProjekt
@@ -116,12 +88,12 @@ Public Class ProjectEditorTests
             Dim editor = OpenEditor(h)
             editor.trv1.SelectedNode = EditorNode(editor, "EG")
             Dim prop = CType(editor.pgProperty.SelectedObject, TreeProperties)
-            prop.Name = "Erdgeschoss"
-            TestHost.CallPrivate(editor, "pgProperty_PropertyValueChanged", editor.pgProperty, New PropertyValueChangedEventArgs(New ChangedItem("Name", "Erdgeschoss"), "EG"))
+            SetInGrid(editor.pgProperty, "Name", "Erdgeschoss")
             Assert.Equal("Erdgeschoss", Row(h, "123456-001-010")("NAME"))
-            prop.Name = ""
-            TestHost.CallPrivate(editor, "pgProperty_PropertyValueChanged", editor.pgProperty, New PropertyValueChangedEventArgs(New ChangedItem("Name", ""), "Erdgeschoss"))
+            ' an empty name is refused and the grid shows the old one again
+            Dim entry = SetInGrid(editor.pgProperty, "Name", "")
             Assert.Equal("Erdgeschoss", prop.Name)
+            Assert.Equal("Erdgeschoss", entry.Value)
             Assert.Equal("Erdgeschoss", Row(h, "123456-001-010")("NAME"))
         End Using
     End Sub
@@ -240,6 +212,15 @@ Public Class ProjectEditorTests
             Assert.Equal({"OG", "EG"}, EditorNode(editor, "Haus").Nodes.Cast(Of TreeNode).Select(Function(n) n.Text).ToArray())
             Assert.Equal({"A", "B"}, {"123456-001-020", "123456-001-010"}.Select(Function(k) CStr(Row(h, k)("NAMESORT"))).ToArray())
 
+            ' a node is never dropped onto its own child, however often the cursor moves over it
+            editor.trv1.ExpandAll()
+            For i As Integer = 1 To 2
+                Dim p = editor.trv1.PointToScreen(New Point(EditorNode(editor, "EG").Bounds.X + 2, EditorNode(editor, "EG").Bounds.Y + 2))
+                Dim over As New DragEventArgs(New DataObject(EditorNode(editor, "Haus")), 0, p.X, p.Y, DragDropEffects.Move, DragDropEffects.None)
+                editor.TreeView1_DragOver(editor.trv1, over)
+                Assert.Equal(DragDropEffects.None, over.Effect)
+            Next
+
             drop(EditorNode(editor, "EG"), EditorNode(editor, "Region"))
             Assert.Contains("Es dürfen nur Liegenschaften oder Organisationgruppen verschoben werden," & vbNewLine & "bzw. darf nur zu Liegenschaften oder Organisationseinheiten verschoben werden", h.Messages)
         End Using
@@ -308,6 +289,11 @@ Public Class ProjectEditorTests
             Dim folder = Path.Combine(h.Root, "654321_Haus_Mueller_Str")
             Assert.Equal({"BESTANDSPLAENE", "BRANDSCHUTZPLAENE", "PROJEKTSPLAENE", "SCANPLAENE"}, Directory.GetDirectories(Path.Combine(folder, "PLANARCHIV")).Select(Function(d) Path.GetFileName(d)).OrderBy(Function(d) d).ToArray())
             Assert.NotNull(EditorNode(editor, "Haus Müller-Str"))
+            ' the refreshed list leaves out the property now in the tree and shows a new one
+            h.Sql("INSERT INTO T_LIEGENSCHAFT (LIEGID, Wirtschaftskoerper, Eigentuemer) VALUES ('888888', 'Neubau', 'BUND')")
+            editor.bRefresh.PerformClick()
+            Assert.Equal({"888888"}, CType(editor.dgvLig.DataSource, DataTable).Rows.Cast(Of DataRow).Select(Function(r) CStr(r("LIEGID"))).ToArray())
+            Assert.Empty(h.Messages)
         End Using
     End Sub
 
@@ -360,6 +346,9 @@ Public Class ProjectEditorTests
             Assert.False(New FAddEintrag(h.Ds, ids("eg"), ModeEnum.neu).cmdSave.Enabled)
             Assert.Equal("200101", New FAddEintrag(h.Ds, ids("org"), ModeEnum.neu).cmbRKVId.Text)
             Assert.Equal("123456-002", New FAddEintrag(h.Ds, ids("lieg"), ModeEnum.neu).cmbRKVId.Text)
+            Dim outdoor As New FAddEintrag(h.Ds, ids("obj"), ModeEnum.neu)
+            outdoor.cmbClassId.SelectedIndex = outdoor.cmbClassId.Items.Cast(Of ComboItem).ToList().FindIndex(Function(c) c.Value = "Aussenanlageplan")
+            Assert.Equal("123456-001-000", outdoor.cmbRKVId.Text)
         End Using
     End Sub
 

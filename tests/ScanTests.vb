@@ -82,6 +82,11 @@ Public Class ScanTests
             uc.cmdCheckDrawings.PerformClick()
             Dim dt = CType(uc.dgScanplaene.DataSource, DataTable)
             Assert.Equal({True, False}, dt.Rows.Cast(Of DataRow).Select(Function(r) CBool(r("PlanAv"))).ToArray())
+            Assert.Equal({True, False}, uc.dgScanplaene.Rows.Cast(Of DataGridViewRow).Select(Function(r) CBool(r.Cells("colPlanAv").Value)).ToArray())
+            ' "Verzeichnis öffnen" of the context menu
+            uc.dgScanplaene.Rows(0).Selected = True
+            TestHost.CallPrivate(uc, "cmsSuche_ItemClicked", uc.cmsSuche, New ToolStripItemClickedEventArgs(uc.tsbOpenPath))
+            TestHost.WaitFor(Function() h.ShellLog.Contains("SCANPLAENE"))
             Dim click = Sub(col As String, row As Integer) TestHost.CallPrivate(uc, "dgScanplaene_CellContentClick", uc.dgScanplaene, New DataGridViewCellEventArgs(uc.dgScanplaene.Columns(col).Index, row))
             click("colPRJNummer", 1)
             Assert.Equal({"Datei nicht vorhanden"}, h.Messages)
@@ -162,6 +167,9 @@ Public Class ScanTests
                 Assert.Equal("", targets("fremd"))
                 f.cmdCopy.PerformClick()
                 Assert.Equal({"fremd"}, f.lstFiles.Items.Cast(Of ListViewItem).Select(Function(i) i.Text).ToArray())
+                ' closed with the window's X, the watcher's next Yes opens a new form
+                f.Close()
+                Assert.Null(GetType(FRKVCopy).GetField("m_FormFRKVCopy", Reflection.BindingFlags.Static Or Reflection.BindingFlags.NonPublic).GetValue(Nothing))
             End Using
             Assert.True(File.Exists(Path.Combine(h.Root, "123456_Musterhaus/PLANARCHIV/SCANPLAENE/123456-0009.pdf")))
             Dim hist = Directory.GetDirectories(Path.Combine(h.Root, "123456_Musterhaus/PLANARCHIV/SCANPLAENE/DWFHistorie"))

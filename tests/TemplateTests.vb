@@ -30,23 +30,33 @@ Public Class TemplateTests
             Dim tree = h.Start()
             Dim listed As String() = Nothing
             WithDialog(Of FVorlagen)(h, Sub() TestHost.Click(tree.tsbVorlagen),
-                Sub(f) listed = CType(f.dgvVorlagen.DataSource, DataTable).Rows.Cast(Of DataRow).Select(Function(r) CStr(r("Name"))).ToArray())
+                Sub(f)
+                    f.Refresh()
+                    listed = CType(f.dgvVorlagen.DataSource, DataTable).Rows.Cast(Of DataRow).Select(Function(r) CStr(r("Name"))).ToArray()
+                End Sub)
             Assert.Equal({"Bericht"}, listed)
+            Dim png As New IO.MemoryStream
             Using f As New FVorlagen(h.Ds)
                     f.Show()
                     Dim dt = CType(f.dgvVorlagen.DataSource, DataTable)
                     Assert.Contains("Liegenschaft", CType(f.colClassId.DataSource, DataTable).Rows.Cast(Of DataRow).Select(Function(r) CStr(r("ClassName"))))
                     dt.Rows(0)("Name") = "Bericht neu"
-                    Dim added = dt.Rows.Add()
-                    added("Name") = "Plan"
+                    ' typed into the grid's new row
+                    Dim g = f.dgvVorlagen
+                    g.CurrentCell = g.Rows(g.NewRowIndex).Cells(f.colName.Name)
+                    g.BeginEdit(True)
+                    g.EditingControl.Text = "Plan"
+                    g.EndEdit()
+                    g.CurrentCell = g.Rows(0).Cells(f.colName.Name)
+                    Dim added = dt.Rows(1)
+                    Assert.Equal("Plan", added("Name"))
                     added("ClassId") = 4
                     added("IsEnabled") = True
                     added("SORT") = 1
                     Assert.False(IsDBNull(added("Id")))
                     f.dgvVorlagen.CurrentCell = f.dgvVorlagen.Rows(1).Cells(f.colName.Name)
-                    f.txtExpression.Text = "Report(2)"
+                    f.txtExpression.Text = "Report(""\\srv\plan"")"
                     TestHost.CallPrivate(f, "txtExpression_Leave", f.txtExpression, EventArgs.Empty)
-                    Dim png As New IO.MemoryStream
                     Call New Bitmap(4, 4).Save(png, Imaging.ImageFormat.Png)
                     added("Icon") = png.ToArray()
                     f.cmdDeleteImage.Enabled = True
@@ -55,10 +65,10 @@ Public Class TemplateTests
             End Using
             Dim rows = Templates(h)
             Assert.Equal({"Bericht neu", "Knoten", "Plan"}, rows.Rows.Cast(Of DataRow).Select(Function(r) CStr(r("Name"))).ToArray())
-            Assert.Equal("Report(2)", rows.Rows(2)("Expression"))
+            Assert.Equal("Report(""\\srv\plan"")", rows.Rows(2)("Expression"))
             Assert.Equal(-1, CInt(rows.Rows(2)("NodeId")))
             Assert.True(IsDBNull(rows.Rows(0)("Icon")))
-            Assert.False(IsDBNull(rows.Rows(2)("Icon")))
+            Assert.Equal(png.ToArray(), CType(rows.Rows(2)("Icon"), Byte()))
 
             TestHost.Click(tree.tsbRefreshTree)
             TestHost.WaitFor(Function() CBool(TestHost.Field(tree, "m_TreeDataBuilt")))
@@ -83,15 +93,19 @@ Public Class TemplateTests
                     Assert.False(f.dgvVorlagen.Columns(f.colClassId.Name).Visible)
                     Assert.False(f.dgvVorlagen.Columns(f.colVorlage.Name).Visible)
                     Assert.Equal(0, CType(f.dgvVorlagen.DataSource, DataTable).Rows.Count)
+                    ' "Vorlage verwenden" of that dialog
+                    h.OnDialog = Function(d)
+                                     Dim vv = TryCast(d, FVorlagenVorlagen)
+                                     If vv Is Nothing Then Return False
+                                     vv.Refresh()
+                                     Assert.Equal(2, vv.dgvVorlagen.Rows.Count)
+                                     vv.dgvVorlagen.Rows(1).Cells(vv.colVorlage.Name).Value = True
+                                     vv.bUse.PerformClick()
+                                     Return False
+                                 End Function
+                    f.bVorlageVerwenden.PerformClick()
+                    Assert.Equal(1, CType(f.dgvVorlagen.DataSource, DataTable).Rows.Count)
                 End Sub)
-            ' "Vorlage verwenden" of that dialog
-            Using vv As New FVorlagenVorlagen(h.Ds, ids("obj"))
-                vv.Show()
-                Assert.Equal(2, vv.dgvVorlagen.Rows.Count)
-                vv.dgvVorlagen.Rows(1).Cells(vv.colVorlage.Name).Value = True
-                vv.bUse.PerformClick()
-                Assert.Equal(DialogResult.OK, vv.DialogResult)
-            End Using
             Dim copy = h.Sql("SELECT * FROM fmsProjectTemplate WHERE NodeId=" & ids("obj")).Rows(0)
             Assert.Equal({"Vorlage B", "-1", "True", "False"}, {CStr(copy("Name")), CStr(copy("ClassId")), CStr(copy("IsEnabled")), CStr(copy("IsVorlage"))})
         End Using

@@ -107,6 +107,7 @@ Public Class TreeTests
             TestHost.Click(tree.tsbAbortTree)
             TestHost.WaitFor(Function() tree.tsbRefreshTree.Available)
             Assert.True(tree.lblProgress.Text.Contains("Abbruch"), tree.lblProgress.Text)
+            Assert.True(tree.lblProgress.Visible)
         End Using
     End Sub
 
@@ -178,6 +179,15 @@ Public Class TreeTests
             TestHost.Click(tree.tspConfig)
             GarlaRen.My.MySettings.Default.Reload()
             Assert.Equal("Test;", GarlaRen.My.MySettings.Default.ExcludeFolder)
+            Assert.Equal("DRARALIO_SQLServer", GarlaRen.My.MySettings.Default.DRARALIO_SqlServer)
+            ' a fresh profile: no saved settings yet
+            For Each f In Directory.GetFiles(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "user.config", SearchOption.AllDirectories).Where(Function(x) x.Contains("GarlaRen"))
+                File.Delete(f)
+            Next
+            GarlaRen.My.MySettings.Default.Reload()
+            TestHost.Click(tree.tsbFavoriten)
+            GarlaRen.My.MySettings.Default.Reload()
+            Assert.Equal("T_DWG", GarlaRen.My.MySettings.Default.ScanTab)
             GarlaRen.My.MySettings.Default.ExcludeFolder = ""
             GarlaRen.My.MySettings.Default.Save()
         End Using

@@ -5,7 +5,7 @@ Public Class WebIfcTests
 
     Private Shared Function WebPlans(h As TestHost) As Dictionary(Of String, Integer)
         Dim ids = TreeTests.Sample(h)
-        h.Sql("INSERT INTO FMS_WEBPLAN (ID, PLAN_ID, UebDateTime, CHDAT) VALUES (" & ids("eg") & ", '11111111-1111-1111-1111-111111111111', '2024-05-01', '2024-01-01'), (" & ids("og") & ", '22222222-2222-2222-2222-222222222222', '2023-01-01', '2024-01-01')")
+        h.Sql("INSERT INTO FMS_WEBPLAN (ID, PLAN_ID, UebDateTime, CHDAT) VALUES (" & ids("eg") & ", '11111111-1111-1111-1111-111111111111', '2024-05-01 14:30:00', '2024-01-01'), (" & ids("og") & ", '22222222-2222-2222-2222-222222222222', '2023-01-01', '2024-01-01')")
         h.Sql("INSERT INTO WEB_CONFIG VALUES ('RKVView_URL', 'http://127.0.0.1:8080'), ('IFC_BetaEnabled', '1')")
         Return ids
     End Function
@@ -26,6 +26,7 @@ Public Class WebIfcTests
                 f.Show()
                 Dim view = CType(f.dgWebPlaene.DataSource, DataTable).DefaultView
                 Assert.Equal("Musterhaus", view(0)("Wirtschaftskoerper"))
+                Assert.Equal("01.05.2024 14:30:00", f.dgWebPlaene.Rows(0).Cells("colUEBDATE").FormattedValue)
                 f.cbOutofDate.Checked = True
                 Assert.Equal(1, view.Count)
                 Assert.Equal("EG", view(0)("Name"))
@@ -75,7 +76,17 @@ Public Class WebIfcTests
                 Clipboard.SetText("kein Wert")
                 TestHost.CallPrivate(f, "tstmiEinfuegen_Click", f, EventArgs.Empty)
                 Assert.Contains("Ungültiges Format in der Zwischenablage.", h.Messages)
+                TestHost.CallPrivate(f, "dgAdditional_CellContentClick", f.dgAdditional, New DataGridViewCellEventArgs(f.dgAdditional.Columns("colDelete").Index, 0))
+                Assert.Equal(2, CType(f.dgAdditional.DataSource, DataTable).Rows.Count)
             End Using
+            Using f As New FMSWebPlaene(h.Ds)
+                f.Show()
+                TestHost.CallPrivate(f, "dgWebPlaene_CellContentClick", f.dgWebPlaene, New DataGridViewCellEventArgs(f.dgWebPlaene.Columns("colRKVKEY").Index, 0))
+                Dim delete = New DataGridViewCellEventArgs(f.dgvAdditional.Columns("colDelete").Index, f.dgvAdditional.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells("colLAYER_ID").Value.ToString() = layer).Index)
+                TestHost.CallPrivate(f, "dgvAdditional_CellContentClick", f.dgvAdditional, delete)
+                Assert.Equal(1, CType(f.dgvAdditional.DataSource, DataTable).Rows.Count)
+            End Using
+            Assert.Empty(h.Sql("SELECT * FROM FMS_WEBPLAN_LAYER_PARAM WHERE LAYER_ID='" & layer & "'").Rows)
         End Using
     End Sub
 
@@ -136,6 +147,40 @@ Public Class WebIfcTests
                 Environment.CurrentDirectory = cwd
             End Using
             Assert.Equal(2, h.Sql("SELECT * FROM Web_LoginToken").Rows.Count)
+        End Using
+        Environment.CurrentDirectory = cwd
+    End Sub
+
+    <Fact>
+    Public Sub AutoExportRunsTheConverter()
+        Dim cwd = Environment.CurrentDirectory
+        Using h As New TestHost
+            WebPlans(h)
+            h.Sql("INSERT INTO IFC_PROJECT (IFC_PROJECT_ID, NAME) VALUES ('44444444-4444-4444-4444-444444444444', 'Neubau')")
+            h.Start()
+            Dim log = Path.Combine(h.AppData, "ifcexport.log")
+            Using f As New FIfcModels(h.Ds)
+                f.Show()
+                Environment.CurrentDirectory = Path.Combine(TestHost.Top, "stubs/RKVView/bin/Debug/net48")
+                h.OnDialog = Function(d)
+                                 Dim c = TryCast(d, FCreateModel)
+                                 If c IsNot Nothing Then
+                                     c.tbModelName.Text = "Halle"
+                                     c.cbAutoExport.Checked = True
+                                     c.m_SelectedFilePath = "/tmp/halle.ifc"
+                                     c.bSave.PerformClick()
+                                     Return False
+                                 End If
+                                 ' the stand-in's wait window, closed by the user once the converter has run
+                                 TestHost.WaitFor(Function() File.Exists(log))
+                                 Return True
+                             End Function
+                f.bAddModels.PerformClick()
+                Environment.CurrentDirectory = cwd
+            End Using
+            Dim model = h.Sql("SELECT IFC_MODEL_ID FROM IFC_MODEL").Rows(0)(0).ToString()
+            Dim token = h.Sql("SELECT LoginToken FROM Web_LoginToken").Rows(0)(0).ToString()
+            Assert.Equal("/tmp/halle.ifc | " & model & " | " & token & " | http://127.0.0.1:8080/api/ifc/UploadTile", File.ReadAllText(log).Trim())
         End Using
         Environment.CurrentDirectory = cwd
     End Sub

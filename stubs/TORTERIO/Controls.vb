@@ -28,11 +28,88 @@ Namespace TORTERIO
         Public Shadows Property DisabledItemForeColor As Color
         Public Shadows Property HelpBorderColor As Color
         Public Shadows Property ViewBorderColor As Color
+
+        Private ReadOnly m_Values As New Dictionary(Of String, Object)
+
+        Protected Overrides Sub OnSelectedObjectsChanged(e As EventArgs)
+            KeepValues()
+            MyBase.OnSelectedObjectsChanged(e)
+        End Sub
+
+        ''' <summary>
+        ''' Mono hands on the new value as OldValue: the event carries the value from before the
+        ''' change, and the grid shows what the handlers left in the object.
+        ''' </summary>
+        Protected Overrides Sub OnPropertyValueChanged(e As PropertyValueChangedEventArgs)
+            Dim oldValue As Object = e.OldValue
+            If e.ChangedItem?.PropertyDescriptor IsNot Nothing AndAlso m_Values.ContainsKey(e.ChangedItem.PropertyDescriptor.Name) Then oldValue = m_Values(e.ChangedItem.PropertyDescriptor.Name)
+            MyBase.OnPropertyValueChanged(New PropertyValueChangedEventArgs(e.ChangedItem, oldValue))
+            KeepValues()
+            Refresh()
+        End Sub
+
+        Private Sub KeepValues()
+            m_Values.Clear()
+            If SelectedObject Is Nothing Then Return
+            For Each pd As ComponentModel.PropertyDescriptor In ComponentModel.TypeDescriptor.GetProperties(SelectedObject)
+                m_Values(pd.Name) = pd.GetValue(SelectedObject)
+            Next
+        End Sub
     End Class
 
     Public Class TORTERIO_DataGridView
         Inherits DataGridView
         Public Property Theme As TORTERIO_Theming.Themes.DefaultTheme
+        Private Shared ReadOnly s_NoImage As New Bitmap(1, 1)
+        Private m_AddRow As Boolean
+
+        ''' <summary>
+        ''' Mono adds an item to the bound list as soon as the new row is entered, and again as the
+        ''' list's position moves to it, which commits the first, empty one. As on .NET, the item is
+        ''' added once, when the user starts to edit the new row.
+        ''' </summary>
+        Protected Overrides Sub OnUserAddedRow(e As DataGridViewRowEventArgs)
+            If DataSource IsNot Nothing AndAlso Not m_AddRow Then Return
+            m_AddRow = False
+            MyBase.OnUserAddedRow(e)
+        End Sub
+
+        Protected Overrides Sub OnCellBeginEdit(e As DataGridViewCellCancelEventArgs)
+            If DataSource IsNot Nothing AndAlso e.RowIndex = NewRowIndex AndAlso Rows(e.RowIndex).DataBoundItem Is Nothing Then
+                e.Cancel = True
+                m_AddRow = True
+                OnUserAddedRow(New DataGridViewRowEventArgs(Rows(e.RowIndex)))
+                CurrentCell = Rows(NewRowIndex).Cells(e.ColumnIndex)
+                BeginEdit(True)
+                Return
+            End If
+            MyBase.OnCellBeginEdit(e)
+        End Sub
+
+        ''' <summary>Mono enters a cell of the rows it has just rebuilt by an index of the old ones.</summary>
+        Protected Overrides Sub OnCellEnter(e As DataGridViewCellEventArgs)
+            If e.RowIndex >= 0 AndAlso e.ColumnIndex >= 0 AndAlso e.RowIndex < Rows.Count AndAlso e.ColumnIndex < Rows(e.RowIndex).Cells.Count Then MyBase.OnCellEnter(e)
+        End Sub
+
+        ''' <summary>Mono never sets it: the first shown cell of the first shown row.</summary>
+        Public Shadows Property FirstDisplayedCell As DataGridViewCell
+            Get
+                If MyBase.FirstDisplayedCell IsNot Nothing OrElse FirstDisplayedScrollingRowIndex < 0 OrElse FirstDisplayedScrollingColumnIndex < 0 Then Return MyBase.FirstDisplayedCell
+                Return Rows(FirstDisplayedScrollingRowIndex).Cells(FirstDisplayedScrollingColumnIndex)
+            End Get
+            Set(value As DataGridViewCell)
+                MyBase.FirstDisplayedCell = value
+            End Set
+        End Property
+
+        ''' <summary>A NULL image cell shows no picture (Mono would convert DBNull to an image and throw).</summary>
+        Protected Overrides Sub OnCellFormatting(e As DataGridViewCellFormattingEventArgs)
+            MyBase.OnCellFormatting(e)
+            If IsDBNull(e.Value) AndAlso e.DesiredType Is GetType(Image) Then
+                e.Value = s_NoImage
+                e.FormattingApplied = True
+            End If
+        End Sub
     End Class
 
     Public Class TORTERIO_ListView
