@@ -31,17 +31,17 @@ Public Class WebIfcTests
                 Assert.Equal(1, view.Count)
                 Assert.Equal("EG", view(0)("Name"))
                 f.cbOutofDate.Checked = False
-                Dim og = f.dgWebPlaene.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells("colName").Value) = "OG")
+                ' the current row, retired, leaves the list at once
                 f.dgWebPlaene.ClearSelection()
-                og.Selected = True
+                f.dgWebPlaene.Rows(0).Selected = True
                 f.mnuWebplaeneEntfernen.PerformClick()
                 Assert.Contains("Sollen die Webpläne wirklich gelöscht werden?", h.Messages)
-                Assert.False(IsDBNull(h.Sql("SELECT End_Date FROM FMS_WEBPLAN WHERE ID=" & ids("og")).Rows(0)(0)))
-                Assert.Equal(1, view.Count)
+                Assert.False(IsDBNull(h.Sql("SELECT End_Date FROM FMS_WEBPLAN WHERE ID=" & ids("eg")).Rows(0)(0)))
+                Assert.Equal({"OG"}, f.dgWebPlaene.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("colName").Value)).ToArray())
                 f.chkInaktiveWebplaene.Checked = True
                 Assert.Equal(2, view.Count)
             End Using
-            Assert.Equal("http://127.0.0.1:8080/plan/11111111-1111-1111-1111-111111111111", TORTERIO.BLL.FMFmsTree.GetWebPlanLink(h.Ds, ids("eg")))
+            Assert.Equal("http://127.0.0.1:8080/plan/22222222-2222-2222-2222-222222222222", TORTERIO.BLL.FMFmsTree.GetWebPlanLink(h.Ds, ids("og")))
         End Using
     End Sub
 

@@ -223,6 +223,8 @@ Namespace TORTERIO
         Public Sub ApplyFilter()
             Dim dv As DataView = BoundView()
             If dv Is Nothing Then Return
+            ' a value just set in the current row's cell is still an open edit under Mono: the row is judged by it
+            m_Grid.BindingContext(m_Grid.DataSource, m_Grid.DataMember).EndCurrentEdit()
             Dim parts As New List(Of String)
             For Each word As String In m_Text.Text.Split(New Char() {" "c}, StringSplitOptions.RemoveEmptyEntries)
                 Dim w As String = word.Replace("'", "''").Replace("[", "[[]").Replace("*", "[*]").Replace("%", "[%]")
