@@ -44,8 +44,7 @@ Namespace TORTERIO
             Dim oldValue As Object = e.OldValue
             If e.ChangedItem?.PropertyDescriptor IsNot Nothing AndAlso m_Values.ContainsKey(e.ChangedItem.PropertyDescriptor.Name) Then oldValue = m_Values(e.ChangedItem.PropertyDescriptor.Name)
             MyBase.OnPropertyValueChanged(New PropertyValueChangedEventArgs(e.ChangedItem, oldValue))
-            KeepValues()
-            Refresh()
+            Refresh() ' sets SelectedObjects again, which keeps the new values
         End Sub
 
         Private Sub KeepValues()

@@ -10,16 +10,18 @@ Namespace TORTERIO.XMLStructure
         Public ReadOnly Property Name As String
         Public ReadOnly Property ConnectionString As String
         Private m_Connection As MySqlConnection
+        ' the connector must not escape parameter values with backslashes either
+        Private ReadOnly m_ConnectorString As String
 
         Public Sub New(name As String, connectionString As String)
             Me.Name = name
             Me.ConnectionString = connectionString
+            m_ConnectorString = New MySqlConnectionStringBuilder(connectionString) With {.NoBackslashEscapes = True}.ConnectionString
         End Sub
 
         ''' <summary>A new open connection in SQL Server mode.</summary>
         Public Function CreateConnection() As MySqlConnection
-            ' the connector must not escape parameter values with backslashes either
-            Dim con As New MySqlConnection(New MySqlConnectionStringBuilder(ConnectionString) With {.NoBackslashEscapes = True}.ConnectionString)
+            Dim con As New MySqlConnection(m_ConnectorString)
             con.Open()
             Using cmd As New MySqlCommand("SET SESSION sql_mode='MSSQL,NO_BACKSLASH_ESCAPES'", con)
                 cmd.ExecuteNonQuery()
