@@ -171,15 +171,10 @@ Namespace TORTERIO.XMLStructure
             Get
                 If m_Active Is Nothing Then
                     Dim p As New XMLProject
-                    Dim f As String = IO.Path.Combine(PlugInLib.PlugInManager.AppDataPath, "RKVView.properties")
-                    If IO.File.Exists(f) Then
-                        For Each line As String In IO.File.ReadAllLines(f)
-                            If line.StartsWith("RKVView.DataSource.") AndAlso line.Contains("=") Then
-                                Dim k As String = line.Substring(0, line.IndexOf("="c)).Substring("RKVView.DataSource.".Length)
-                                p.DataSources(k) = New TORTERIODataSource(k, line.Substring(line.IndexOf("="c) + 1))
-                            End If
-                        Next
-                    End If
+                    For Each kv In PropertyService.Values().Where(Function(v) v.Key.StartsWith("RKVView.DataSource.", StringComparison.OrdinalIgnoreCase))
+                        Dim k As String = kv.Key.Substring("RKVView.DataSource.".Length)
+                        p.DataSources(k) = New TORTERIODataSource(k, kv.Value)
+                    Next
                     m_Active = p
                 End If
                 Return m_Active

@@ -64,17 +64,39 @@ Namespace TORTERIO.BLL.FmsTreeNodes
         End Sub
     End Module
 
+    ''' <summary>A TreeNode that writes and reads itself with its subtree through NodeSerializer.</summary>
     <Serializable>
-    Public Class cFMSTreeNodeBase
+    Public MustInherit Class cSerializableTreeNode
         Inherits TreeNode
         Implements ISerializable, IDeserializationCallback
 
         Private m_Children As Object()
 
+        Protected Sub New()
+        End Sub
+
+        Protected Sub New(info As SerializationInfo, context As StreamingContext)
+            m_Children = NodeSerializer.Read(Me, info)
+        End Sub
+
         ' Mono's TreeNode does not hand GetObjectData on to the overridable Serialize
         Private Sub GetObjectDataFMS(info As SerializationInfo, context As StreamingContext) Implements ISerializable.GetObjectData
             Serialize(info, context)
         End Sub
+
+        Protected Overrides Sub Serialize(si As SerializationInfo, context As StreamingContext)
+            NodeSerializer.Write(Me, si)
+        End Sub
+
+        Private Sub OnDeserialization(sender As Object) Implements IDeserializationCallback.OnDeserialization
+            NodeSerializer.AddChildren(Me, m_Children)
+            m_Children = Nothing
+        End Sub
+    End Class
+
+    <Serializable>
+    Public Class cFMSTreeNodeBase
+        Inherits cSerializableTreeNode
 
         Protected m_Data As New Dictionary(Of String, Object)(StringComparer.OrdinalIgnoreCase)
 
@@ -82,18 +104,13 @@ Namespace TORTERIO.BLL.FmsTreeNodes
         End Sub
 
         Protected Sub New(info As SerializationInfo, context As StreamingContext)
+            MyBase.New(info, context)
             m_Data = CType(info.GetValue("FMSData", GetType(Dictionary(Of String, Object))), Dictionary(Of String, Object))
-            m_Children = NodeSerializer.Read(Me, info)
         End Sub
 
         Protected Overrides Sub Serialize(si As SerializationInfo, context As StreamingContext)
             si.AddValue("FMSData", m_Data)
-            NodeSerializer.Write(Me, si)
-        End Sub
-
-        Private Sub OnDeserialization(sender As Object) Implements IDeserializationCallback.OnDeserialization
-            NodeSerializer.AddChildren(Me, m_Children)
-            m_Children = Nothing
+            MyBase.Serialize(si, context)
         End Sub
 
         Protected Function GetData(Of T)(key As String, Optional defaultValue As T = Nothing) As T
@@ -312,20 +329,7 @@ Namespace TORTERIO.BLL.FmsTreeNodes
 
     <Serializable>
     Public Class cFMSViewNode
-        Inherits TreeNode
-        Implements ISerializable, IDeserializationCallback
-
-        Private m_Children As Object()
-
-        Private Sub OnDeserialization(sender As Object) Implements IDeserializationCallback.OnDeserialization
-            NodeSerializer.AddChildren(Me, m_Children)
-            m_Children = Nothing
-        End Sub
-
-        ' Mono's TreeNode does not hand GetObjectData on to the overridable Serialize
-        Private Sub GetObjectDataFMS(info As SerializationInfo, context As StreamingContext) Implements ISerializable.GetObjectData
-            Serialize(info, context)
-        End Sub
+        Inherits cSerializableTreeNode
 
         Public Property Id As Integer
         Public Property NodeId As Integer
@@ -339,13 +343,13 @@ Namespace TORTERIO.BLL.FmsTreeNodes
         End Sub
 
         Protected Sub New(info As SerializationInfo, context As StreamingContext)
-            m_Children = NodeSerializer.Read(Me, info)
+            MyBase.New(info, context)
             Id = info.GetInt32("VId") : NodeId = info.GetInt32("VNodeId") : Desc = info.GetString("VDesc")
             X = info.GetDouble("VX") : Y = info.GetDouble("VY") : DX = info.GetDouble("VDX") : DY = info.GetDouble("VDY")
         End Sub
 
         Protected Overrides Sub Serialize(si As SerializationInfo, context As StreamingContext)
-            NodeSerializer.Write(Me, si)
+            MyBase.Serialize(si, context)
             si.AddValue("VId", Id) : si.AddValue("VNodeId", NodeId) : si.AddValue("VDesc", Desc)
             si.AddValue("VX", X) : si.AddValue("VY", Y) : si.AddValue("VDX", DX) : si.AddValue("VDY", DY)
         End Sub

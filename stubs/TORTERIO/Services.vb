@@ -14,7 +14,7 @@ Namespace TORTERIO
             End Get
         End Property
 
-        Private Shared Function Values() As Dictionary(Of String, String)
+        Friend Shared Function Values() As Dictionary(Of String, String)
             SyncLock m_Lock
                 If m_Values Is Nothing Then
                     m_Values = New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase)
