@@ -81,6 +81,50 @@ Public Class TemplateTests
         End Using
     End Sub
 
+    ''' <summary>A click on the cell as the grid receives it from the mouse.</summary>
+    Private Shared Sub ClickCell(g As DataGridView, row As Integer, column As String)
+        Dim r = g.GetCellDisplayRectangle(g.Columns(column).Index, row, False)
+        Dim e As New MouseEventArgs(MouseButtons.Left, 1, r.X + r.Width \ 2, r.Y + r.Height \ 2, 0)
+        For Each m In {"OnMouseDown", "OnMouseUp"}
+            GetType(DataGridView).GetMethod(m, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(g, {e})
+        Next
+    End Sub
+
+    ''' <summary>Types as the keyboard does: each character goes to the grid or its open editor, then Enter if asked.</summary>
+    Private Shared Sub TypeKeys(g As DataGridView, text As String, enter As Boolean)
+        Dim wndProc = GetType(Control).GetMethod("WndProc", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+        For Each c As Char In text
+            Dim target As Control = If(g.EditingControl, g)
+            wndProc.Invoke(target, {Message.Create(target.Handle, &H102, New IntPtr(AscW(c)), IntPtr.Zero)})
+        Next
+        Dim focused As Control = If(g.EditingControl, g)
+        If enter Then focused.PreProcessMessage(Message.Create(focused.Handle, &H100, New IntPtr(Keys.Enter), IntPtr.Zero))
+    End Sub
+
+    <Fact>
+    Public Sub NamesTypedIntoTheNewRowMakeNewTemplates()
+        Using h As New TestHost
+            TreeTests.Sample(h)
+            h.Sql("INSERT INTO fmsProjectTemplate (Name, ClassId, Expression, IsEnabled, SORT) VALUES ('Raumbuch', 3, 'R()', 1, 2)")
+            Dim tree = h.Start()
+            WithDialog(Of FVorlagen)(h, Sub() TestHost.Click(tree.tsbVorlagen),
+                Sub(f)
+                    f.Refresh()
+                    Dim g = f.dgvVorlagen
+                    g.Focus()
+                    ' ended by a click on another row, then by Enter
+                    ClickCell(g, g.NewRowIndex, f.colName.Name)
+                    TypeKeys(g, "Hausplan", False)
+                    ClickCell(g, 0, f.colName.Name)
+                    ClickCell(g, g.NewRowIndex, f.colName.Name)
+                    TypeKeys(g, "Keller", True)
+                End Sub)
+            Dim rows = Templates(h)
+            Assert.Equal({"Bericht|1", "Raumbuch|2", "Hausplan|", "Keller|"}, rows.Rows.Cast(Of DataRow).Select(Function(r) r("Name") & "|" & r("SORT").ToString()).ToArray())
+            Assert.Equal(-1, CInt(rows.Rows(3)("NodeId")))
+        End Using
+    End Sub
+
     <Fact>
     Public Sub NodeTemplatesAreCopiedFromMarkedTemplates()
         Using h As New TestHost

@@ -61,14 +61,27 @@ Namespace TORTERIO
         Public Property Theme As TORTERIO_Theming.Themes.DefaultTheme
         Private Shared ReadOnly s_NoImage As New Bitmap(1, 1)
         Private m_AddRow As Boolean
+        Private m_KeepNewRow As Boolean
 
         ''' <summary>
         ''' Mono adds an item to the bound list as soon as the new row is entered, and again as the
         ''' list's position moves to it, which commits the first, empty one. As on .NET, the item is
-        ''' added once, when the user starts to edit the new row.
+        ''' added once, when the user starts to edit the new row. Until then the new row stays current:
+        ''' Mono has put the current cell back on the last bound row, as the list's position cannot
+        ''' reach the new row. A row added before is ended as the new row is entered (Enter in its last
+        ''' cell), as .NET ends it when the row is left.
         ''' </summary>
         Protected Overrides Sub OnUserAddedRow(e As DataGridViewRowEventArgs)
-            If DataSource IsNot Nothing AndAlso Not m_AddRow Then Return
+            If DataSource IsNot Nothing AndAlso Not m_AddRow Then
+                If m_KeepNewRow OrElse CurrentCell Is Nothing OrElse Rows(NewRowIndex).DataBoundItem IsNot Nothing Then Return
+                Dim column As Integer = CurrentCell.ColumnIndex
+                BindingContext(DataSource, DataMember).EndCurrentEdit()
+                If CurrentCell IsNot Nothing AndAlso CurrentCell.RowIndex = NewRowIndex Then Return
+                m_KeepNewRow = True
+                CurrentCell = Rows(NewRowIndex).Cells(column)
+                m_KeepNewRow = False
+                Return
+            End If
             m_AddRow = False
             MyBase.OnUserAddedRow(e)
         End Sub
@@ -101,13 +114,24 @@ Namespace TORTERIO
             End Set
         End Property
 
-        ''' <summary>A NULL image cell shows no picture (Mono would convert DBNull to an image and throw).</summary>
+        ''' <summary>
+        ''' A NULL image cell shows no picture (Mono would convert DBNull to an image and throw); a combo
+        ''' cell shows the DisplayMember of its item in the column's DataSource (Mono shows the value).
+        ''' </summary>
         Protected Overrides Sub OnCellFormatting(e As DataGridViewCellFormattingEventArgs)
             MyBase.OnCellFormatting(e)
             If IsDBNull(e.Value) AndAlso e.DesiredType Is GetType(Image) Then
                 e.Value = s_NoImage
                 e.FormattingApplied = True
             End If
+            Dim combo = TryCast(Columns(e.ColumnIndex), DataGridViewComboBoxColumn)
+            If combo Is Nothing OrElse Not TypeOf combo.DataSource Is DataTable OrElse e.Value Is Nothing Then Return
+            For Each item As DataRow In CType(combo.DataSource, DataTable).Rows
+                If item(combo.ValueMember).ToString() = e.Value.ToString() Then
+                    e.Value = item(combo.DisplayMember)
+                    e.FormattingApplied = True
+                End If
+            Next
         End Sub
     End Class
 
