@@ -152,11 +152,12 @@ Public Class FAddEintrag
         If m_Mode = ModeEnum.neu Then
             Me.InsertEntry()
             ' Setting None keeps the dialog open, so the user can correct a rejected input. Any
-            ' added row closes the dialog with OK.
-            Me.DialogResult = CType(IIf(m_IDsAdded.Count > 0, System.Windows.Forms.DialogResult.OK, System.Windows.Forms.DialogResult.None), System.Windows.Forms.DialogResult)
+            ' added row closes the dialog with OK, unless a save failed (-1); the failed entries
+            ' are dropped from the list.
+            Me.DialogResult = CType(IIf(m_IDsAdded.Count > 0 AndAlso m_IDsAdded.RemoveAll(Function(i) i = -1) = 0, System.Windows.Forms.DialogResult.OK, System.Windows.Forms.DialogResult.None), System.Windows.Forms.DialogResult)
         Else
             Me.UpdateEntry()
-            Me.DialogResult = CType(IIf(m_IDsAdded.Count > 0, System.Windows.Forms.DialogResult.OK, System.Windows.Forms.DialogResult.None), System.Windows.Forms.DialogResult)
+            Me.DialogResult = CType(IIf(m_IDsAdded.Count > 0 AndAlso m_IDsAdded.RemoveAll(Function(i) i = -1) = 0, System.Windows.Forms.DialogResult.OK, System.Windows.Forms.DialogResult.None), System.Windows.Forms.DialogResult)
         End If
     End Sub
 
@@ -365,7 +366,7 @@ Public Class FAddEintrag
                         m_IDsAdded.Add(id)
 
                     Case FMSClassIds.Geschossplan, FMSClassIds.Allgemeiner_Plan
-                        id = UpdateProject(name, rkvkey, namesort, rkvkey, edID, FMSClassIds.Geschossplan, rkvkey, DWF)
+                        id = UpdateProject(name, rkvkey, namesort, rkvkey, edID, SelectedClassId, rkvkey, DWF)
                         m_IDsAdded.Add(id)
 
                 End Select
@@ -673,7 +674,8 @@ Public Class FAddEintrag
     End Sub
 
     Private Overloads Function InsertProject(Name As String, Name2 As String, NameSort As String, ToolTip As String, ParentId As Integer, ClassId As FMSClassIds, RKVId As String, DWF As String) As Integer
-        Return InsertProject(Name, Name2, NameSort, ToolTip, ParentId, ClassId, RKVId, DWF, m_datasource)
+        InsertProject = InsertProject(Name, Name2, NameSort, ToolTip, ParentId, ClassId, RKVId, DWF, m_datasource)
+        If InsertProject = -1 Then MsgBox("Fehler beim Speichern der Daten", MsgBoxStyle.Critical)
     End Function
 
     ''' <summary>
@@ -720,7 +722,8 @@ Public Class FAddEintrag
     End Function
 
     Private Overloads Function UpdateProject(Name As String, Name2 As String, NameSort As String, ToolTip As String, Id As Integer, ClassId As FMSClassIds, RKVId As String, DWF As String) As Integer
-        Return UpdateProject(Name, Name2, NameSort, ToolTip, Id, ClassId, RKVId, DWF, m_datasource)
+        UpdateProject = UpdateProject(Name, Name2, NameSort, ToolTip, Id, ClassId, RKVId, DWF, m_datasource)
+        If UpdateProject = -1 Then MsgBox("Fehler beim Speichern der Daten", MsgBoxStyle.Critical)
     End Function
 
     ''' <summary>
@@ -776,7 +779,7 @@ Public Class FAddEintrag
         Try
             Return CInt(datasource.GetValue("SELECT ID FROM FMSPROJECT WHERE RKV_KEY='" & Replace(RKVID, "'", "''") & "'"))
         Catch ex As Exception
-            Return CInt("")
+            Return -1
         End Try
     End Function
 

@@ -140,6 +140,7 @@ Public Class FEditAdditional
 
     Private Sub dgView_CellContentClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgView.CellClick
         If e.ColumnIndex = dgView.Columns("colSave").Index AndAlso e.RowIndex >= 0 Then
+          Try
             Dim viewLeft As Double = dgView.Rows(e.RowIndex).Cells("colVIEW_LEFT").Value
             Dim viewBottom As Double = dgView.Rows(e.RowIndex).Cells("colVIEW_BOTTOM").Value
             Dim viewRight As Double = dgView.Rows(e.RowIndex).Cells("colVIEW_RIGHT").Value
@@ -150,6 +151,9 @@ Public Class FEditAdditional
             ' changing only Bereich re-centres the same extent with the new range.
             TORTERIO.BLL.FMFmsTree.UpdateAdditionalRow(m_ds, m_layerId, calculateViewDirection("", "", viewLeft, viewBottom, viewRight, viewTop, bereich))
             dgView.DataSource = TORTERIO.BLL.FMFmsTree.LoadAdditionalsViewValue(m_ds, m_layerId)
+          Catch ex As Exception
+            TORTERIO.LogHandler.ShowError(GetType(FEditAdditional), "Fehler beim Speichern" & ex.Message, ex)
+          End Try
         End If
     End Sub
     ''' <summary>
@@ -174,7 +178,7 @@ Public Class FEditAdditional
             y = Double.Parse(yAxis)
         End If
 
-        ' An omitted bereich is 0, so from the paste path all four edges equal the pasted centre.
+        ' The paste path passes the Bereich shown in the view grid.
         Return GetViewDictionary(x - bereich, y - bereich, x + bereich, y + bereich)
     End Function
     'Fasst die Eingabe in einer View Struktur zusammen
@@ -209,7 +213,7 @@ Public Class FEditAdditional
                         Dim xAxis As String = values(0).Trim()
                         Dim yAxis As String = values(1).Trim()
 
-                        Dim viewDirections As Dictionary(Of String, Object) = calculateViewDirection(xAxis, yAxis)
+                        Dim viewDirections As Dictionary(Of String, Object) = calculateViewDirection(xAxis, yAxis, bereich:=dgView.Rows(0).Cells("colBereich").Value)
                         TORTERIO.BLL.FMFmsTree.UpdateAdditionalRow(m_ds, m_layerId, viewDirections)
                         dgView.DataSource = TORTERIO.BLL.FMFmsTree.LoadAdditionalsViewValue(m_ds, m_layerId)
                     Else

@@ -85,11 +85,12 @@ Public Class FVorlagen
 
     ''' <summary>
     ''' Saves one row to fmsProjectTemplate at once: updates it when it has an Id, otherwise inserts
-    ''' it. m_RejectEvents stays True until the end so that writing the new Id and AcceptChanges do
-    ''' not raise RowChanged and save again.
+    ''' it. m_RejectEvents stays True until the end, also of a failed save, so that writing the new
+    ''' Id and AcceptChanges do not raise RowChanged and save again.
     ''' </summary>
     Private Sub SaveVorlage(ByVal dr As DataRow)
         m_RejectEvents = True
+        Try
 
         Dim iumgr As TORTERIO.BLL.InsertUpateManager = New TORTERIO.BLL.InsertUpateManager(m_ds, "fmsProjectTemplate")
 
@@ -117,7 +118,9 @@ Public Class FVorlagen
         ' Clears the Added/Modified state so the next edit is seen as a plain change of a saved
         ' row.
         m_Vorlagen.AcceptChanges()
+        Finally
         m_RejectEvents = False
+        End Try
     End Sub
 
     ''' <summary>
@@ -181,11 +184,13 @@ Public Class FVorlagen
             Dim ms As IO.MemoryStream = New IO.MemoryStream
             ' Every image is stored as PNG bytes, whatever the file's format.
             img.Save(ms, System.Drawing.Imaging.ImageFormat.Png)
+            img.Dispose()
 
             Dim bytes() As Byte = ms.ToArray
 
             CType(dgvVorlagen.SelectedCells(0).OwningRow.DataBoundItem, DataRowView).Row("Icon") = bytes
         End If
+        fd.Dispose()
     End Sub
 
     Private Sub cmdDeleteImage_Click(sender As System.Object, e As System.EventArgs) Handles cmdDeleteImage.Click

@@ -42,8 +42,7 @@ Public Class FVorlagenVorlagen
 
         objIUM.AddDataParameter("Name", dr("Name"))
         ' The copy is stored with IsVorlage False, so the query in LoadVorlagen never lists it.
-        ' The template's ClassId is not taken over.
-        objIUM.AddDataParameter("ClassId", -1)
+        objIUM.AddDataParameter("ClassId", dr("ClassId"))
         objIUM.AddDataParameter("Expression", dr("Expression"))
         objIUM.AddDataParameter("IsEnabled", True)
         objIUM.AddDataParameter("Icon", dr("Icon"), DbType.Binary)

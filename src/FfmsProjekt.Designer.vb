@@ -271,6 +271,7 @@ Partial Class FfmsProjekt
         Me.dgvLig.AllowUserToDeleteRows = False
         Me.dgvLig.AllowUserToResizeRows = False
         DataGridViewCellStyle1.BackColor = System.Drawing.Color.Cornsilk
+        Me.dgvLig.AlternatingRowsDefaultCellStyle = DataGridViewCellStyle1
         Me.dgvLig.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
                     Or System.Windows.Forms.AnchorStyles.Left) _
                     Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
@@ -283,6 +284,7 @@ Partial Class FfmsProjekt
         DataGridViewCellStyle2.SelectionBackColor = System.Drawing.Color.FromArgb(CType(CType(252, Byte), Integer), CType(CType(185, Byte), Integer), CType(CType(151, Byte), Integer))
         DataGridViewCellStyle2.SelectionForeColor = System.Drawing.SystemColors.ControlText
         DataGridViewCellStyle2.WrapMode = System.Windows.Forms.DataGridViewTriState.[True]
+        Me.dgvLig.ColumnHeadersDefaultCellStyle = DataGridViewCellStyle2
         Me.dgvLig.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
         Me.dgvLig.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.colLiegID, Me.colWirt, Me.colObject, Me.colAddress, Me.colFill})
         DataGridViewCellStyle3.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleLeft
@@ -292,6 +294,7 @@ Partial Class FfmsProjekt
         DataGridViewCellStyle3.SelectionBackColor = System.Drawing.Color.Khaki
         DataGridViewCellStyle3.SelectionForeColor = System.Drawing.SystemColors.ControlText
         DataGridViewCellStyle3.WrapMode = System.Windows.Forms.DataGridViewTriState.[False]
+        Me.dgvLig.DefaultCellStyle = DataGridViewCellStyle3
         Me.dgvLig.EnableHeadersVisualStyles = False
         Me.dgvLig.Location = New System.Drawing.Point(3, 31)
         Me.dgvLig.Margin = New System.Windows.Forms.Padding(0)
@@ -305,6 +308,7 @@ Partial Class FfmsProjekt
         DataGridViewCellStyle4.SelectionBackColor = System.Drawing.SystemColors.Highlight
         DataGridViewCellStyle4.SelectionForeColor = System.Drawing.SystemColors.HighlightText
         DataGridViewCellStyle4.WrapMode = System.Windows.Forms.DataGridViewTriState.[True]
+        Me.dgvLig.RowHeadersDefaultCellStyle = DataGridViewCellStyle4
         Me.dgvLig.RowHeadersVisible = False
         Me.dgvLig.RowHeadersWidth = 25
         Me.dgvLig.SelectionMode = System.Windows.Forms.DataGridViewSelectionMode.FullRowSelect

@@ -136,7 +136,7 @@ Public Class FfmsProjekt
 
             ' Saves the scroll position before rebinding. It is restored only when it was not the
             ' top row and still lies within the new row count.
-            If Me.dgvLig.Rows.Count > 0 Then
+            If Me.dgvLig.Rows.Count > 0 AndAlso dgvLig.FirstDisplayedCell IsNot Nothing Then
                 ind = dgvLig.FirstDisplayedCell.RowIndex
             End If
             Me.dgvLig.DataSource = dt
@@ -210,6 +210,7 @@ Public Class FfmsProjekt
             If f.DialogResult = Windows.Forms.DialogResult.OK Then
                 Me.FixupNodes(f.AddedIDs)
             End If
+            f.Dispose()
         Catch ex As Exception
             MsgBox("Fehler beim hinzufügen eines Knoten", MsgBoxStyle.Critical)
         End Try
@@ -227,6 +228,7 @@ Public Class FfmsProjekt
             If edit.DialogResult = Windows.Forms.DialogResult.OK Then
                 Me.FixupNodes(edit.AddedIDs)
             End If
+            edit.Dispose()
         Catch ex As Exception
             MsgBox("Fehler beim bearbeiten des Eintrags", MsgBoxStyle.Critical)
         End Try
@@ -440,8 +442,8 @@ Public Class FfmsProjekt
                 ' reordering among siblings.
                 If (dragNode.SelectedImageKey = "lieg" OrElse dragNode.SelectedImageKey = "lieg_ix") AndAlso _
                    (targetNode.SelectedImageKey = "lieg_ix" OrElse targetNode.SelectedImageKey = "lieg_ix" OrElse targetNode.SelectedImageKey = "land") Then
-                    dragNode.Remove()
                     If targetNode Is Nothing Then
+                        dragNode.Remove()
                         myTreeView.Nodes.Add(dragNode)
                     Else
                         Dim targetFmsNode As fmsNode = CType(targetNode, fmsNode)
@@ -450,6 +452,7 @@ Public Class FfmsProjekt
                             Dim query As String = "update fmsproject set parentid=" & targetFmsNode.ID & " where id=" & dragNode.ID
                             Me.m_datasource.ExcecuteNonQuery(query)
 
+                            dragNode.Remove()
                             targetNode.Nodes.Add(dragNode)
                         End If
                     End If

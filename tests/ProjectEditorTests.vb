@@ -168,6 +168,12 @@ Public Class ProjectEditorTests
             Dim node = EditorNode(editor, "Hauptgebäude")
             Assert.Equal(2, node.Nodes.Count)
             Assert.Equal(0, node.Index)
+            ' a general plan stays a general plan
+            h.AddNode("Lageplan", h.AddNode("Pläne", ids("lieg"), 14, "123456-P00"), 15, "123456-P01")
+            TestHost.CallPrivate(editor, "loadtree")
+            OnAddDialog(h, Sub(f) f.cmbName.Text = "Lageplan neu")
+            MenuOn(editor, EditorNode(editor, "Lageplan"), editor.cmsEdit)
+            Assert.Equal({"Lageplan neu", "15"}, {CStr(Row(h, "123456-P01")("NAME")), CStr(Row(h, "123456-P01")("CLASSID"))})
         End Using
     End Sub
 
@@ -220,6 +226,9 @@ Public Class ProjectEditorTests
                 editor.TreeView1_DragOver(editor.trv1, over)
                 Assert.Equal(DragDropEffects.None, over.Effect)
             Next
+
+            drop(EditorNode(editor, "Region"), EditorNode(editor, "Region"))
+            Assert.NotNull(EditorNode(editor, "Region"))
 
             drop(EditorNode(editor, "EG"), EditorNode(editor, "Region"))
             Assert.Contains("Es dürfen nur Liegenschaften oder Organisationgruppen verschoben werden," & vbNewLine & "bzw. darf nur zu Liegenschaften oder Organisationseinheiten verschoben werden", h.Messages)

@@ -151,7 +151,7 @@ Public Class TemplateTests
                     Assert.Equal(1, CType(f.dgvVorlagen.DataSource, DataTable).Rows.Count)
                 End Sub)
             Dim copy = h.Sql("SELECT * FROM fmsProjectTemplate WHERE NodeId=" & ids("obj")).Rows(0)
-            Assert.Equal({"Vorlage B", "-1", "True", "False"}, {CStr(copy("Name")), CStr(copy("ClassId")), CStr(copy("IsEnabled")), CStr(copy("IsVorlage"))})
+            Assert.Equal({"Vorlage B", "3", "True", "False"}, {CStr(copy("Name")), CStr(copy("ClassId")), CStr(copy("IsEnabled")), CStr(copy("IsVorlage"))})
         End Using
     End Sub
 

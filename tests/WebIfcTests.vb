@@ -70,6 +70,15 @@ Public Class WebIfcTests
                 TestHost.CallPrivate(f, "dgView_CellContentClick", f.dgView, New DataGridViewCellEventArgs(f.dgView.Columns("colSave").Index, 0))
                 Dim ext = h.Sql("SELECT VIEW_LEFT, VIEW_BOTTOM, VIEW_RIGHT, VIEW_TOP FROM FMS_WEBPLAN_LAYER WHERE LAYER_ID='" & layer & "'").Rows(0)
                 Assert.Equal({160.0, 60.0, 240.0, 140.0}, ext.ItemArray.Select(Function(v) CDbl(v)).ToArray())
+                ' pasted x and y become the centre, with the row's Bereich around it
+                Clipboard.SetText("1000" & vbTab & "2000")
+                TestHost.CallPrivate(f, "tstmiEinfuegen_Click", f, EventArgs.Empty)
+                ext = h.Sql("SELECT VIEW_LEFT, VIEW_BOTTOM, VIEW_RIGHT, VIEW_TOP FROM FMS_WEBPLAN_LAYER WHERE LAYER_ID='" & layer & "'").Rows(0)
+                Assert.Equal({960.0, 1960.0, 1040.0, 2040.0}, ext.ItemArray.Select(Function(v) CDbl(v)).ToArray())
+                ' an empty edge is reported, not thrown
+                f.dgView.Rows(0).Cells("colVIEW_LEFT").Value = DBNull.Value
+                TestHost.CallPrivate(f, "dgView_CellContentClick", f.dgView, New DataGridViewCellEventArgs(f.dgView.Columns("colSave").Index, 0))
+                Assert.Contains(h.Messages, Function(m) m.StartsWith("Fehler beim Speichern"))
 
                 f.btnAddAdditionalParams.PerformClick()
                 Assert.Equal(3, CType(f.dgAdditional.DataSource, DataTable).Rows.Count)
