@@ -235,6 +235,7 @@ Public Class FIfcModels
                     CType(t, Task).ContinueWith(Sub(x) d.Invoke(Sub() ucWait.Close()))
 
                     ucWait.ShowDialog()
+                    If t.IsFaulted Then LogHandler.ShowError(GetType(FIfcModels), "Fehler beim Exportieren des Modells", t.Exception.InnerException)
                 End If
 
             End If
@@ -274,7 +275,7 @@ Public Class FIfcModels
         ofd.ShowDialog()
 
         ' An empty file name means the dialog was cancelled, so nothing is exported.
-        If Not String.IsNullOrEmpty(ofd.FileName) Then
+        If Not String.IsNullOrEmpty(ofd.FileName) AndAlso dgIfcModels.SelectedRows.Count > 0 Then
 
 
             Dim exportConfig = New IFCExportConfig()
@@ -289,6 +290,7 @@ Public Class FIfcModels
 
             CType(t, Task).ContinueWith(Sub(x) d.Invoke(Sub() ucWait.Close()))
             ucWait.ShowDialog()
+            If t.IsFaulted Then LogHandler.ShowError(GetType(FIfcModels), "Fehler beim Exportieren des Modells", t.Exception.InnerException)
 
         End If
     End Sub
@@ -313,13 +315,16 @@ Public Class FIfcModels
         IFCExport.StartInfo.WorkingDirectory = "." + "\IFCExport\"
         IFCExport.Start()
         ' Waiting here holds the worker thread until the converter exits, so the export task
-        ' completes, and the wait dialog closes, only after the upload run has ended.
+        ' completes, and the wait dialog closes, only after the upload run has ended. The output
+        ' is read to its end first, so a converter that writes much never blocks on a full pipe.
+        IFCExport.StandardOutput.ReadToEnd()
         IFCExport.WaitForExit()
+        IFCExport.Dispose()
     End Sub
 
     Private Function GetBearerToken(ByVal ds As TORTERIODataSource, ByVal userId As Integer)
-        Dim selectSQL As String = "Select * From Web_LoginToken Where UID = @userId And OneTimeUse = 0"
-        Dim TokenTable = ds.RunQuery(selectSQL, ds.GetNewParameter("@userid", userId))
+        Dim selectSQL As String = "Select * From Web_LoginToken Where UID = @userId And OneTimeUse = 0 And GUELT_BIS > @now"
+        Dim TokenTable = ds.RunQuery(selectSQL, ds.GetNewParameter("@userid", userId), ds.GetNewParameter("@now", System.DateTime.Now))
 
         If TokenTable?.Rows?.Count > 0 Then
             Return TokenTable.Rows(0)("LoginToken")

@@ -248,6 +248,7 @@ Public Class FMSWebPlaene
             Dim fEdit = New FEditAdditional(m_ds, additionalId.ToString)
             fEdit.StartPosition = FormStartPosition.CenterParent
             fEdit.ShowDialog(Me.ParentForm)
+            fEdit.Dispose()
         ElseIf (e.ColumnIndex = dgvAdditional.Columns("colDelete").Index AndAlso e.RowIndex >= 0) Then
             Dim additionalIdObj = dgvAdditional.Rows(e.RowIndex).Cells("colLAYER_ID").Value
             Dim planIdObj = dgvAdditional.Rows(e.RowIndex).Cells("colPLAN_ID").Value
@@ -362,6 +363,7 @@ Public Class FMSWebPlaene
 
     Private Sub tsmiBaseMap_Click(sender As Object, e As EventArgs) Handles tsmiBaseMap.Click
         ' A plan row must be selected. Its PLAN_ID becomes the owner of the new layer.
+      Try
         Dim planId = dgWebPlaene.SelectedRows(0).Cells("colPLAN_ID").Value.ToString
         Dim additionalId As Guid = addAdditional(planId, "WMTS", "BaseMap", "BaseMap", "WMTS", "EPSG:31256", 0, 0, 0, 0)
 
@@ -369,8 +371,12 @@ Public Class FMSWebPlaene
         ' by addAdditional.
         FMFmsTree.AddNewAdditionalParam(Me.m_ds, additionalId.ToString, "LayerName", "basemap")
         FMFmsTree.AddNewAdditionalParam(Me.m_ds, additionalId.ToString, "WMTSUrl", "https://basemap.at/wmts/1.0.0/WMTSCapabilities.xml")
+      Catch ex As Exception
+        LogHandler.ShowError(GetType(FMSWebPlaene), "Fehler beim Hinzufügen der Daten " & ex.Message, ex)
+      End Try
     End Sub
     Private Sub tsmiBaseMapSatellit_Click(sender As Object, e As EventArgs) Handles tsmiBaseMapSatellit.Click
+      Try
         Dim planId = dgWebPlaene.SelectedRows(0).Cells("colPLAN_ID").Value.ToString
 
         ' Satellite view creates two layers in the group "BaseMap Satellit": the imagery layer and
@@ -384,6 +390,9 @@ Public Class FMSWebPlaene
 
         FMFmsTree.AddNewAdditionalParam(Me.m_ds, additionalId.ToString, "LayerName", "bmapoverlay")
         FMFmsTree.AddNewAdditionalParam(Me.m_ds, additionalId.ToString, "WMTSUrl", "https://basemap.at/wmts/1.0.0/WMTSCapabilities.xml")
+      Catch ex As Exception
+        LogHandler.ShowError(GetType(FMSWebPlaene), "Fehler beim Hinzufügen der Daten " & ex.Message, ex)
+      End Try
     End Sub
     Private Sub tsmiOpenStreetMap_Click(sender As Object, e As EventArgs) Handles tsmiOpenStreetMap.Click
         Try
@@ -402,6 +411,7 @@ Public Class FMSWebPlaene
     ''' </summary>
     Private Function addAdditional(planId As String, layerName As String, layerDisplayName As String, layerGroupName As String, layerTypeName As String, layerProjection As String, viewLeft As Double, viewBottom As Double, viewRight As Double, viewTop As Double) As Guid
         'LayerName=bmaporthofoto30cm WMTSUrl=https://basemap.at/wmts/1.0.0/WMTSCapabilities.xml
+        If String.IsNullOrEmpty(planId) Then Throw New Exception("Der gewählte Plan hat keine Plan-Id.")
         Dim additionalId As Guid = FMFmsTree.AddNewAdditional(Me.m_ds, planId, layerDisplayName, layerName, layerGroupName, layerTypeName, layerProjection, viewLeft, viewBottom, viewRight, viewTop)
         ' The additional grid is rebound after each insert so the new layer shows at once.
         dgvAdditional.DataSource = FMFmsTree.LoadAdditionalData(Me.m_ds, planId, "")

@@ -62,11 +62,11 @@ Public Class FOrdnerkontrolle
             Dim lstRemove As New ArrayList
             For Each row As DataRow In m_dt.Rows
                 ' A project without a document folder returns Nothing and is hidden, because it
-                ' has nowhere to put an archive.
+                ' has nowhere to put an archive. So is one whose folder no longer exists.
                 Dim path As Object = m_pluginmanager.QueryInformation(CStr(row("rkv_key")), "FMS Baum", "ThemeReportFiles")
                 If path Is Nothing Then
                     lstRemove.Add(row)
-                ElseIf Directory.GetDirectories(CStr(path), Infrastructure_Settings.Setting_FOLDER_PLANARCHIV).Length > 0 Then
+                ElseIf Not Directory.Exists(CStr(path)) OrElse Directory.GetDirectories(CStr(path), Infrastructure_Settings.Setting_FOLDER_PLANARCHIV).Length > 0 Then
                     lstRemove.Add(row)
                 End If
             Next

@@ -239,16 +239,13 @@ Public Class FRKVCopy
                         MsgBox("Fehler bei der Historiesierung der DWF-Dateien " & ex.Message, MsgBoxStyle.Information)
                     End Try
 
-                    ' Datei zuerst löschen
-                    If File.Exists(destPath) Then
-                        File.Delete(destPath)
-                    End If
                     ' DestPath anlegen
                     If Not Directory.Exists(Path.GetDirectoryName(destPath)) Then
                         Directory.CreateDirectory(Path.GetDirectoryName(destPath))
                     End If
-                    ' Kopieren
-                    File.Copy(sourcePath, destPath)
+                    ' Kopieren; an existing file is overwritten by the copy itself, so a copy that
+                    ' fails keeps the previous plan version
+                    File.Copy(sourcePath, destPath, True)
                     ' Copy followed by delete acts as a move. If the delete fails, the file exists
                     ' in both places and the item is marked Critical.
                     File.Delete(sourcePath)
@@ -303,6 +300,7 @@ Public Class FRKVCopy
             m_dsShared = ds
             m_MessageOpen = False
 
+            If m_ExportWatcher IsNot Nothing Then m_ExportWatcher.Dispose()
             If Directory.Exists(NewDir) Then
                 m_ExportWatcher = New FileSystemWatcher(NewDir)
                 m_ExportWatcher.EnableRaisingEvents = True

@@ -165,6 +165,11 @@ Public Class ScanTests
                 Assert.EndsWith("123456_Musterhaus/PLANARCHIV/SCANPLAENE", targets("123456-0009"))
                 Assert.EndsWith("123456_Musterhaus/PLANARCHIV/BESTANDSPLAENE", targets("altname"))
                 Assert.Equal("", targets("fremd"))
+                ' a source still locked by the exporting program leaves the old plan in place
+                Using lock As New FileStream(Path.Combine(inbox, "123456-001-010.dwf"), FileMode.Open, FileAccess.Read, FileShare.None)
+                    f.cmdCopy.PerformClick()
+                End Using
+                Assert.Equal("x", File.ReadAllText(Path.Combine(h.Root, "123456_001_Haus/PLANARCHIV/BESTANDSPLAENE/123456-001-010.dwf")))
                 f.cmdCopy.PerformClick()
                 Assert.Equal({"fremd"}, f.lstFiles.Items.Cast(Of ListViewItem).Select(Function(i) i.Text).ToArray())
                 ' closed with the window's X, the watcher's next Yes opens a new form

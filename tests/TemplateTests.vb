@@ -162,7 +162,11 @@ Public Class TemplateTests
             h.AddNode("Ohne Archiv", ids("org"), 2, "200100")
             h.AddNode("Ohne Ordner", ids("org"), 2, "300100")
             h.MakeFile("200100_Ohne_Archiv/Akte/a.txt")
+            h.AddNode("Verschoben", ids("org"), 2, "400100")
+            h.MakeFile("400100_Verschoben/a.txt")
             Dim tree = h.Start()
+            ' a folder gone since the tree was read hides only its own project
+            Directory.Delete(Path.Combine(h.Root, "400100_Verschoben"), True)
             WithDialog(Of FOrdnerkontrolle)(h, Sub() TestHost.Click(tree.tsbOrdner),
                 Sub(f)
                     Assert.Equal({"200100"}, f.dgStammdaten.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("colrkvkey").Value)).ToArray())

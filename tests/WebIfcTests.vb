@@ -52,6 +52,10 @@ Public Class WebIfcTests
             h.Start()
             Using f As New FMSWebPlaene(h.Ds)
                 f.Show()
+                ' without a selected plan no layer is added, and that is said
+                f.dgWebPlaene.ClearSelection()
+                f.tsmiBaseMap.PerformClick()
+                Assert.StartsWith("Fehler beim Hinzufügen der Daten", h.Messages.Single())
                 f.dgWebPlaene.CurrentCell = f.dgWebPlaene.Rows(0).Cells("colRKVKEY")
                 f.dgWebPlaene.Rows(0).Selected = True
                 f.tsmiBaseMapSatellit.PerformClick()
@@ -153,9 +157,12 @@ Public Class WebIfcTests
                 Dim first = TestHost.CallPrivate(f, "GetBearerToken", h.Ds, 1)
                 Assert.Equal(first, TestHost.CallPrivate(f, "GetBearerToken", h.Ds, 1))
                 Assert.NotEqual(first, TestHost.CallPrivate(f, "GetBearerToken", h.Ds, 2))
+                ' an expired token is not handed on
+                h.Sql("INSERT INTO Web_LoginToken VALUES ('55555555-5555-5555-5555-555555555555', 3, '2020-01-01', 0)")
+                Assert.NotEqual("55555555-5555-5555-5555-555555555555", TestHost.CallPrivate(f, "GetBearerToken", h.Ds, 3).ToString())
                 Environment.CurrentDirectory = cwd
             End Using
-            Assert.Equal(2, h.Sql("SELECT * FROM Web_LoginToken").Rows.Count)
+            Assert.Equal(4, h.Sql("SELECT * FROM Web_LoginToken").Rows.Count)
         End Using
         Environment.CurrentDirectory = cwd
     End Sub
