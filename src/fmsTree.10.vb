@@ -86,14 +86,14 @@ Partial Public Class fmsTree
                         TORTERIO.SessionService.Set(GetType(fmsTree).ToString, "RKVView_Print_PlkCurrent_Objekt", obj)
                         TORTERIO.SessionService.Set(GetType(fmsTree).ToString, "RKVView_Print_PlkCurrent_Geschoss", geschoss)
                         TORTERIO.SessionService.Set(GetType(fmsTree).ToString, "RKVView_Print_PlkCurrent_Bearbeiter", DRARALIOSecurityProvider.CurrentUser.Name)
-                        TORTERIO.SessionService.Set(GetType(fmsTree).ToString, "RKVView_Print_PlkCurrent_LiegID", FMSPlanNode.RKVId.Substring(0, 6))
+                        TORTERIO.SessionService.Set(GetType(fmsTree).ToString, "RKVView_Print_PlkCurrent_LiegID", Strings.Left(FMSPlanNode.RKVId, 6))
                         TORTERIO.SessionService.Set(GetType(fmsTree).ToString, "RKVView_Print_PlkCurrent_DWFName", System.IO.Path.GetFileName(dwfFile))
                         TORTERIO.SessionService.Set(GetType(fmsTree).ToString, "RKVView_Print_PlkCurrent_DWGPath", TORTERIO.XMLStructure.XMLDocument.XMLDoc.CurrentXMLDoc.DWGPath)
-                        If dwfFile <> String.Empty Then TORTERIO.SessionService.Set(GetType(fmsTree).ToString, "RKVView_Print_PlkCurrent_DWFLetzteAenderung", dwfInfo.LastWriteTime.Date)
+                        If dwfFile <> String.Empty Then TORTERIO.SessionService.Set(GetType(fmsTree).ToString, "RKVView_Print_PlkCurrent_DWFLetzteAenderung", dwfInfo.LastWriteTime.Date) Else TORTERIO.SessionService.Set(GetType(fmsTree).ToString, "RKVView_Print_PlkCurrent_DWFLetzteAenderung", Nothing)
 
 
                         ' Adresse Liegenschaft
-                        sdcLiegenschaftData = TORTERIO.BLL.FMLiegenschaftsLayer.GetLiegDaten(m_DataSource, FMSPlanNode.RKVId.Substring(0, 6))
+                        sdcLiegenschaftData = TORTERIO.BLL.FMLiegenschaftsLayer.GetLiegDaten(m_DataSource, Strings.Left(FMSPlanNode.RKVId, 6))
                         ' The address is built as "wirtschaftskoerper strasse, ort", for example
                         ' "Name Street 1, Town". It is not set when no property row is found.
                         If sdcLiegenschaftData IsNot Nothing Then TORTERIO.SessionService.Set(GetType(fmsTree).ToString, "RKVView_Print_PlkCurrent_Adresse", sdcLiegenschaftData.Item("wirtschaftskoerper") & " " & sdcLiegenschaftData.Item("strasse") & ", " & sdcLiegenschaftData.Item("ort"))
@@ -160,7 +160,7 @@ Partial Public Class fmsTree
                                                                 Exit For
                                                             End If
                                                         Next
-                                                        planlinknode.Expression = "Verweis:" & parentfolder & "\" & folder.FirstNode.Name
+                                                        planlinknode.Expression = "Verweis:" & parentfolder & "\" & folder.FirstNode?.Name
                                                     End If
                                                 Else
                                                     For Each childnode As TreeNode In parentnode.Nodes
@@ -171,7 +171,7 @@ Partial Public Class fmsTree
                                                             Exit For
                                                         End If
                                                     Next
-                                                    planlinknode.Expression = "Verweis:" & parentfolder & "\" & folder.FirstNode.Name
+                                                    planlinknode.Expression = "Verweis:" & parentfolder & "\" & folder.FirstNode?.Name
                                                 End If
                                             End If
                                             ' An empty "Verweis:" expression is still sent, so the
@@ -192,6 +192,7 @@ Partial Public Class fmsTree
                                             openFile.StartInfo.FileName = parentfolder
 
                                             openFile.Start()
+                                            openFile.Dispose()
                                         End If
 
                                     End If
@@ -349,10 +350,11 @@ Partial Public Class fmsTree
 
                             ''''''''''''''''''''''''''''''''''''''''
                             ' Zielverzeichnis erzeugen
-                            Dim rootpath As String = ""
+                            Dim rootpath As String = FOptions.LiegRootPath
                             ' If the target has children, the root is the directory of the
                             ' ThemeReportFiles path of the first child with ClassId 2 and an
-                            ' RKVId. A target without children uses the configured property root.
+                            ' RKVId. A target without such a child uses the configured property
+                            ' root.
                             If targetNode.Nodes.Count > 0 Then
                                 For Each treenode As TreeNode In targetNode.Nodes
                                     If TypeOf treenode Is cFMSTreeNode AndAlso CType(treenode, cFMSTreeNode).ClassId = 2 _
@@ -468,6 +470,7 @@ Partial Public Class fmsTree
         Else
             reVal = ""
         End If
+        objItem.Dispose()
 
         Return reVal
     End Function

@@ -154,6 +154,7 @@ Partial Public Class fmsTree
 	End Sub
 
 	Private Sub minsize(parent As Object)
+		If parent Is Nothing Then Exit Sub
 		MsgBox(parent.MinimumSize.width)
 		minsize(parent.parent)
 	End Sub
@@ -198,6 +199,7 @@ Partial Public Class fmsTree
 		Dim f As New FMSWebPlaene(m_DataSource)
 		f.StartPosition = FormStartPosition.CenterParent
 		f.ShowDialog(Me.ParentForm)
+		f.Dispose()
 	End Sub
 
 	Private Sub cmnuPlanNode_Opening_1(sender As Object, e As CancelEventArgs) Handles cmnuPlanNode.Opening
@@ -246,6 +248,7 @@ Partial Public Class fmsTree
 	Private Sub tsbIfcModels_Click(sender As Object, e As EventArgs) Handles tsbIfcModels.Click
 		Dim f As New FIfcModels(m_DataSource)
 		f.ShowDialog()
+		f.Dispose()
 	End Sub
 
 	Private Async Function FillTree() As Task

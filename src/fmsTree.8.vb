@@ -274,7 +274,7 @@ Partial Public Class fmsTree
                     For Each fav As TreeNode In trvFav.Nodes
                         If TypeOf fav Is TORTERIO.BLL.FmsTreeNodes.cFMSTreeNode Then
                             Dim favxix As TORTERIO.BLL.FmsTreeNodes.cFMSTreeNode = DirectCast(fav, TORTERIO.BLL.FmsTreeNodes.cFMSTreeNode)
-                            favxix.DefaultView = ftn.DefaultView
+                            If favxix.ID = ftn.ID Then favxix.DefaultView = ftn.DefaultView
                         End If
                     Next
 
@@ -397,6 +397,7 @@ Partial Public Class fmsTree
                 lCmd.CommandText = "DELETE FROM fmsProjectView WHERE ID=" & Id
                 lCmd.ExecuteNonQuery()
             End Using
+            m_DataSource.CloseConnection()
         Catch ex As Exception
             If m_DataSource IsNot Nothing Then
                 m_DataSource.CloseConnection()
@@ -419,6 +420,7 @@ Partial Public Class fmsTree
                 lCmd.Parameters.Add(m_DataSource.GetNewParameter("dy", DY))
                 lCmd.ExecuteNonQuery()
             End Using
+            m_DataSource.CloseConnection()
         Catch ex As Exception
             If m_DataSource IsNot Nothing Then
                 m_DataSource.CloseConnection()

@@ -55,10 +55,10 @@ Partial Public Class fmsTree
                     End If
                 End If
 
-                ' Only the top level of trvFav is walked. Every cFMSTreeNode there receives
-                ' VN, whatever its ID.
+                ' Only the top level of trvFav is walked. Every cFMSTreeNode there with this
+                ' row's ID receives VN.
                 For Each dnde As TreeNode In trvFav.Nodes
-                    If TypeOf dnde Is cFMSTreeNode Then
+                    If TypeOf dnde Is cFMSTreeNode AndAlso CType(dnde, cFMSTreeNode).ID = CInt(rowz.Item("ID")) Then
                         CType(dnde, cFMSTreeNode).DefaultView = VN
                     End If
                 Next
@@ -67,6 +67,7 @@ Partial Public Class fmsTree
             If Not m_DataSource Is Nothing Then
                 Call m_DataSource.CloseConnection()
             End If
+            LogHandler.ShowError(GetType(fmsTree), TORTERIO.Localization.ResourceManager.Instance.GetResource("TORTERIO.Common.MessageTextError$ERROR_TITLE") & ex.Message, ex)
         End Try
     End Sub
 

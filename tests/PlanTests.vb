@@ -119,9 +119,15 @@ Public Class PlanTests
             Dim other = h.AddNode("Nebengebäude EG", ids("lieg"), 4, "123456-002-010", "x.dwf")
             Dim tree = h.Start()
             Dim eg = ExpandPlans(h)
+            ' favourites take the default view of their own node only
+            For Each n In {eg, CType(h.FindNode("Haus"), TreeNode)}
+                TestHost.CallPrivate(tree, "trvFav_DragDrop", tree.trvFav, New DragEventArgs(New DataObject(GetType(cFMSTreeNode).FullName, n), 0, 0, 0, DragDropEffects.Link, DragDropEffects.Link))
+            Next
+            Dim favs = tree.trvFav.Nodes.Cast(Of cFMSTreeNode).ToArray()
             h.TreeView.SelectedNode = eg
             h.Window.Manager.SetView(5, 6, 15, 26, 0)
             tree.mnuNVSetSTD.DropDownItems("mnuNVStd_AP").PerformClick()
+            Assert.Equal({10.0, -1.0}, favs.Select(Function(f) If(f.DefaultView Is Nothing, -1.0, f.DefaultView.DX)).ToArray())
             Dim std = "SELECT NodeId, X, Y, DX, DY FROM fmsProjectView WHERE Name='$$STD$$' ORDER BY NodeId"
             Assert.Equal({CDbl(ids("eg")), 5, 6, 10, 20}, h.Sql(std).Rows(0).ItemArray.Select(Function(v) CDbl(v)).ToArray())
             Assert.Equal(10.0, eg.DefaultView.DX)
@@ -134,6 +140,7 @@ Public Class PlanTests
             tree.mnuNVSetSTD.DropDownItems("mnuNVStd_OBJ").PerformClick()
             Assert.Equal({ids("eg"), ids("og"), ug}, h.Sql(std).Rows.Cast(Of DataRow).Select(Function(r) CInt(r("NodeId"))).ToArray())
             Assert.Equal(7.0, CType(h.FindNode("UG"), cFMSTreeNode).DefaultView.DX)
+            Assert.Equal({7.0, -1.0}, favs.Select(Function(f) If(f.DefaultView Is Nothing, -1.0, f.DefaultView.DX)).ToArray())
 
             tree.mnuNVSetSTD.DropDownItems("mnuNVStd_LIEG").PerformClick()
             Assert.Equal(4, h.Sql(std).Rows.Count)

@@ -280,6 +280,8 @@ Public Class ProjectEditorTests
     Public Sub UnusedPropertyDroppedOnTreeGetsFolderObjectsAndPlans()
         Using h As New TestHost
             Dim ids = TreeTests.Sample(h)
+            h.AddNode("Altbau", h.AddNode("Bezirk", h.AddNode("Region", 1, 30, "ORG2"), 30, "ORG3"), 2, "777000")
+            h.MakeFile("777000_Altbau/a.txt")
             h.Sql("INSERT INTO T_LIEGENSCHAFT (LIEGID, Wirtschaftskoerper, Strasse, Hausnr, PLZ, Ort, Eigentuemer) VALUES ('654321', 'Haus Müller-Str', 'Gasse', '2', '8010', 'Graz', 'BUND'), ('777777', 'Alt', '', '', '', '', 'AUFGELASSEN')")
             h.Sql("INSERT INTO T_OBJEKT (LIEGID, OBJID, BEZ) VALUES ('654321', '001', 'Werkstatt')")
             h.Start()
@@ -302,6 +304,11 @@ Public Class ProjectEditorTests
             h.Sql("INSERT INTO T_LIEGENSCHAFT (LIEGID, Wirtschaftskoerper, Eigentuemer) VALUES ('888888', 'Neubau', 'BUND')")
             editor.bRefresh.PerformClick()
             Assert.Equal({"888888"}, CType(editor.dgvLig.DataSource, DataTable).Rows.Cast(Of DataRow).Select(Function(r) CStr(r("LIEGID"))).ToArray())
+            ' under a group whose children are groups the folder goes to the property root too
+            target = h.FindNode("Region")
+            p = h.TreeView.PointToScreen(New Point(target.Bounds.X + 2, target.Bounds.Y + 2))
+            TestHost.CallPrivate(h.Tree, "trvFMS_DragDrop", h.TreeView, New DragEventArgs(New DataObject(CType(editor.dgvLig.DataSource, DataTable).Rows(0)), 0, p.X, p.Y, DragDropEffects.Copy, DragDropEffects.Copy))
+            Assert.True(Directory.Exists(Path.Combine(h.Root, "888888_Neubau", "PLANARCHIV")))
             Assert.Empty(h.Messages)
         End Using
     End Sub
