@@ -192,6 +192,7 @@ Public Class FImport
                                 For Each strFilename As String In m_ListOfPDFs
                                     'neue Dwg_nummer holen
                                     Dim newNummer As String = GetNextNumberTDWG(CStr(Me.cbLiegenschaft.SelectedValue))
+                                    If newNummer Is Nothing Then Exit For
                                     Try
                                         'überprüfen, ob der Liegenschaftsordner den Unterordner Scanpläne überhaupt beinhaltet
                                         Dim strScanPlanPfad As String = System.IO.Path.Combine(strLiegenschaftspfad, Infrastructure_Settings.Setting_FOLDER_PLANARCHIV & "\" & Infrastructure_Settings.Setting_FOLDER_SCANPLAENE & "\")
@@ -219,7 +220,14 @@ Public Class FImport
                                         ' Stored without the dot: ".pdf" becomes "pdf".
                                         InsertUpateManager.AddDataParameter("ext", System.IO.Path.GetExtension(strFilename).ToString.TrimStart("."c))
                                         InsertUpateManager.AddDataParameter("importDateiname", System.IO.Path.GetFileName(strFilename))
-                                        InsertUpateManager.PerformInsert()
+                                        ' A row that cannot be stored takes its copied file back
+                                        ' out, so the number stays free for the next import.
+                                        Try
+                                            InsertUpateManager.PerformInsert()
+                                        Catch
+                                            System.IO.File.Delete(strScanPlanPfad)
+                                            Throw
+                                        End Try
 
                                         InfoText &= "Liegenschaft: " & Me.cbLiegenschaft.Text & " mit der dwg_nummer: " & newNummer & " in die DB eingefügt " & vbCrLf
 

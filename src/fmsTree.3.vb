@@ -318,7 +318,8 @@ Partial Public Class fmsTree
             ' Templates without an icon get no LINK_ entry.
             If Not IsDBNull(dr.Item("Icon")) Then
                 Using ms As New MemoryStream(CType(dr.Item("Icon"), Byte()))
-                    Dim bm As New Bitmap(ms)
+                    ' A copy, so the image list can still draw it once the stream is closed.
+                    Dim bm As New Bitmap(New Bitmap(ms))
                     ' An existing entry with the same key is removed first, so the template
                     ' icon replaces a default or an earlier row with the same Id. Id 7 gives
                     ' the key "LINK_7".

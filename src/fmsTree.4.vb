@@ -349,7 +349,7 @@ Partial Public Class fmsTree
             End If
 
             If Not excluded Then
-                For Each node As TreeNode In parentNode.Nodes
+                For Each node As TreeNode In New ArrayList(parentNode.Nodes)
                     ExcludeNodes(node, excludeArray)
                 Next
             End If

@@ -83,10 +83,10 @@ Partial Public Class fmsTree
                     For Each lDirectory2 As System.IO.DirectoryInfo In lDirectory.GetDirectories
                         Try
                             Dim tempTime As Date
-                            If lDirectory2.Name.ToString.Length > 8 Then
+                            If lDirectory2.Name.ToString.Length > 20 Then
                                 ' This reads 14 characters from offset 7, so the name needs at
-                                ' least 21 characters. Names of 9 to 20 characters throw here, and
-                                ' the Catch drops that folder without a trace. Names of 8
+                                ' least 21 characters, e.g. "123456_20240102103000". Names of 15
+                                ' to 20 characters start with the timestamp. Names of 14
                                 ' characters or fewer leave tempTime at the Date default.
                                 tempTime = TORTERIO.BLL.FMCommon.FromX14Date(lDirectory2.Name.Substring(7, 14))
                             ElseIf lDirectory2.Name.ToString.Length > 14 Then
@@ -144,6 +144,7 @@ Partial Public Class fmsTree
                             ' tree.
                             lSubTreeNode.Nodes.Add(lSubTreeNode2)
                         Catch ex As Exception
+                            TORTERIO.LogHandler.LogError(GetType(fmsTree), "Fehler beim Lesen der Planhistorie " & lDirectory2.FullName, ex)
                         End Try
                     Next
                 End If

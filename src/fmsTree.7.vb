@@ -66,7 +66,7 @@ Partial Public Class fmsTree
     Public Overrides Sub XMLDocChanged(ByVal CurrXMLDoc As TORTERIO.XMLStructure.XMLDocument.XMLDoc)
     End Sub
     Private Sub trvFMS_KeyDown(sender As Object, e As KeyEventArgs) Handles trvFMS.KeyDown
-        If e.KeyCode = Keys.Add Or (e.KeyCode = Keys.Subtract AndAlso Not trvFMS.SelectedNode Is Nothing) Then
+        If (e.KeyCode = Keys.Add Or e.KeyCode = Keys.Subtract) AndAlso Not trvFMS.SelectedNode Is Nothing Then
             Dim TestNode As TreeNode = trvFMS.SelectedNode
             ' This compares type names, not types, so only nodes whose runtime type is named
             ' exactly cScanTreeNode can be reordered.
@@ -108,12 +108,14 @@ Partial Public Class fmsTree
                         ' Single quotes are doubled so the values fit inside SQL string literals.
                         OraCommand.CommandText = "UPDATE t_dwg set rkv_view_namesort='" & (subNode.Index + 1).ToString.PadLeft(3, "0") & "' where dwg_prjnummer='" & Replace(subNode.LiegId, "'", "''") & "' AND dwg_Nummer='" & Replace(subNode.PlanNr, "'", "''") & "'"
                         OraCommand.ExecuteNonQuery()
+                        OraCommand.Dispose()
                     Next
                     m_DataSource.CloseConnection()
                 Catch ex As Exception
                     ' The tree keeps its new order even when an update fails. Nothing here reverts
-                    ' it or reports the error.
+                    ' it, but the error is reported.
                     m_DataSource.CloseConnection()
+                    TORTERIO.LogHandler.ShowError(GetType(fmsTree), TORTERIO.Localization.ResourceManager.Instance.GetResource("TORTERIO.Common.MessageTextError$ERROR_TITLE") & ex.Message, ex)
                 End Try
             End If
         End If
@@ -537,6 +539,7 @@ cont:
     Private Sub cmnuFav_ItemClicked(sender As Object, e As ToolStripItemClickedEventArgs) Handles cmnuFav.ItemClicked
         Select Case e.ClickedItem.Name
             Case mnuFavDelete.Name
+                If trvFav.SelectedNode Is Nothing Then Exit Select
                 trvFav.Nodes.Remove(trvFav.SelectedNode)
                 SerializeFavorites()
             Case mnuFavSave.Name
@@ -544,6 +547,7 @@ cont:
             Case mnuOpenFMSTree.Name
                 ' Find matches on Name across all levels. Each match is selected in turn, so the
                 ' last one stays selected.
+                If trvFav.SelectedNode Is Nothing Then Exit Select
                 Dim RefNodeArray As TreeNode() = trvFMS.Nodes.Find(trvFav.SelectedNode.Name, True)
                 If Not RefNodeArray Is Nothing AndAlso RefNodeArray.Length > 0 Then
                     For Each RefNode As TreeNode In RefNodeArray

@@ -15,7 +15,7 @@ Public Class ucSearchScanplaene
 
 
     Private m_datasource As TORTERIODataSource
-    Private m_ActiveFilterValues As New Dictionary(Of String, Control)
+    Private m_ActiveFilterValues As New Dictionary(Of String, Control)(StringComparer.OrdinalIgnoreCase)
     Private m_datatable As DataTable
     Private m_pluginmanager As PlugInManager
     Private m_ScanNodes As New Dictionary(Of String, cScanTreeNode)
@@ -403,11 +403,14 @@ Public Class ucSearchScanplaene
             End If
 
             m_dt = dt
+            ' Once the plans were checked, each new table gets the column the grid shows.
+            If dgScanplaene.Columns.Contains("colPlanAv") Then m_dt.Columns.Add("PlanAv", GetType(Boolean))
             dgScanplaene.DataSource = m_dt
             ' The count is taken after the permission filter and the processor filter have removed
             ' rows.
             lbCount.Text = dt.Rows.Count & " Ergebnisse"
         Catch ex As Exception
+            MsgBox("Fehler beim Laden der Plandaten." & vbCrLf & ex.Message, MsgBoxStyle.Critical, "Fehler...")
         End Try
     End Sub
 
@@ -503,6 +506,7 @@ Public Class ucSearchScanplaene
             ' criteria, so any active filters are not applied.
             LoadDG("", "", "")
         End If
+        fi.Dispose()
     End Sub
 
 
@@ -646,6 +650,7 @@ Public Class ucSearchScanplaene
             End If
 
         Catch ex As Exception
+            MsgBox("Fehler beim Ändern der Plandaten." & vbCrLf & ex.Message, MsgBoxStyle.Critical, "Fehler...")
         End Try
 
     End Sub
@@ -661,7 +666,7 @@ Public Class ucSearchScanplaene
             Dim currentHT As DataGridView.HitTestInfo = Me.dgScanplaene.HitTest(Me.dgScanplaene.PointToClient(Control.MousePosition).X, Me.dgScanplaene.PointToClient(Control.MousePosition).Y)
             Dim foundSelectedCell As Boolean = False
 
-            If currentHT.ColumnIndex > 0 AndAlso currentHT.RowIndex > 0 AndAlso Me.dgScanplaene.SelectedCells.Contains(Me.dgScanplaene(currentHT.ColumnIndex, currentHT.RowIndex)) Then
+            If currentHT.ColumnIndex > -1 AndAlso currentHT.RowIndex > -1 AndAlso Me.dgScanplaene.SelectedCells.Contains(Me.dgScanplaene(currentHT.ColumnIndex, currentHT.RowIndex)) Then
                 foundSelectedCell = True
             End If
 
@@ -707,7 +712,8 @@ Public Class ucSearchScanplaene
         End If
     End Sub
     Private Sub SearchInColumnLiegID(ByVal ColIndex As Integer, ByVal Pattern As String)
-
+        ' A menu opened on a row header has no column to search.
+        If ColIndex < 0 Then Return
 
         For Each dgr As DataGridViewRow In dgScanplaene.Rows
             ' VB Like is used on both lowercased values. Wildcards such as * and ? work, and a
@@ -746,8 +752,8 @@ Public Class ucSearchScanplaene
                 Else
                     dt = CType(dgScanplaene.DataSource, DataView).Table
                 End If
-                ' The table column is added only together with the grid column, so "PlanAv" is
-                ' never added twice.
+                ' The table column is added together with the grid column; a later search adds
+                ' it to its own table.
                 dt.Columns.Add("PlanAv", GetType(Boolean))
 
                 Dim col As New DataGridViewCheckBoxColumn

@@ -211,6 +211,12 @@ Public Class PlanTests
             tree.trvFav.SelectedNode = tree.trvFav.Nodes(0)
             TestHost.CallPrivate(tree, "cmnuFav_ItemClicked", tree.cmnuFav, New ToolStripItemClickedEventArgs(tree.mnuFavDelete))
             Assert.Equal(1, tree.trvFav.Nodes.Count)
+            ' with no favourite selected the menu's entries do nothing
+            tree.trvFav.SelectedNode = Nothing
+            For Each item In {tree.mnuOpenFMSTree, tree.mnuFavDelete}
+                TestHost.CallPrivate(tree, "cmnuFav_ItemClicked", tree.cmnuFav, New ToolStripItemClickedEventArgs(item))
+            Next
+            Assert.Equal(1, tree.trvFav.Nodes.Count)
         End Using
     End Sub
 
@@ -219,15 +225,16 @@ Public Class PlanTests
         Using h As New TestHost
             TreeTests.Sample(h)
             Dim old = h.MakeFile("123456_001_Haus/PLANARCHIV/BESTANDSPLAENE/DWFHistorie/123456_20240102103000/123456_001_010.dwf")
+            h.MakeFile("123456_001_Haus/PLANARCHIV/BESTANDSPLAENE/DWFHistorie/20240103114500_alt/123456_001_010.dwf")
             Dim tree = h.Start()
             Dim eg = ExpandPlans(h)
             h.TreeView.SelectedNode = eg
             tree.cmnuPlanNode.Show(h.TreeView, New Point(5, 5))
             Dim hist = CType(tree.cmnuPlanNode.Items("mnuDWFHistorie"), ToolStripMenuItem)
             tree.cmnuPlanNode.Close()
-            Assert.Equal(1, hist.DropDownItems.Count)
-            Assert.EndsWith("10:30", hist.DropDownItems(0).Text)
-            hist.DropDownItems(0).PerformClick()
+            Assert.Equal({"10:30", "11:45"}, hist.DropDownItems.Cast(Of ToolStripItem).Select(Function(i) Strings.Right(i.Text, 5)).OrderBy(Function(t) t).ToArray())
+            Dim hist0 = hist.DropDownItems.Cast(Of ToolStripItem).First(Function(i) i.Text.EndsWith("10:30"))
+            hist0.PerformClick()
             Assert.Equal(old, XMLDoc.CurrentXMLDoc.DWGPath)
         End Using
     End Sub

@@ -42,6 +42,10 @@ Public Class ScanTests
             Assert.Empty(h.Messages)
             Assert.Equal("Anna Berger", rows(0)("objcafm"))
             Assert.Equal("2 Ergebnisse", uc.lbCount.Text)
+            ' the menu's text search opened on a row header has no column and finds nothing
+            TestHost.CallPrivate(uc, "dg_CellContextMenuStripNeeded", uc.dgScanplaene, New DataGridViewCellContextMenuStripNeededEventArgs(-1, 0))
+            uc.tstb.Text = "*"
+            TestHost.CallPrivate(uc, "SuchenInhaltDGscanplaene", uc.tstb, New KeyPressEventArgs(ChrW(13)))
             uc.chkShowInaktive.Checked = True
             uc.cmdSearch.PerformClick()
             Assert.Equal(3, CType(uc.dgScanplaene.DataSource, DataTable).Rows.Count)
@@ -82,6 +86,11 @@ Public Class ScanTests
             uc.cmdCheckDrawings.PerformClick()
             Dim dt = CType(uc.dgScanplaene.DataSource, DataTable)
             Assert.Equal({True, False}, dt.Rows.Cast(Of DataRow).Select(Function(r) CBool(r("PlanAv"))).ToArray())
+            Assert.Equal({True, False}, uc.dgScanplaene.Rows.Cast(Of DataGridViewRow).Select(Function(r) CBool(r.Cells("colPlanAv").Value)).ToArray())
+            ' checked again after a new search
+            uc.cmdSearch.PerformClick()
+            uc.cmdCheckDrawings.PerformClick()
+            Assert.Empty(h.Messages)
             Assert.Equal({True, False}, uc.dgScanplaene.Rows.Cast(Of DataGridViewRow).Select(Function(r) CBool(r.Cells("colPlanAv").Value)).ToArray())
             ' "Verzeichnis öffnen" of the context menu
             uc.dgScanplaene.Rows(0).Selected = True
@@ -138,6 +147,8 @@ Public Class ScanTests
             TreeTests.Sample(h)
             Dim tree = h.Start()
             Dim group = h.FindNode("Grundriss")
+            h.TreeView.SelectedNode = Nothing
+            TestHost.CallPrivate(tree, "trvFMS_KeyDown", h.TreeView, New KeyEventArgs(Keys.Add))
             h.TreeView.SelectedNode = group.Nodes(1)
             TestHost.CallPrivate(tree, "trvFMS_KeyDown", h.TreeView, New KeyEventArgs(Keys.Add))
             Assert.Equal("123456-0002", group.Nodes(0).Name)
