@@ -250,24 +250,24 @@ Public Class FfmsProjekt
             If resultTable IsNot Nothing AndAlso resultTable.Rows.Count > 0 Then
                 Dim row As DataRow = resultTable.Rows(0)
 
-                Dim deb As New fmsNode(CInt(row("ID")), CInt(row("ParentID")), row)
-                AddTreeProperties(deb)
-                If (m_fmsNodes.ContainsKey(deb.PID)) Then
-                    If Not (m_fmsNodes.ContainsKey(deb.ID)) Then
-                        m_fmsNodes(deb.PID).Nodes.Add(deb)
-                        m_fmsNodes.Add(deb.ID, deb)
+                Dim newNode As New fmsNode(CInt(row("ID")), CInt(row("ParentID")), row)
+                AddTreeProperties(newNode)
+                If (m_fmsNodes.ContainsKey(newNode.PID)) Then
+                    If Not (m_fmsNodes.ContainsKey(newNode.ID)) Then
+                        m_fmsNodes(newNode.PID).Nodes.Add(newNode)
+                        m_fmsNodes.Add(newNode.ID, newNode)
                     Else
                         ' The index and the child collection are captured before the old node is
                         ' removed.
-                        Dim index As Integer = m_fmsNodes(deb.ID).Index
-                        Dim items As TreeNodeCollection = m_fmsNodes(deb.ID).Nodes
-                        m_fmsNodes(deb.PID).Nodes.Remove(m_fmsNodes(deb.ID))
-                        m_fmsNodes(deb.ID) = deb
-                        m_fmsNodes(deb.PID).Nodes.Insert(index, deb)
+                        Dim index As Integer = m_fmsNodes(newNode.ID).Index
+                        Dim items As TreeNodeCollection = m_fmsNodes(newNode.ID).Nodes
+                        m_fmsNodes(newNode.PID).Nodes.Remove(m_fmsNodes(newNode.ID))
+                        m_fmsNodes(newNode.ID) = newNode
+                        m_fmsNodes(newNode.PID).Nodes.Insert(index, newNode)
 
                         If items IsNot Nothing AndAlso items.Count > 0 Then
                             For Each i As TreeNode In items
-                                deb.Nodes.Add(i)
+                                newNode.Nodes.Add(i)
                             Next
                         End If
                     End If
@@ -349,7 +349,7 @@ Public Class FfmsProjekt
     End Sub
 
 
-    Public Sub TreeView1_ItemDrag( _
+    Public Sub trv1_ItemDrag( _
     ByVal sender As System.Object, _
     ByVal e As System.Windows.Forms.ItemDragEventArgs) _
     Handles trv1.ItemDrag
@@ -357,7 +357,7 @@ Public Class FfmsProjekt
     End Sub
 
 
-    Public Sub TreeView1_DragEnter( _
+    Public Sub trv1_DragEnter( _
     ByVal sender As System.Object, _
     ByVal e As System.Windows.Forms.DragEventArgs) _
     Handles trv1.DragEnter
@@ -371,7 +371,7 @@ Public Class FfmsProjekt
         End If
     End Sub
 
-    Public Sub TreeView1_DragOver( _
+    Public Sub trv1_DragOver( _
     ByVal sender As System.Object, _
     ByVal e As System.Windows.Forms.DragEventArgs) _
     Handles trv1.DragOver
@@ -420,10 +420,10 @@ Public Class FfmsProjekt
         End Try
 
 
-    End Sub 'TreeView1_DragOver
+    End Sub 'trv1_DragOver
 
 
-    Public Sub TreeView1_DragDrop( _
+    Public Sub trv1_DragDrop( _
     ByVal sender As System.Object, _
     ByVal e As System.Windows.Forms.DragEventArgs) _
     Handles trv1.DragDrop
@@ -441,7 +441,7 @@ Public Class FfmsProjekt
                 ' parent, both in the database and in the tree. Every other drop is treated as
                 ' reordering among siblings.
                 If (dragNode.SelectedImageKey = "lieg" OrElse dragNode.SelectedImageKey = "lieg_ix") AndAlso _
-                   (targetNode.SelectedImageKey = "lieg_ix" OrElse targetNode.SelectedImageKey = "lieg_ix" OrElse targetNode.SelectedImageKey = "land") Then
+                   (targetNode.SelectedImageKey = "lieg_ix" OrElse targetNode.SelectedImageKey = "land") Then
                     If targetNode Is Nothing Then
                         dragNode.Remove()
                         myTreeView.Nodes.Add(dragNode)
@@ -460,19 +460,11 @@ Public Class FfmsProjekt
                     dragNode.EnsureVisible()
                     myTreeView.SelectedNode = dragNode
                 Else
-                    Dim printria As Boolean = True
                     ' Verschiebt liegenschaften
                     Dim targetFmsNode As fmsNode = CType(targetNode, fmsNode)
                     If targetFmsNode.ID <> dragNode.ID Then
                         If dragNode.Parent Is targetNode.Parent Then
                             If dragNode.Parent IsNot Nothing Then
-
-
-                                printria = False
-
-                                Dim dragNodeFMS_Typ As String = targetFmsNode.Row("NameSort").ToString()
-                                Dim targetFMS_Typ As String = dragNode.Row("NameSort").ToString()
-
 
                                 Dim i As Integer = 0
                                 Dim buchstaben() As Char = "ABCDEFGHIJKLMNOPQRSTUVWXYZ".ToCharArray
@@ -491,11 +483,11 @@ Public Class FfmsProjekt
                                 For Each treenode As fmsNode In targetNode.Parent.Nodes
 
                                     Try
-                                        Dim zetas As String = ""
+                                        Dim zPrefix As String = ""
                                         For j As Integer = 1 To i \ buchstaben.Length
-                                            zetas = zetas & "Z"
+                                            zPrefix = zPrefix & "Z"
                                         Next
-                                        FAddEintrag.UpdateEntry(treenode.Row("RKV_KEY").ToString(), treenode.Row("NAME").ToString(), zetas & buchstaben(i Mod buchstaben.Length), treenode.Row("DWF").ToString(), treenode.Row, m_datasource)
+                                        FAddEintrag.UpdateEntry(treenode.Row("RKV_KEY").ToString(), treenode.Row("NAME").ToString(), zPrefix & buchstaben(i Mod buchstaben.Length), treenode.Row("DWF").ToString(), treenode.Row, m_datasource)
                                         ' Counts only after a successful update, so a sibling that
                                         ' fails does not use up a letter.
                                         i += 1
@@ -506,7 +498,7 @@ Public Class FfmsProjekt
 
                                 Next
                             End If
-                        ElseIf printria Then
+                        Else
                             MsgBox("Es dürfen nur Liegenschaften oder Organisationgruppen verschoben werden," & vbNewLine & "bzw. darf nur zu Liegenschaften oder Organisationseinheiten verschoben werden", vbOKOnly Or vbInformation)
                         End If
 
@@ -539,10 +531,10 @@ Public Class FfmsProjekt
         Try
             Dim hti As Windows.Forms.DataGridView.HitTestInfo = Me.dgvLig.HitTest(e.X, e.Y)
             If hti.RowIndex > -1 And hti.ColumnIndex > -1 Then
-                Dim dro As DataGridViewRow = dgvLig.Rows(hti.RowIndex)
+                Dim gridRow As DataGridViewRow = dgvLig.Rows(hti.RowIndex)
                 ' The drag payload is the underlying DataRow. Clicks on headers give index -1 and
                 ' start no drag.
-                If dro IsNot Nothing AndAlso dro.DataBoundItem IsNot Nothing AndAlso TypeOf dro.DataBoundItem Is DataRowView Then dgvLig.DoDragDrop(DirectCast(dro.DataBoundItem, DataRowView).Row, DragDropEffects.Copy)
+                If gridRow IsNot Nothing AndAlso gridRow.DataBoundItem IsNot Nothing AndAlso TypeOf gridRow.DataBoundItem Is DataRowView Then dgvLig.DoDragDrop(DirectCast(gridRow.DataBoundItem, DataRowView).Row, DragDropEffects.Copy)
             End If
         Catch ex As Exception
             LogHandler.ShowError(GetType(FfmsProjekt), "Fehler beim Drag & Drop der Daten " & vbNewLine & ex.Message, ex)

@@ -208,7 +208,7 @@ Public Class ProjectEditorTests
             Dim editor = OpenEditor(h)
             Dim drop = Sub(dragged As TreeNode, target As TreeNode)
                            editor.trv1.SelectedNode = target
-                           editor.TreeView1_DragDrop(editor.trv1, New DragEventArgs(New DataObject(dragged), 0, 0, 0, DragDropEffects.Move, DragDropEffects.Move))
+                           editor.trv1_DragDrop(editor.trv1, New DragEventArgs(New DataObject(dragged), 0, 0, 0, DragDropEffects.Move, DragDropEffects.Move))
                        End Sub
             drop(EditorNode(editor, "Musterhaus"), EditorNode(editor, "Region"))
             Assert.Equal(org2, CInt(Row(h, "123456")("PARENTID")))
@@ -223,7 +223,7 @@ Public Class ProjectEditorTests
             For i As Integer = 1 To 2
                 Dim p = editor.trv1.PointToScreen(New Point(EditorNode(editor, "EG").Bounds.X + 2, EditorNode(editor, "EG").Bounds.Y + 2))
                 Dim over As New DragEventArgs(New DataObject(EditorNode(editor, "Haus")), 0, p.X, p.Y, DragDropEffects.Move, DragDropEffects.None)
-                editor.TreeView1_DragOver(editor.trv1, over)
+                editor.trv1_DragOver(editor.trv1, over)
                 Assert.Equal(DragDropEffects.None, over.Effect)
             Next
 
@@ -245,7 +245,7 @@ Public Class ProjectEditorTests
             h.Start()
             Dim editor = OpenEditor(h)
             editor.trv1.SelectedNode = EditorNode(editor, "K01")
-            editor.TreeView1_DragDrop(editor.trv1, New DragEventArgs(New DataObject(EditorNode(editor, "K02")), 0, 0, 0, DragDropEffects.Move, DragDropEffects.Move))
+            editor.trv1_DragDrop(editor.trv1, New DragEventArgs(New DataObject(EditorNode(editor, "K02")), 0, 0, 0, DragDropEffects.Move, DragDropEffects.Move))
             Dim sorts = h.Sql("SELECT NAMESORT FROM fmsProject WHERE PARENTID=" & org & " ORDER BY NAMESORT").Rows.Cast(Of DataRow).Select(Function(r) CStr(r(0))).ToArray()
             Assert.Equal({"A", "B"}, sorts.Take(2).ToArray())
             Assert.Equal({"Z", "ZA", "ZB"}, sorts.Skip(25).ToArray())
