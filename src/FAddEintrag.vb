@@ -168,11 +168,11 @@ Public Class FAddEintrag
                 Dim name As String = Me.cmbName.Text
                 Dim namesort As String = Me.tbNameSort.Text.ToString
                 Dim id As Integer
-                Dim ID1 As Integer
+                Dim groupId As Integer
 
-                Dim tmp As Integer = IDFromRKVId(rkvkey, m_datasource)
+                Dim existingId As Integer = IDFromRKVId(rkvkey, m_datasource)
 
-                If tmp > 0 Then
+                If existingId > 0 Then
                     MsgBox("RKV-Id bereits vorhanden!", MsgBoxStyle.Exclamation, "Speichern...")
                     Return
                 End If
@@ -185,15 +185,15 @@ Public Class FAddEintrag
                         ' first use. Validation rejects typed keys ending in "00", so a typed leaf
                         ' does not take the group's key.
                         Dim neueRKVId As String = Strings.Left(rkvkey, rkvkey.Length - 2) + "00"
-                        ID1 = IDFromRKVId(neueRKVId, m_datasource)
-                        If ID1 <= 0 Then
+                        groupId = IDFromRKVId(neueRKVId, m_datasource)
+                        If groupId <= 0 Then
                             ' The group node is added to m_IDsAdded too, so callers see every row
                             ' this save created.
-                            ID1 = InsertProject("Ansichten", neueRKVId, "z", "Ansichten", m_PID, FMSClassIds.Ansicht, neueRKVId, cmdDWF.Tag)
-                            m_IDsAdded.Add(ID1)
+                            groupId = InsertProject("Ansichten", neueRKVId, "z", "Ansichten", m_PID, FMSClassIds.Ansicht, neueRKVId, cmdDWF.Tag)
+                            m_IDsAdded.Add(groupId)
                         End If
 
-                        id = InsertProject(name, rkvkey, name, rkvkey, ID1, FMSClassIds.Ansicht, rkvkey, cmdDWF.Tag)
+                        id = InsertProject(name, rkvkey, name, rkvkey, groupId, FMSClassIds.Ansicht, rkvkey, cmdDWF.Tag)
                         m_IDsAdded.Add(id)
 
 
@@ -201,12 +201,12 @@ Public Class FAddEintrag
                         ' All whole floor plans of a site share one group made of the first six
                         ' characters plus "-GES". Example: 123456-000-GES goes under 123456-GES.
                         Dim neueRKVId As String = Strings.Left(rkvkey, 6) + "-GES"
-                        ID1 = IDFromRKVId(neueRKVId, m_datasource)
-                        If ID1 <= 0 Then
-                            ID1 = InsertProject("Gesamte Grundrisse", neueRKVId, "zz", "Gesamte Grundrisse", m_PID, FMSClassIds.Gesamte_Grundrisse, neueRKVId, cmdDWF.Tag)
-                            m_IDsAdded.Add(ID1)
+                        groupId = IDFromRKVId(neueRKVId, m_datasource)
+                        If groupId <= 0 Then
+                            groupId = InsertProject("Gesamte Grundrisse", neueRKVId, "zz", "Gesamte Grundrisse", m_PID, FMSClassIds.Gesamte_Grundrisse, neueRKVId, cmdDWF.Tag)
+                            m_IDsAdded.Add(groupId)
                         End If
-                        id = InsertProject(name, rkvkey, name, rkvkey, ID1, FMSClassIds.Gesamte_Grundrisse, rkvkey, cmdDWF.Tag)
+                        id = InsertProject(name, rkvkey, name, rkvkey, groupId, FMSClassIds.Gesamte_Grundrisse, rkvkey, cmdDWF.Tag)
                         m_IDsAdded.Add(id)
 
                     Case FMSClassIds.Allgemeiner_Planknoten, FMSClassIds.Allgemeiner_Plan
@@ -216,13 +216,13 @@ Public Class FAddEintrag
                     Case FMSClassIds.Schnitt
                         ' Same grouping as for views, e.g. 123456-S11 goes under 123456-S00.
                         Dim neueRKVId As String = Strings.Left(rkvkey, rkvkey.Length - 2) + "00"
-                        ID1 = IDFromRKVId(neueRKVId, m_datasource)
-                        If ID1 <= 0 Then
-                            ID1 = InsertProject("Schnitte", neueRKVId, "z", "Schnitte", m_PID, FMSClassIds.Schnitt, neueRKVId, cmdDWF.Tag)
-                            m_IDsAdded.Add(ID1)
+                        groupId = IDFromRKVId(neueRKVId, m_datasource)
+                        If groupId <= 0 Then
+                            groupId = InsertProject("Schnitte", neueRKVId, "z", "Schnitte", m_PID, FMSClassIds.Schnitt, neueRKVId, cmdDWF.Tag)
+                            m_IDsAdded.Add(groupId)
                         End If
 
-                        id = InsertProject(name, rkvkey, name, rkvkey, ID1, FMSClassIds.Schnitt, rkvkey, cmdDWF.Tag)
+                        id = InsertProject(name, rkvkey, name, rkvkey, groupId, FMSClassIds.Schnitt, rkvkey, cmdDWF.Tag)
                         m_IDsAdded.Add(id)
 
                     Case FMSClassIds.Aussenanlageplan
@@ -250,18 +250,18 @@ Public Class FAddEintrag
                         Dim anzParam As Integer = CInt(Me.numAnz.Value)
                         If Me.chk10erSchritte.Checked Then 'zb. 090,100,110
                             addParam = 10
-                            ' Appending a zero multiplies the count by ten, so with step 10 the
-                            ' loop still yields numAnz entries. Example: a count of 3 becomes 30,
+                            ' The count is multiplied by ten, so with step 10 the loop still
+                            ' yields numAnz entries. Example: a count of 3 becomes 30,
                             ' i runs 1, 11, 21, and 0, 10 and 20 are added to the starting floor
                             ' number.
-                            anzParam = CInt(CStr(anzParam) + CStr(0))
+                            anzParam *= 10
                         End If
                         ' The first 11 characters are the building prefix, e.g. "123456-123-" in
                         ' "123456-123-090", which leaves "090" as the floor number. A text shorter
                         ' than 11 characters throws here.
                         Dim RKVId As String = Me.cmbRKVId.Text.Substring(11)
                         Dim IsNum As Boolean = IsNumeric(RKVId)
-                        Dim neueRKVId As String = String.Empty
+                        Dim neueRKVId As String
                         Dim neueDwfPath As String = CStr(Me.cmdDWF.Tag)
 
                         If IsNum Then
@@ -288,7 +288,7 @@ Public Class FAddEintrag
 
     Private Sub InsertGeschossplan(ByVal dwf As String, ByVal newRkvKey As String, ByVal nameSort As String)
         Try
-            Dim tmp As Integer = IDFromRKVId(newRkvKey, m_datasource)
+            Dim existingId As Integer = IDFromRKVId(newRkvKey, m_datasource)
 
             ' If the chosen DWF is named after the typed RKV-Id, each generated floor gets a file
             ' named after its own key. Example: ...\123456-123-090.dwf becomes
@@ -300,7 +300,7 @@ Public Class FAddEintrag
 
             ' Floors whose key already exists are skipped without a message. A batch can therefore
             ' overlap existing floors, and only the gaps are inserted.
-            If tmp <= 0 Then
+            If existingId <= 0 Then
                 Dim planName As String = GeschossName(newRkvKey, Me.chk10erSchritte.Checked)
                 Dim id As Integer = InsertProject(planName, newRkvKey, nameSort, newRkvKey, m_PID, FMSClassIds.Geschossplan, newRkvKey, dwf)
                 m_IDsAdded.Add(id)
@@ -324,49 +324,49 @@ Public Class FAddEintrag
                 ' The duplicate check runs only when the key changed. The comparison ignores case,
                 ' so a change of case alone is not checked.
                 If m_EditRow("RKV_KEY").ToString.ToLower <> Me.cmbRKVId.Text.ToLower Then
-                    Dim tmp As Integer = IDFromRKVId(rkvkey, m_datasource)
-                    If tmp > 0 Then
+                    Dim existingId As Integer = IDFromRKVId(rkvkey, m_datasource)
+                    If existingId > 0 Then
                         MsgBox("RKV-Id bereits vorhanden!", MsgBoxStyle.Exclamation, "Speichern...")
                         Return
                     End If
                 End If
 
-                Dim edID As Integer = CInt(m_EditRow("ID"))
+                Dim editId As Integer = CInt(m_EditRow("ID"))
                 Select Case SelectedClassId
                     Case FMSClassIds.Ansicht
-                        id = UpdateProject(name, rkvkey, namesort, rkvkey, edID, FMSClassIds.Ansicht, rkvkey, DWF)
+                        id = UpdateProject(name, rkvkey, namesort, rkvkey, editId, FMSClassIds.Ansicht, rkvkey, DWF)
                         m_IDsAdded.Add(id)
 
                     Case FMSClassIds.Gesamte_Grundrisse
-                        id = UpdateProject(name, rkvkey, namesort, rkvkey, edID, FMSClassIds.Gesamte_Grundrisse, rkvkey, DWF)
+                        id = UpdateProject(name, rkvkey, namesort, rkvkey, editId, FMSClassIds.Gesamte_Grundrisse, rkvkey, DWF)
                         m_IDsAdded.Add(id)
 
                     Case FMSClassIds.Allgemeiner_Planknoten
-                        id = UpdateProject(name, rkvkey, namesort, rkvkey, edID, FMSClassIds.Allgemeiner_Planknoten, rkvkey, DWF)
+                        id = UpdateProject(name, rkvkey, namesort, rkvkey, editId, FMSClassIds.Allgemeiner_Planknoten, rkvkey, DWF)
                         m_IDsAdded.Add(id)
 
                     Case FMSClassIds.Schnitt
-                        id = UpdateProject(name, rkvkey, namesort, rkvkey, edID, FMSClassIds.Schnitt, rkvkey, DWF)
+                        id = UpdateProject(name, rkvkey, namesort, rkvkey, editId, FMSClassIds.Schnitt, rkvkey, DWF)
                         m_IDsAdded.Add(id)
 
                     Case FMSClassIds.Aussenanlageplan
-                        id = UpdateProject(name, rkvkey, "0", rkvkey, edID, FMSClassIds.Aussenanlageplan, rkvkey, DWF)
+                        id = UpdateProject(name, rkvkey, "0", rkvkey, editId, FMSClassIds.Aussenanlageplan, rkvkey, DWF)
                         m_IDsAdded.Add(id)
 
                     Case FMSClassIds.Liegenschaft
-                        id = UpdateProject(name, rkvkey, namesort, rkvkey, edID, FMSClassIds.Liegenschaft, rkvkey, DWF)
+                        id = UpdateProject(name, rkvkey, namesort, rkvkey, editId, FMSClassIds.Liegenschaft, rkvkey, DWF)
                         m_IDsAdded.Add(id)
 
                     Case FMSClassIds.Objekt
-                        id = UpdateProject(name, rkvkey, namesort, rkvkey, edID, FMSClassIds.Objekt, rkvkey, DWF)
+                        id = UpdateProject(name, rkvkey, namesort, rkvkey, editId, FMSClassIds.Objekt, rkvkey, DWF)
                         m_IDsAdded.Add(id)
 
                     Case FMSClassIds.Org_Knoten
-                        id = UpdateProject(name, name, namesort, name, edID, FMSClassIds.Org_Knoten, name, DWF)
+                        id = UpdateProject(name, name, namesort, name, editId, FMSClassIds.Org_Knoten, name, DWF)
                         m_IDsAdded.Add(id)
 
                     Case FMSClassIds.Geschossplan, FMSClassIds.Allgemeiner_Plan
-                        id = UpdateProject(name, rkvkey, namesort, rkvkey, edID, SelectedClassId, rkvkey, DWF)
+                        id = UpdateProject(name, rkvkey, namesort, rkvkey, editId, SelectedClassId, rkvkey, DWF)
                         m_IDsAdded.Add(id)
 
                 End Select
@@ -422,7 +422,7 @@ Public Class FAddEintrag
         Me.Close()
     End Sub
 
-    Private Sub tbName_KeyPress(sender As Object, e As KeyPressEventArgs) Handles cmbName.KeyPress
+    Private Sub cmbName_KeyPress(sender As Object, e As KeyPressEventArgs) Handles cmbName.KeyPress
     End Sub
 
     Private Sub tbName2_Leave(sender As Object, e As EventArgs)
@@ -448,7 +448,7 @@ Public Class FAddEintrag
     ''' Controls that belong only to floor plans are hidden first, so they do not stay visible after
     ''' switching to another class.
     ''' </summary>
-    Private Sub cbUnterschied_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cmbClassId.SelectedIndexChanged
+    Private Sub cmbClassId_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cmbClassId.SelectedIndexChanged
         Me.numAnz.Visible = False
         Me.lblAnz.Visible = False
         Me.chk10erSchritte.Visible = False
@@ -700,8 +700,8 @@ Public Class FAddEintrag
             param(7) = datasource.GetNewParameter("dwf", IIf(DWF = String.Empty, DBNull.Value, DWF))
 
             If checkRKVKey Then
-                Dim rkv As String = datasource.GetValue("select ID from fmsproject where RKV_KEY = '" & Replace(RKVId, "'", "''") & "'")
-                If rkv IsNot Nothing Then
+                Dim existingId As String = datasource.GetValue("select ID from fmsproject where RKV_KEY = '" & Replace(RKVId, "'", "''") & "'")
+                If existingId IsNot Nothing Then
                     insert = False
                 End If
             End If
@@ -788,7 +788,7 @@ Public Class FAddEintrag
     ''' </summary>
     Private Function GetRowFromID(ID As Integer, Optional Parent As Boolean = False) As DataRow
         Try
-            Return CType(m_datasource.RunQuery("SELECT * FROM fmsProject WHERE " & IIf(Parent, "ParentId=", "ID=") & ID), DataTable).Rows(0)
+            Return m_datasource.RunQuery("SELECT * FROM fmsProject WHERE " & IIf(Parent, "ParentId=", "ID=") & ID).Rows(0)
         Catch ex As Exception
             Return Nothing
         End Try
@@ -814,16 +814,16 @@ Public Class FAddEintrag
                                 ' In 10er mode the distance from 100 loses its last digit: 110
                                 ' gives "1. OG" and 125 gives "2. OG". A distance below 10, such
                                 ' as 105, leaves only ". OG".
-                                Dim tmp As String = CStr(CInt(cols(2)) - 100)
-                                Return tmp.Substring(0, tmp.Length - 1) & ". OG"
+                                Dim distance As String = CStr(CInt(cols(2)) - 100)
+                                Return distance.Substring(0, distance.Length - 1) & ". OG"
                             End If
                         Case Else
                             If Not Schritte10er Then
                                 Return (100 - CInt(cols(2))) & ". UG"
                             Else
                                 ' Example: 090 is 10 below ground, which gives "1. UG".
-                                Dim tmp As String = CStr((100 - CInt(cols(2))))
-                                Return tmp.Substring(0, tmp.Length - 1) & ". UG"
+                                Dim distance As String = CStr((100 - CInt(cols(2))))
+                                Return distance.Substring(0, distance.Length - 1) & ". UG"
                             End If
                     End Select
                 Else
@@ -848,21 +848,21 @@ Public Class FAddEintrag
             If Base <> String.Empty Then
                 command = command & " and Left(rkv_key," & Base.Length & ")='" & Replace(Base, "'", "''") & "' "
             End If
-            Dim id As Object = m_datasource.GetValue(command)
-            Dim idStrg As String = id.ToString
+            Dim maxKey As Object = m_datasource.GetValue(command)
+            Dim maxKeyText As String = maxKey.ToString
             ' The lengths match the key shapes: 6 is a site "123456", 10 is a building
             ' "123456-123", 14 is a floor "123456-123-100". Examples: 000123 gives 000124,
             ' 123456-007 gives 123456-008, 123456-123-103 gives 123456-123-104.
-            Select Case idStrg.Length
+            Select Case maxKeyText.Length
                 Case 6
                     'Liegenschaft 000000-999999
-                    Return Format(Val(id) + 1, "000000")
+                    Return Format(Val(maxKey) + 1, "000000")
                 Case 10
                     'Objekt 001-999
-                    Return Strings.Left(CStr(id), 6) & "-" & Format(Val(Strings.Right(CStr(id), 3)) + 1, "000")
+                    Return Strings.Left(CStr(maxKey), 6) & "-" & Format(Val(Strings.Right(CStr(maxKey), 3)) + 1, "000")
                 Case 14
                     'Geschossplan 100-999
-                    Return Strings.Left(CStr(id), 10) & "-" & Format(Val(Strings.Right(CStr(id), 3)) + 1, "000")
+                    Return Strings.Left(CStr(maxKey), 10) & "-" & Format(Val(Strings.Right(CStr(maxKey), 3)) + 1, "000")
                 ' Length 0 means no key matched. The first site is then 000000, the first building
                 ' 001, and the first floor 100, which GeschossName shows as "EG".
                 Case 0
@@ -942,13 +942,13 @@ Public Class FAddEintrag
         Dim neueRKVId As String = rkvId.Substring(0, 11) & Format(Val(Strings.Right(rkvId, 3)), "000")
 
         'check if geschoss vorhanden
-        Dim tmp As Integer = IDFromRKVId(neueRKVId, datasource)
+        Dim existingId As Integer = IDFromRKVId(neueRKVId, datasource)
         Dim neueDwfPath As String = dwf
         If Strings.Right(neueDwfPath, rkvId.Length + 4).ToLower = rkvId.ToLower & ".dwf" Then
             neueDwfPath = Strings.Left(neueDwfPath, neueDwfPath.Length - rkvId.Length - 4) + neueRKVId & ".dwf"
         End If
 
-        If tmp <= 0 Then
+        If existingId <= 0 Then
             ' checkRKVKey repeats the existence check inside InsertProject before inserting.
             FAddEintrag.InsertProject(FAddEintrag.GeschossName(neueRKVId, False), neueRKVId, neueRKVId, neueRKVId, pID, FMSClassIds.Geschossplan, neueRKVId, neueDwfPath, datasource, True)
         End If
