@@ -2,9 +2,9 @@ Public Class ComboItem
     Public Value As String
     Public Key As Integer
 
-    Public Sub New(V As String, K As Integer)
-        Value = V
-        Key = K
+    Public Sub New(value As String, key As Integer)
+        Me.Value = value
+        Me.Key = key
     End Sub
 
     ''' <summary>

@@ -77,7 +77,7 @@ Public Class FVorlagen
     End Sub
 
     Private Sub m_Vorlagen_RowDeleted(sender As Object, e As System.Data.DataRowChangeEventArgs) Handles m_Vorlagen.RowDeleted
-        Dim strSql As Object
+        Dim strSql As String
         ' The row is already deleted here, so its Id can only be read from the Original version.
         strSql = "DELETE FROM fmsProjectTemplate WHERE Id = " & e.Row("Id", DataRowVersion.Original)
         m_ds.ExcecuteNonQuery(strSql)
@@ -94,16 +94,13 @@ Public Class FVorlagen
 
         Dim iumgr As TORTERIO.BLL.InsertUpateManager = New TORTERIO.BLL.InsertUpateManager(m_ds, "fmsProjectTemplate")
 
-        Dim nodeId As Object = dr("NodeID")
-        If m_NodeId <> -1 Then nodeId = m_NodeId
-
         iumgr.AddDataParameter("Name", dr("Name"))
         iumgr.AddDataParameter("ClassId", If(IsDBNull(dr("ClassId")), DBNull.Value, dr("ClassId")))
         iumgr.AddDataParameter("Expression", dr("Expression"))
         ' Null check boxes are saved as False.
         iumgr.AddDataParameter("IsEnabled", If(IsDBNull(dr("IsEnabled")), False, dr("IsEnabled")))
         iumgr.AddDataParameter("Icon", dr("Icon"), DbType.Binary)
-        iumgr.AddDataParameter("NodeId", If(IsDBNull(m_NodeId), DBNull.Value, m_NodeId))
+        iumgr.AddDataParameter("NodeId", m_NodeId)
         iumgr.AddDataParameter("SORT", dr("SORT"))
         iumgr.AddDataParameter("IsVorlage", If(IsDBNull(dr("IsVorlage")), False, dr("IsVorlage")))
 

@@ -23,19 +23,19 @@ Partial Class ucLabelTextbox
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(ucLabelTextbox))
-        Me.Label1 = New System.Windows.Forms.Label()
+        Me.lblEintrag = New System.Windows.Forms.Label()
         Me.txtvalue = New System.Windows.Forms.TextBox()
         Me.lbdel = New System.Windows.Forms.Label()
         Me.SuspendLayout()
         '
-        'Label1
+        'lblEintrag
         '
-        Me.Label1.AutoSize = True
-        Me.Label1.Location = New System.Drawing.Point(3, 5)
-        Me.Label1.Name = "Label1"
-        Me.Label1.Size = New System.Drawing.Size(39, 13)
-        Me.Label1.TabIndex = 0
-        Me.Label1.Text = "Label1"
+        Me.lblEintrag.AutoSize = True
+        Me.lblEintrag.Location = New System.Drawing.Point(3, 5)
+        Me.lblEintrag.Name = "lblEintrag"
+        Me.lblEintrag.Size = New System.Drawing.Size(39, 13)
+        Me.lblEintrag.TabIndex = 0
+        Me.lblEintrag.Text = "lblEintrag"
         '
         'txtvalue
         '
@@ -60,7 +60,7 @@ Partial Class ucLabelTextbox
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.Controls.Add(Me.lbdel)
         Me.Controls.Add(Me.txtvalue)
-        Me.Controls.Add(Me.Label1)
+        Me.Controls.Add(Me.lblEintrag)
         Me.Name = "ucLabelTextbox"
         Me.Size = New System.Drawing.Size(262, 22)
         Me.ResumeLayout(False)
@@ -68,7 +68,7 @@ Partial Class ucLabelTextbox
 
     End Sub
 
-    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents lblEintrag As System.Windows.Forms.Label
     Friend WithEvents txtvalue As System.Windows.Forms.TextBox
     Friend WithEvents lbdel As System.Windows.Forms.Label
 

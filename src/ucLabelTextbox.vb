@@ -6,7 +6,7 @@ Public Class ucLabelTextbox
         ' Dieser Aufruf ist für den Designer erforderlich.
         InitializeComponent()
 
-        Label1.Text = eintrag
+        lblEintrag.Text = eintrag
         txtvalue.Width = tbSize
 
         txtvalue.Left = txtSize
@@ -16,10 +16,10 @@ Public Class ucLabelTextbox
 
     End Sub
 
-    Private Sub Label2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lbdel.Click
+    Private Sub lbdel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lbdel.Click
         RaiseEvent RemoveControl(Me, EventArgs.Empty)
     End Sub
-    Private Sub keypressEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtvalue.KeyPress
+    Private Sub txtvalue_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtvalue.KeyPress
         ' Enter arrives here as a carriage return character.
         If e.KeyChar = vbCr Then
             RaiseEvent StartSearch(Me, EventArgs.Empty)
