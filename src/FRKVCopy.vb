@@ -10,7 +10,6 @@ Imports System.Windows.Forms.Form
 Public Class FRKVCopy
 
     Private m_LiegDirs As New Dictionary(Of String, DirectoryInfo)
-    Private m_DWFNames As New Dictionary(Of String, String)
     Private m_ds As TORTERIO.XMLStructure.TORTERIODataSource
     Private Shared m_FormFRKVCopy As FRKVCopy
     Private Shared m_ExportWatcher As FileSystemWatcher
@@ -32,11 +31,11 @@ Public Class FRKVCopy
 
     Private Sub FRKVCopy_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Führt SP am Editor aus ?
-        Dim SPbeforeCopy As String = PropertyService.Get(Of String)("RKVView.FMSTree.ExecuteSPBeforeRKVCopy", "")
-        If SPbeforeCopy <> String.Empty Then
+        Dim procedureBeforeCopy As String = PropertyService.Get(Of String)("RKVView.FMSTree.ExecuteSPBeforeRKVCopy", "")
+        If procedureBeforeCopy <> String.Empty Then
             Try
                 ' A failing procedure is reported, but the form still loads.
-                m_ds.ExcecuteProcedure(SPbeforeCopy)
+                m_ds.ExcecuteProcedure(procedureBeforeCopy)
             Catch Ex As Exception
                 ShowError(GetType(FRKVCopy), "Fehler beim Ausführen der gespeicherten Prozedur.", Ex)
             End Try
@@ -197,14 +196,14 @@ Public Class FRKVCopy
 
     Private Sub cmdCopy_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCopy.Click
         If Me.lstFiles.Items.Count > 0 Then
-            Dim Err As Boolean = False
+            Dim hasError As Boolean = False
             ' Liste zum Löschen der Items
-            Dim li As New ArrayList()
+            Dim copiedItems As New ArrayList()
 
             ' status des kopierens seiten
-            Dim m_fileCopied As Boolean = False
+            Dim fileCopied As Boolean = False
             ' pfade, die bereits kopiert wurden
-            Dim m_copyDirs As New List(Of String)
+            Dim copiedDirs As New List(Of String)
 
             ' Kopieren....
             For Each l As ListViewItem In Me.lstFiles.Items
@@ -212,28 +211,28 @@ Public Class FRKVCopy
                 If l.SubItems(1).Text = String.Empty Then
                     ' Files without a target stay in the list and make the run report an error.
                     l.ImageKey = "Critical"
-                    Err = True
+                    hasError = True
                     Continue For
                 End If
                 Try
                     Dim sourcePath As String = l.Tag
                     Dim destPath As String = Path.Combine(l.SubItems(1).Text, Path.GetFileName(sourcePath))
                     ' Pfade ermitteln
-                    Dim m_SourceDir As String = Path.GetDirectoryName(sourcePath)
-                    Dim m_DestDir As String = Path.GetDirectoryName(destPath)
+                    Dim sourceDir As String = Path.GetDirectoryName(sourcePath)
+                    Dim destDir As String = Path.GetDirectoryName(destPath)
 
                     ' Historisieren
                     Try
                         ' Only the first file from each source directory triggers a history copy.
                         ' The whole source folder is copied into a timestamped DWFHistorie folder
                         ' under that file's target, before any file is moved.
-                        If m_fileCopied = False Or Not m_copyDirs.Contains(m_SourceDir) Then
-                            Dim sourceHistPath As String = Path.Combine(m_DestDir, "DWFHistorie\" & _
+                        If fileCopied = False Or Not copiedDirs.Contains(sourceDir) Then
+                            Dim sourceHistPath As String = Path.Combine(destDir, "DWFHistorie\" & _
                                                               l.Text.ToString.Substring(0, 6) & "_" & _
                                                               FMCommon.ToX14Date(Now))
-                            FMCommon.DirectoryCopy(m_SourceDir, sourceHistPath, False)
-                            m_fileCopied = True
-                            m_copyDirs.Add(m_SourceDir)
+                            FMCommon.DirectoryCopy(sourceDir, sourceHistPath, False)
+                            fileCopied = True
+                            copiedDirs.Add(sourceDir)
                         End If
                     Catch ex As Exception
                         MsgBox("Fehler bei der Historiesierung der DWF-Dateien " & ex.Message, MsgBoxStyle.Information)
@@ -252,18 +251,18 @@ Public Class FRKVCopy
                     l.ImageKey = "OK"
                     ' Items are collected and removed after the loop, because removing them while
                     ' For Each runs over Items breaks the enumeration.
-                    li.Add(l)
+                    copiedItems.Add(l)
                 Catch ex As Exception
                     l.ImageKey = "Critical"
-                    Err = True
+                    hasError = True
                 End Try
 
             Next
             ' Entfernen 
-            For i As Integer = 0 To li.Count - 1
-                Me.lstFiles.Items.Remove(li.Item(i))
+            For i As Integer = 0 To copiedItems.Count - 1
+                Me.lstFiles.Items.Remove(copiedItems.Item(i))
             Next
-            If Err Then
+            If hasError Then
                 MsgBox("Ein oder mehrere Fehler beim Übernehmen auf die FMS Struktur!", MsgBoxStyle.Exclamation)
             Else
                 MsgBox("Übernahme erfolgreich durchgeführt!", MsgBoxStyle.Information, "RKV Übernahme...")
