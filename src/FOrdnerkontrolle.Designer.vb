@@ -29,7 +29,7 @@ Partial Class FOrdnerkontrolle
         Dim DataGridViewCellStyle4 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
         Me.FlowLayoutPanel1 = New System.Windows.Forms.FlowLayoutPanel()
         Me.cmdClose = New System.Windows.Forms.Button()
-        Me.cmdAgleich = New System.Windows.Forms.Button()
+        Me.cmdAbgleich = New System.Windows.Forms.Button()
         Me.dgStammdaten = New TORTERIO.TORTERIO_DataGridView()
         Me.DataGridFilterBox1 = New TORTERIO.DataGridFilterBox()
         Me.lbAnzahl = New System.Windows.Forms.Label()
@@ -45,7 +45,7 @@ Partial Class FOrdnerkontrolle
         Me.FlowLayoutPanel1.Anchor = CType(((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left) _
             Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.FlowLayoutPanel1.Controls.Add(Me.cmdClose)
-        Me.FlowLayoutPanel1.Controls.Add(Me.cmdAgleich)
+        Me.FlowLayoutPanel1.Controls.Add(Me.cmdAbgleich)
         Me.FlowLayoutPanel1.FlowDirection = System.Windows.Forms.FlowDirection.RightToLeft
         Me.FlowLayoutPanel1.Location = New System.Drawing.Point(140, 448)
         Me.FlowLayoutPanel1.Margin = New System.Windows.Forms.Padding(0)
@@ -66,17 +66,17 @@ Partial Class FOrdnerkontrolle
         Me.cmdClose.TextAlign = System.Drawing.ContentAlignment.MiddleRight
         Me.cmdClose.UseVisualStyleBackColor = True
         '
-        'cmdAgleich
+        'cmdAbgleich
         '
-        Me.cmdAgleich.Enabled = False
-        Me.cmdAgleich.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
-        Me.cmdAgleich.Location = New System.Drawing.Point(316, 3)
-        Me.cmdAgleich.Name = "cmdAgleich"
-        Me.cmdAgleich.Size = New System.Drawing.Size(108, 23)
-        Me.cmdAgleich.TabIndex = 2
-        Me.cmdAgleich.Text = "Ordner abgleichen"
-        Me.cmdAgleich.TextAlign = System.Drawing.ContentAlignment.MiddleRight
-        Me.cmdAgleich.UseVisualStyleBackColor = True
+        Me.cmdAbgleich.Enabled = False
+        Me.cmdAbgleich.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.cmdAbgleich.Location = New System.Drawing.Point(316, 3)
+        Me.cmdAbgleich.Name = "cmdAbgleich"
+        Me.cmdAbgleich.Size = New System.Drawing.Size(108, 23)
+        Me.cmdAbgleich.TabIndex = 2
+        Me.cmdAbgleich.Text = "Ordner abgleichen"
+        Me.cmdAbgleich.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        Me.cmdAbgleich.UseVisualStyleBackColor = True
         '
         'dgStammdaten
         '
@@ -192,7 +192,7 @@ Partial Class FOrdnerkontrolle
     End Sub
     Friend WithEvents FlowLayoutPanel1 As System.Windows.Forms.FlowLayoutPanel
     Friend WithEvents cmdClose As System.Windows.Forms.Button
-    Friend WithEvents cmdAgleich As System.Windows.Forms.Button
+    Friend WithEvents cmdAbgleich As System.Windows.Forms.Button
     Friend WithEvents dgStammdaten As TORTERIO.TORTERIO_DataGridView
     Friend WithEvents DataGridFilterBox1 As TORTERIO.DataGridFilterBox
     Friend WithEvents lbAnzahl As System.Windows.Forms.Label

@@ -89,7 +89,7 @@ Public Class FOrdnerkontrolle
 
     Private Sub dgStammdaten_CellValueChanged(sender As Object, e As DataGridViewCellEventArgs) Handles dgStammdaten.CellValueChanged
         ' Any value change enables the button, including unticking the last box.
-        cmdAgleich.Enabled = True
+        cmdAbgleich.Enabled = True
     End Sub
 
 
@@ -97,25 +97,25 @@ Public Class FOrdnerkontrolle
         Dim path As Object = pluginManager.QueryInformation(rkvKey, "FMS Baum", "ThemeReportFiles")
         If path Is Nothing Then Return
 
-        Dim dirStrukt As String() = Directory.GetDirectories(CStr(path), Infrastructure_Settings.Setting_FOLDER_PLANARCHIV)
+        Dim archiveDirs As String() = Directory.GetDirectories(CStr(path), Infrastructure_Settings.Setting_FOLDER_PLANARCHIV)
         ' An existing archive folder stops everything, so missing subfolders inside it are never
         ' added by this method.
-        If dirStrukt.Length > 0 Then Return
+        If archiveDirs.Length > 0 Then Return
 
-        Dim strPAbasis As String = System.IO.Path.Combine(path.ToString(), Infrastructure_Settings.Setting_FOLDER_PLANARCHIV)
+        Dim planArchivPath As String = System.IO.Path.Combine(path.ToString(), Infrastructure_Settings.Setting_FOLDER_PLANARCHIV)
         ' CreateDirectory also creates missing parent folders, so this first call creates the
         ' archive folder itself.
-        If Not Directory.Exists(System.IO.Path.Combine(strPAbasis, Infrastructure_Settings.Setting_FOLDER_BESTANDSPLAENE)) Then
-            Directory.CreateDirectory(System.IO.Path.Combine(strPAbasis, Infrastructure_Settings.Setting_FOLDER_BESTANDSPLAENE))
+        If Not Directory.Exists(System.IO.Path.Combine(planArchivPath, Infrastructure_Settings.Setting_FOLDER_BESTANDSPLAENE)) Then
+            Directory.CreateDirectory(System.IO.Path.Combine(planArchivPath, Infrastructure_Settings.Setting_FOLDER_BESTANDSPLAENE))
         End If
-        If Not Directory.Exists(System.IO.Path.Combine(strPAbasis, Infrastructure_Settings.Setting_FOLDER_BRANDSCHUTZPLAENE)) Then
-            Directory.CreateDirectory(System.IO.Path.Combine(strPAbasis, Infrastructure_Settings.Setting_FOLDER_BRANDSCHUTZPLAENE))
+        If Not Directory.Exists(System.IO.Path.Combine(planArchivPath, Infrastructure_Settings.Setting_FOLDER_BRANDSCHUTZPLAENE)) Then
+            Directory.CreateDirectory(System.IO.Path.Combine(planArchivPath, Infrastructure_Settings.Setting_FOLDER_BRANDSCHUTZPLAENE))
         End If
-        If Not Directory.Exists(System.IO.Path.Combine(strPAbasis, Infrastructure_Settings.Setting_FOLDER_PROJEKTSPLAENE)) Then
-            Directory.CreateDirectory(System.IO.Path.Combine(strPAbasis, Infrastructure_Settings.Setting_FOLDER_PROJEKTSPLAENE))
+        If Not Directory.Exists(System.IO.Path.Combine(planArchivPath, Infrastructure_Settings.Setting_FOLDER_PROJEKTSPLAENE)) Then
+            Directory.CreateDirectory(System.IO.Path.Combine(planArchivPath, Infrastructure_Settings.Setting_FOLDER_PROJEKTSPLAENE))
         End If
-        If Not Directory.Exists(System.IO.Path.Combine(strPAbasis, Infrastructure_Settings.Setting_FOLDER_SCANPLAENE)) Then
-            Directory.CreateDirectory(System.IO.Path.Combine(strPAbasis, Infrastructure_Settings.Setting_FOLDER_SCANPLAENE))
+        If Not Directory.Exists(System.IO.Path.Combine(planArchivPath, Infrastructure_Settings.Setting_FOLDER_SCANPLAENE)) Then
+            Directory.CreateDirectory(System.IO.Path.Combine(planArchivPath, Infrastructure_Settings.Setting_FOLDER_SCANPLAENE))
         End If
     End Sub
 
@@ -124,21 +124,21 @@ Public Class FOrdnerkontrolle
         ' folder that does not exist.
         If path Is Nothing OrElse Not Directory.Exists(path) Then Return
 
-        Dim dirStrukt As String() = Directory.GetDirectories(path, Infrastructure_Settings.Setting_FOLDER_PLANARCHIV)
-        If dirStrukt.Length > 0 Then Return
+        Dim archiveDirs As String() = Directory.GetDirectories(path, Infrastructure_Settings.Setting_FOLDER_PLANARCHIV)
+        If archiveDirs.Length > 0 Then Return
 
-        Dim strPAbasis As String = System.IO.Path.Combine(path.ToString(), Infrastructure_Settings.Setting_FOLDER_PLANARCHIV)
-        If Not Directory.Exists(System.IO.Path.Combine(strPAbasis, Infrastructure_Settings.Setting_FOLDER_BESTANDSPLAENE)) Then
-            Directory.CreateDirectory(System.IO.Path.Combine(strPAbasis, Infrastructure_Settings.Setting_FOLDER_BESTANDSPLAENE))
+        Dim planArchivPath As String = System.IO.Path.Combine(path.ToString(), Infrastructure_Settings.Setting_FOLDER_PLANARCHIV)
+        If Not Directory.Exists(System.IO.Path.Combine(planArchivPath, Infrastructure_Settings.Setting_FOLDER_BESTANDSPLAENE)) Then
+            Directory.CreateDirectory(System.IO.Path.Combine(planArchivPath, Infrastructure_Settings.Setting_FOLDER_BESTANDSPLAENE))
         End If
-        If Not Directory.Exists(System.IO.Path.Combine(strPAbasis, Infrastructure_Settings.Setting_FOLDER_BRANDSCHUTZPLAENE)) Then
-            Directory.CreateDirectory(System.IO.Path.Combine(strPAbasis, Infrastructure_Settings.Setting_FOLDER_BRANDSCHUTZPLAENE))
+        If Not Directory.Exists(System.IO.Path.Combine(planArchivPath, Infrastructure_Settings.Setting_FOLDER_BRANDSCHUTZPLAENE)) Then
+            Directory.CreateDirectory(System.IO.Path.Combine(planArchivPath, Infrastructure_Settings.Setting_FOLDER_BRANDSCHUTZPLAENE))
         End If
-        If Not Directory.Exists(System.IO.Path.Combine(strPAbasis, Infrastructure_Settings.Setting_FOLDER_PROJEKTSPLAENE)) Then
-            Directory.CreateDirectory(System.IO.Path.Combine(strPAbasis, Infrastructure_Settings.Setting_FOLDER_PROJEKTSPLAENE))
+        If Not Directory.Exists(System.IO.Path.Combine(planArchivPath, Infrastructure_Settings.Setting_FOLDER_PROJEKTSPLAENE)) Then
+            Directory.CreateDirectory(System.IO.Path.Combine(planArchivPath, Infrastructure_Settings.Setting_FOLDER_PROJEKTSPLAENE))
         End If
-        If Not Directory.Exists(System.IO.Path.Combine(strPAbasis, Infrastructure_Settings.Setting_FOLDER_SCANPLAENE)) Then
-            Directory.CreateDirectory(System.IO.Path.Combine(strPAbasis, Infrastructure_Settings.Setting_FOLDER_SCANPLAENE))
+        If Not Directory.Exists(System.IO.Path.Combine(planArchivPath, Infrastructure_Settings.Setting_FOLDER_SCANPLAENE)) Then
+            Directory.CreateDirectory(System.IO.Path.Combine(planArchivPath, Infrastructure_Settings.Setting_FOLDER_SCANPLAENE))
         End If
     End Sub
 
@@ -158,7 +158,7 @@ Public Class FOrdnerkontrolle
 
             ' The list is not reloaded, so processed rows stay visible until the dialog is opened
             ' again.
-            Me.cmdAgleich.Enabled = False
+            Me.cmdAbgleich.Enabled = False
         Catch ex As Exception
             LogHandler.ShowError(GetType(FOrdnerkontrolle), "Fehler beim Speichern " & ex.Message, ex)
         End Try
@@ -168,7 +168,7 @@ Public Class FOrdnerkontrolle
         Close()
     End Sub
 
-    Private Sub cmdSave_Click(sender As Object, e As EventArgs) Handles cmdAgleich.Click
+    Private Sub cmdAbgleich_Click(sender As Object, e As EventArgs) Handles cmdAbgleich.Click
         Speichern()
     End Sub
 

@@ -170,10 +170,10 @@ Public Class TemplateTests
             WithDialog(Of FOrdnerkontrolle)(h, Sub() TestHost.Click(tree.tsbOrdner),
                 Sub(f)
                     Assert.Equal({"200100"}, f.dgStammdaten.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("colrkvkey").Value)).ToArray())
-                    Assert.False(f.cmdAgleich.Enabled)
+                    Assert.False(f.cmdAbgleich.Enabled)
                     f.dgStammdaten.Rows(0).Cells("colChk").Value = True
-                    Assert.True(f.cmdAgleich.Enabled)
-                    f.cmdAgleich.PerformClick()
+                    Assert.True(f.cmdAbgleich.Enabled)
+                    f.cmdAbgleich.PerformClick()
                 End Sub)
             Assert.Equal({"Wollen Sie alle fehlenden Planarchivordner mit den Unterordnern anlegen?", "Abgleich erfolgreich"}, h.Messages)
             Assert.Equal(4, Directory.GetDirectories(Path.Combine(h.Root, "200100_Ohne_Archiv", "PLANARCHIV")).Length)
