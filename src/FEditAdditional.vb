@@ -1,7 +1,6 @@
 Public Class FEditAdditional
     Dim m_ds As TORTERIO.XMLStructure.TORTERIODataSource
     Dim m_dt As Data.DataTable
-    Private m_viewDt As Data.DataTable
     Private m_layerId As String
 
     Sub New(ds As TORTERIO.XMLStructure.TORTERIODataSource, layerId As String)
@@ -82,7 +81,7 @@ Public Class FEditAdditional
     ''' This is bound to CellClick, so it runs for any click in the grid. Only the delete column
     ''' with a real row index acts.
     ''' </summary>
-    Private Sub dgAdditional_CellContentClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgAdditional.CellClick
+    Private Sub dgAdditional_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgAdditional.CellClick
         If e.ColumnIndex = dgAdditional.Columns("colDelete").Index AndAlso e.RowIndex >= 0 Then
             Dim rowIdObject As Object = dgAdditional.Rows(e.RowIndex).Cells("colRowId").Value
             Dim layerIdObject As Object = dgAdditional.Rows(e.RowIndex).Cells("colLayerId").Value
@@ -108,7 +107,7 @@ Public Class FEditAdditional
             ' keyed by that name.
             If dgAdditional.SelectedRows.Count > 0 Then
                 Dim row As DataGridViewRow = dgAdditional.SelectedRows(0)
-                Dim v_rowId As String = row.Cells("colRowId").Value.ToString()
+                Dim rowId As String = row.Cells("colRowId").Value.ToString()
                 Dim paramsDict As New Dictionary(Of String, Object)
                 For Each cell As DataGridViewCell In row.Cells
                     ' Prüfen, ob DataPropertyName nicht Nothing und nicht leer ist
@@ -118,7 +117,7 @@ Public Class FEditAdditional
                     End If
                 Next
 
-                TORTERIO.BLL.FMFmsTree.UpdateAdditionalParamsRow(m_ds, v_rowId, paramsDict)
+                TORTERIO.BLL.FMFmsTree.UpdateAdditionalParamsRow(m_ds, rowId, paramsDict)
                 MsgBox("Der zugewiesener Parameter wurde erfolgreich gespeichert", MsgBoxStyle.Information)
             End If
 
@@ -138,7 +137,7 @@ Public Class FEditAdditional
         End Try
     End Sub
 
-    Private Sub dgView_CellContentClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgView.CellClick
+    Private Sub dgView_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgView.CellClick
         If e.ColumnIndex = dgView.Columns("colSave").Index AndAlso e.RowIndex >= 0 Then
           Try
             Dim viewLeft As Double = dgView.Rows(e.RowIndex).Cells("colVIEW_LEFT").Value
@@ -149,7 +148,7 @@ Public Class FEditAdditional
 
             ' Empty axis strings make the centre come from the edges currently in the row, so
             ' changing only Bereich re-centres the same extent with the new range.
-            TORTERIO.BLL.FMFmsTree.UpdateAdditionalRow(m_ds, m_layerId, calculateViewDirection("", "", viewLeft, viewBottom, viewRight, viewTop, bereich))
+            TORTERIO.BLL.FMFmsTree.UpdateAdditionalRow(m_ds, m_layerId, CalculateViewExtent("", "", viewLeft, viewBottom, viewRight, viewTop, bereich))
             dgView.DataSource = TORTERIO.BLL.FMFmsTree.LoadAdditionalsViewValue(m_ds, m_layerId)
           Catch ex As Exception
             TORTERIO.LogHandler.ShowError(GetType(FEditAdditional), "Fehler beim Speichern" & ex.Message, ex)
@@ -162,7 +161,7 @@ Public Class FEditAdditional
     ''' axes. Example: left 100, right 300, bottom 50, top 150, bereich 40 gives a centre of (200,
     ''' 100) and edges 160, 60, 240, 140.
     ''' </summary>
-    Private Function calculateViewDirection(Optional xAxis As String = "", Optional yAxis As String = "",
+    Private Function CalculateViewExtent(Optional xAxis As String = "", Optional yAxis As String = "",
                                             Optional viewLeft As Double = Nothing, Optional viewBottom As Double = Nothing,
                                             Optional viewRight As Double = Nothing, Optional viewTop As Double = Nothing,
                                             Optional bereich As Double = Nothing) As Dictionary(Of String, Object)
@@ -213,8 +212,8 @@ Public Class FEditAdditional
                         Dim xAxis As String = values(0).Trim()
                         Dim yAxis As String = values(1).Trim()
 
-                        Dim viewDirections As Dictionary(Of String, Object) = calculateViewDirection(xAxis, yAxis, bereich:=dgView.Rows(0).Cells("colBereich").Value)
-                        TORTERIO.BLL.FMFmsTree.UpdateAdditionalRow(m_ds, m_layerId, viewDirections)
+                        Dim viewExtent As Dictionary(Of String, Object) = CalculateViewExtent(xAxis, yAxis, bereich:=dgView.Rows(0).Cells("colBereich").Value)
+                        TORTERIO.BLL.FMFmsTree.UpdateAdditionalRow(m_ds, m_layerId, viewExtent)
                         dgView.DataSource = TORTERIO.BLL.FMFmsTree.LoadAdditionalsViewValue(m_ds, m_layerId)
                     Else
                         MsgBox("Ungültiges Format in der Zwischenablage.", MsgBoxStyle.Information, "Fehler")

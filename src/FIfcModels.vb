@@ -71,11 +71,10 @@ Public Class FIfcModels
     ''' <summary>
     ''' Runs on any cell click. RowIndex is -1 for the header row, which is ignored.
     ''' </summary>
-    Private Sub dgIfcProjects_CellContentClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgIfcProjects.CellClick
-        Dim selRowIndex = e.RowIndex
-        If selRowIndex <> -1 Then
-            Dim ifcProjectId = dgIfcProjects.Item("dgtbcIfcProjectIDProject", selRowIndex).Value
-            Dim ifcProjectName = dgIfcProjects.Item("dgtbcNameProjects", selRowIndex).Value
+    Private Sub dgIfcProjects_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgIfcProjects.CellClick
+        If e.RowIndex <> -1 Then
+            Dim ifcProjectId = dgIfcProjects.Item("dgtbcIfcProjectIDProject", e.RowIndex).Value
+            Dim ifcProjectName = dgIfcProjects.Item("dgtbcNameProjects", e.RowIndex).Value
             ' Kept so the reload and delete buttons of the lower grids refresh the same project.
             _CurrentIfcProjectID = ifcProjectId
             LoadModelsAndNodesForProjectId(ifcProjectId)
@@ -232,7 +231,7 @@ Public Class FIfcModels
 
                     ' The continuation is registered before ShowDialog, which blocks until Close
                     ' is invoked.
-                    CType(t, Task).ContinueWith(Sub(x) d.Invoke(Sub() ucWait.Close()))
+                    t.ContinueWith(Sub(x) d.Invoke(Sub() ucWait.Close()))
 
                     ucWait.ShowDialog()
                     If t.IsFaulted Then LogHandler.ShowError(GetType(FIfcModels), "Fehler beim Exportieren des Modells", t.Exception.InnerException)
@@ -263,7 +262,7 @@ Public Class FIfcModels
     End Sub
 
 
-    Private Sub bExportModel_Click(sender As Object, e As EventArgs) Handles bExportIFC.Click
+    Private Sub bExportIFC_Click(sender As Object, e As EventArgs) Handles bExportIFC.Click
 
         If Not System.IO.File.Exists("." + "\IFCExport\IFC_ConvConsole.exe") Then
             LogHandler.ShowError(GetType(FIfcModels), "Cant Find IFC Tool", Nothing)
@@ -288,7 +287,7 @@ Public Class FIfcModels
             Dim t As Task = Task.Run(Sub() ExportModel(exportConfig.ModelID, exportConfig.Path))
             Dim d = Dispatcher.CurrentDispatcher
 
-            CType(t, Task).ContinueWith(Sub(x) d.Invoke(Sub() ucWait.Close()))
+            t.ContinueWith(Sub(x) d.Invoke(Sub() ucWait.Close()))
             ucWait.ShowDialog()
             If t.IsFaulted Then LogHandler.ShowError(GetType(FIfcModels), "Fehler beim Exportieren des Modells", t.Exception.InnerException)
 
@@ -309,7 +308,7 @@ Public Class FIfcModels
         ' Argument order is file path, model ID, login token, then upload address. Only the path
         ' is quoted, so it may contain spaces; the other three values are passed unquoted and must
         ' contain none.
-        IFCExport.StartInfo.Arguments = """" + path + """" + " " + modelId.ToString() + " " + GetBearerToken(_Ds, CInt(currentUser)).ToString() + " " + rkvViewUrl + "/api/ifc/UploadTile"
+        IFCExport.StartInfo.Arguments = """" + path + """" + " " + modelId.ToString() + " " + GetBearerToken(_Ds, currentUser).ToString() + " " + rkvViewUrl + "/api/ifc/UploadTile"
         IFCExport.StartInfo.CreateNoWindow = True
         IFCExport.StartInfo.RedirectStandardOutput = True
         IFCExport.StartInfo.WorkingDirectory = "." + "\IFCExport\"

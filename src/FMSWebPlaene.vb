@@ -12,7 +12,7 @@ Public Class FMSWebPlaene
     Private m_ds As TORTERIODataSource
 
     Dim m_dt As DataTable
-    Dim m_addtionalDt As DataTable
+    Dim m_additionalDt As DataTable
 
     Dim m_dtLayerTypes As DataTable
     Dim m_dtProjectionTypes As DataTable
@@ -175,27 +175,27 @@ Public Class FMSWebPlaene
     Private Sub mnuWebplaeneEntfernen_Click(sender As Object, e As EventArgs) Handles mnuWebplaeneEntfernen.Click
         Try
 
-            Dim iDsList As List(Of Integer) = New List(Of Integer)
+            Dim idList As List(Of Integer) = New List(Of Integer)
             For Each row As DataGridViewRow In dgWebPlaene.SelectedRows
                 ' colID holds the integer plan key used for retiring plans and for the link
                 ' lookup. PLAN_ID is the Guid used for additional layers.
                 Dim id = Convert.ToInt32(row.Cells("colID").Value)
-                iDsList.Add(id)
+                idList.Add(id)
             Next
 
-            WebPlaeneEntfernen(iDsList)
+            WebPlaeneEntfernen(idList)
         Catch ex As Exception
             LogHandler.ShowError(GetType(FMSWebPlaene), "Fehler beim Löschen der Webpläne. " & ex.Message, ex)
         End Try
     End Sub
 
-    Private Sub WebPlaeneEntfernen(ByVal iDsList As List(Of Integer))
+    Private Sub WebPlaeneEntfernen(ByVal idList As List(Of Integer))
         Try
             ' If the list is Nothing, the comparison yields Nothing, which If treats as False, so
             ' the "select a plan" message appears.
-            If iDsList?.Count > 0 Then
+            If idList?.Count > 0 Then
                 If MsgBox("Sollen die Webpläne wirklich gelöscht werden?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "Webpläne löschen?") = MsgBoxResult.Yes Then
-                    FMFmsTree.SetWebPlaeneEndDate(iDsList, Me.m_ds)
+                    FMFmsTree.SetWebPlaeneEndDate(idList, Me.m_ds)
 
                     ' Setting End_Date locally lets FilterData hide the retired rows at once,
                     ' without reloading from the data source.
@@ -223,7 +223,7 @@ Public Class FMSWebPlaene
         End Try
     End Sub
 
-    Private Sub dgWebPlaene_CellContentClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgWebPlaene.CellClick
+    Private Sub dgWebPlaene_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgWebPlaene.CellClick
         ' A click in the delete column retires that one plan. Any other cell click loads the
         ' additional layers of the plan. RowIndex -1 is the header row and is ignored.
         If (e.ColumnIndex = dgWebPlaene.Columns("colDelete").Index AndAlso e.RowIndex >= 0) Then
@@ -234,13 +234,12 @@ Public Class FMSWebPlaene
             ' PLAN_ID can be DBNull for plans without a Guid. Those rows leave the additional grid
             ' unchanged.
             If Not planId Is Nothing AndAlso TypeOf (planId) Is Guid Then
-                Dim gId = CType(planId, Guid)
-                LoadAdditionalData(gId.ToString)
+                LoadAdditionalData(planId.ToString)
             End If
         End If
     End Sub
 
-    Private Sub dgvAdditional_CellContentClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgvAdditional.CellClick
+    Private Sub dgvAdditional_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgvAdditional.CellClick
         If (e.ColumnIndex = dgvAdditional.Columns("colEdit").Index AndAlso e.RowIndex >= 0) Then
             Dim additionalId As Guid = dgvAdditional.Rows(e.RowIndex).Cells("colLAYER_ID").Value
 
@@ -250,11 +249,8 @@ Public Class FMSWebPlaene
             fEdit.ShowDialog(Me.ParentForm)
             fEdit.Dispose()
         ElseIf (e.ColumnIndex = dgvAdditional.Columns("colDelete").Index AndAlso e.RowIndex >= 0) Then
-            Dim additionalIdObj = dgvAdditional.Rows(e.RowIndex).Cells("colLAYER_ID").Value
-            Dim planIdObj = dgvAdditional.Rows(e.RowIndex).Cells("colPLAN_ID").Value
-
-            Dim additionalId As Guid = additionalIdObj
-            Dim planId As Guid = planIdObj
+            Dim additionalId As Guid = dgvAdditional.Rows(e.RowIndex).Cells("colLAYER_ID").Value
+            Dim planId As Guid = dgvAdditional.Rows(e.RowIndex).Cells("colPLAN_ID").Value
 
             FMFmsTree.deleteAdditional(m_ds, additionalId.ToString)
             ' After the delete, the grid is rebound with fresh data for the same plan so the
@@ -278,7 +274,7 @@ Public Class FMSWebPlaene
                 Dim planPath As String = dgWebPlaene.SelectedRows(0).Cells("colDWF").Value
 
                 If Not planPath Is Nothing AndAlso planPath.Length > 0 Then
-                    PlugInManager.Instance.OpenDrawingWaitForNew(IO.Path.Combine(planPath))
+                    PlugInManager.Instance.OpenDrawingWaitForNew(planPath)
                 End If
             Else
                 MsgBox("Bitte einen Plan auswählen.", MsgBoxStyle.Information, "Kein Plan ausgewählt")
@@ -288,7 +284,7 @@ Public Class FMSWebPlaene
         End Try
     End Sub
 
-    Private Sub cmdReload_Click(sender As Object, e As EventArgs) Handles btnReload.Click
+    Private Sub btnReload_Click(sender As Object, e As EventArgs) Handles btnReload.Click
         LoadData()
     End Sub
 
@@ -298,7 +294,7 @@ Public Class FMSWebPlaene
                 Dim planId As Integer = Convert.ToInt32(dgWebPlaene.SelectedRows(0).Cells("colID").Value)
                 Dim link As String = FMFmsTree.GetWebPlanLink(m_ds, planId)
 
-                If Not IsDBNull(link) AndAlso Not String.IsNullOrWhiteSpace(link) Then
+                If Not String.IsNullOrWhiteSpace(link) Then
                     Process.Start(link)
                 End If
             End If
@@ -309,8 +305,8 @@ Public Class FMSWebPlaene
 
     Private Sub LoadAdditionalData(planId As String)
         Try
-            m_addtionalDt = FMFmsTree.LoadAdditionalData(Me.m_ds, planId, "")
-            dgvAdditional.DataSource = m_addtionalDt
+            m_additionalDt = FMFmsTree.LoadAdditionalData(Me.m_ds, planId, "")
+            dgvAdditional.DataSource = m_additionalDt
 
         Catch ex As Exception
             LogHandler.ShowError(GetType(FMSWebPlaene), "Fehler beim Laden der Daten " & ex.Message, ex)
@@ -350,8 +346,7 @@ Public Class FMSWebPlaene
         If (dgWebPlaene.SelectedRows.Count > 0) Then
             Dim planId = dgWebPlaene.SelectedRows(0).Cells("colPLAN_ID").Value
             If Not planId Is Nothing AndAlso TypeOf (planId) Is Guid Then
-                Dim gId = CType(planId, Guid)
-                LoadAdditionalData(gId.ToString)
+                LoadAdditionalData(planId.ToString)
             End If
         End If
     End Sub

@@ -71,7 +71,7 @@ Public Class WebIfcTests
                 Dim row = f.dgView.Rows(0)
                 Assert.Equal(100.0, CDbl(row.Cells("colBereich").Value))
                 row.Cells("colBereich").Value = 40.0
-                TestHost.CallPrivate(f, "dgView_CellContentClick", f.dgView, New DataGridViewCellEventArgs(f.dgView.Columns("colSave").Index, 0))
+                TestHost.CallPrivate(f, "dgView_CellClick", f.dgView, New DataGridViewCellEventArgs(f.dgView.Columns("colSave").Index, 0))
                 Dim ext = h.Sql("SELECT VIEW_LEFT, VIEW_BOTTOM, VIEW_RIGHT, VIEW_TOP FROM FMS_WEBPLAN_LAYER WHERE LAYER_ID='" & layer & "'").Rows(0)
                 Assert.Equal({160.0, 60.0, 240.0, 140.0}, ext.ItemArray.Select(Function(v) CDbl(v)).ToArray())
                 ' pasted x and y become the centre, with the row's Bereich around it
@@ -81,7 +81,7 @@ Public Class WebIfcTests
                 Assert.Equal({960.0, 1960.0, 1040.0, 2040.0}, ext.ItemArray.Select(Function(v) CDbl(v)).ToArray())
                 ' an empty edge is reported, not thrown
                 f.dgView.Rows(0).Cells("colVIEW_LEFT").Value = DBNull.Value
-                TestHost.CallPrivate(f, "dgView_CellContentClick", f.dgView, New DataGridViewCellEventArgs(f.dgView.Columns("colSave").Index, 0))
+                TestHost.CallPrivate(f, "dgView_CellClick", f.dgView, New DataGridViewCellEventArgs(f.dgView.Columns("colSave").Index, 0))
                 Assert.Contains(h.Messages, Function(m) m.StartsWith("Fehler beim Speichern"))
 
                 f.btnAddAdditionalParams.PerformClick()
@@ -89,14 +89,14 @@ Public Class WebIfcTests
                 Clipboard.SetText("kein Wert")
                 TestHost.CallPrivate(f, "tstmiEinfuegen_Click", f, EventArgs.Empty)
                 Assert.Contains("Ungültiges Format in der Zwischenablage.", h.Messages)
-                TestHost.CallPrivate(f, "dgAdditional_CellContentClick", f.dgAdditional, New DataGridViewCellEventArgs(f.dgAdditional.Columns("colDelete").Index, 0))
+                TestHost.CallPrivate(f, "dgAdditional_CellClick", f.dgAdditional, New DataGridViewCellEventArgs(f.dgAdditional.Columns("colDelete").Index, 0))
                 Assert.Equal(2, CType(f.dgAdditional.DataSource, DataTable).Rows.Count)
             End Using
             Using f As New FMSWebPlaene(h.Ds)
                 f.Show()
-                TestHost.CallPrivate(f, "dgWebPlaene_CellContentClick", f.dgWebPlaene, New DataGridViewCellEventArgs(f.dgWebPlaene.Columns("colRKVKEY").Index, 0))
+                TestHost.CallPrivate(f, "dgWebPlaene_CellClick", f.dgWebPlaene, New DataGridViewCellEventArgs(f.dgWebPlaene.Columns("colRKVKEY").Index, 0))
                 Dim delete = New DataGridViewCellEventArgs(f.dgvAdditional.Columns("colDelete").Index, f.dgvAdditional.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells("colLAYER_ID").Value.ToString() = layer).Index)
-                TestHost.CallPrivate(f, "dgvAdditional_CellContentClick", f.dgvAdditional, delete)
+                TestHost.CallPrivate(f, "dgvAdditional_CellClick", f.dgvAdditional, delete)
                 Assert.Equal(1, CType(f.dgvAdditional.DataSource, DataTable).Rows.Count)
             End Using
             Assert.Empty(h.Sql("SELECT * FROM FMS_WEBPLAN_LAYER_PARAM WHERE LAYER_ID='" & layer & "'").Rows)
