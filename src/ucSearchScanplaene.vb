@@ -11,7 +11,7 @@ Public Class ucSearchScanplaene
     Inherits TORTERIO.PlugInLib.AbstractPlugInUC
     Public Const ProvidedName As String = "Liegenschaftsmanagement"
     Public Const ProvidedNamePDFImport As String = "FMSBaumPDFImport"
-    Public Const ProvidedNameEidtScanplandaten As String = "FMSBaumEditScanplandaten"
+    Public Const ProvidedNameEditScanplandaten As String = "FMSBaumEditScanplandaten"
 
 
     Private m_datasource As TORTERIODataSource
@@ -43,7 +43,7 @@ Public Class ucSearchScanplaene
 
         m_SecPolicy = DRARALIOSecurityProvider.GetInheritedSecPolicy(ProvidedName)
         m_SecPolicyPDFImport = DRARALIOSecurityProvider.GetInheritedSecPolicy(ProvidedNamePDFImport)
-        m_SecPolicyEditScanplandaten = DRARALIOSecurityProvider.GetInheritedSecPolicy(ProvidedNameEidtScanplandaten)
+        m_SecPolicyEditScanplandaten = DRARALIOSecurityProvider.GetInheritedSecPolicy(ProvidedNameEditScanplandaten)
 
         ' When created through this constructor, the on-top option and the close button are
         ' hidden.
@@ -65,7 +65,7 @@ Public Class ucSearchScanplaene
     ''' </summary>
     ''' <param name="ds"></param>
     ''' <remarks></remarks>
-    Public Sub New(ByVal ds As TORTERIODataSource, ByVal PlugInManger As PlugInManager, ByVal ScanNodes As Dictionary(Of String, cScanTreeNode), ByVal liegdirs As Dictionary(Of String, DirectoryInfo))
+    Public Sub New(ByVal ds As TORTERIODataSource, ByVal pluginManager As PlugInManager, ByVal ScanNodes As Dictionary(Of String, cScanTreeNode), ByVal liegdirs As Dictionary(Of String, DirectoryInfo))
 
         ' Dieser Aufruf ist für den Designer erforderlich.
         InitializeComponent()
@@ -76,11 +76,11 @@ Public Class ucSearchScanplaene
 
         m_SecPolicy = DRARALIOSecurityProvider.GetInheritedSecPolicy(ProvidedName)
         m_SecPolicyPDFImport = DRARALIOSecurityProvider.GetInheritedSecPolicy(ProvidedNamePDFImport)
-        m_SecPolicyEditScanplandaten = DRARALIOSecurityProvider.GetInheritedSecPolicy(ProvidedNameEidtScanplandaten)
+        m_SecPolicyEditScanplandaten = DRARALIOSecurityProvider.GetInheritedSecPolicy(ProvidedNameEditScanplandaten)
 
         ''Scanpläne
 
-        m_pluginmanager = PlugInManger
+        m_pluginmanager = pluginManager
         m_datasource = ds
         m_ScanNodes = ScanNodes
         m_LiegDirs = liegdirs
@@ -194,136 +194,136 @@ Public Class ucSearchScanplaene
             dtFilter.Columns.Add("Anzeige")
             dtFilter.Columns.Add("tbsize")
             dtFilter.Columns.Add("txtsize")
-            Dim dtr As DataRow
+            Dim row As DataRow
             ' Every criterion already in m_ActiveFilterValues is left out. When all are active,
             ' the combo box is empty and cmdFilterAdd_Click shows its message.
             If Not Me.m_ActiveFilterValues.ContainsKey("DWG_PRJNummer") Then
-                dtr = dtFilter.NewRow
-                dtr("Anzeige") = "Lieg-ID"
-                dtr("key") = "DWG_PRJNummer"
-                dtr("tbsize") = 50
-                dtr("txtsize") = 45
-                dtFilter.Rows.Add(dtr)
+                row = dtFilter.NewRow
+                row("Anzeige") = "Lieg-ID"
+                row("key") = "DWG_PRJNummer"
+                row("tbsize") = 50
+                row("txtsize") = 45
+                dtFilter.Rows.Add(row)
             End If
             If Not Me.m_ActiveFilterValues.ContainsKey("DWG_Nummer") Then
-                dtr = dtFilter.NewRow
-                dtr("Anzeige") = "Plannummer"
-                dtr("key") = "DWG_Nummer"
-                dtr("tbsize") = 40
-                dtr("txtsize") = 70
-                dtFilter.Rows.Add(dtr)
+                row = dtFilter.NewRow
+                row("Anzeige") = "Plannummer"
+                row("key") = "DWG_Nummer"
+                row("tbsize") = 40
+                row("txtsize") = 70
+                dtFilter.Rows.Add(row)
             End If
             If Not Me.m_ActiveFilterValues.ContainsKey("DWG_GeschossName") Then
-                dtr = dtFilter.NewRow
+                row = dtFilter.NewRow
                 ' When the RKVView.Costumer property has this value, the captions change.
                 ' RenameSpaltenname applies the same wording to the grid headers, so the two must
                 ' be kept in step.
                 If PropertyService.Get(Of String)("RKVView.Costumer", "") = "LORVEMEX" Then
-                    dtr("Anzeige") = "Bauteil und Geschoß"
+                    row("Anzeige") = "Bauteil und Geschoß"
                 Else
-                    dtr("Anzeige") = "Geschoß"
+                    row("Anzeige") = "Geschoß"
                 End If
-                dtr("key") = "DWG_GeschossName"
-                dtr("tbsize") = 85
-                dtr("txtsize") = 58
-                dtFilter.Rows.Add(dtr)
+                row("key") = "DWG_GeschossName"
+                row("tbsize") = 85
+                row("txtsize") = 58
+                dtFilter.Rows.Add(row)
             End If
             If Not Me.m_ActiveFilterValues.ContainsKey("DWG_Massstab") Then
-                dtr = dtFilter.NewRow
-                dtr("Anzeige") = "Maßstab"
-                dtr("key") = "DWG_Massstab"
-                dtr("tbsize") = 40
-                dtr("txtsize") = 52
-                dtFilter.Rows.Add(dtr)
+                row = dtFilter.NewRow
+                row("Anzeige") = "Maßstab"
+                row("key") = "DWG_Massstab"
+                row("tbsize") = 40
+                row("txtsize") = 52
+                dtFilter.Rows.Add(row)
             End If
             If Not Me.m_ActiveFilterValues.ContainsKey("DWG_Planart") Then
-                dtr = dtFilter.NewRow
+                row = dtFilter.NewRow
                 If PropertyService.Get(Of String)("RKVView.Costumer", "") = "LORVEMEX" Then
-                    dtr("Anzeige") = "Gewerk"
+                    row("Anzeige") = "Gewerk"
                 Else
-                    dtr("Anzeige") = "Planart"
+                    row("Anzeige") = "Planart"
                 End If
-                dtr("key") = "DWG_Planart"
-                dtr("tbsize") = 80
-                dtr("txtsize") = 48
-                dtFilter.Rows.Add(dtr)
+                row("key") = "DWG_Planart"
+                row("tbsize") = 80
+                row("txtsize") = 48
+                dtFilter.Rows.Add(row)
             End If
             If Not Me.m_ActiveFilterValues.ContainsKey("DWG_Datum") Then
-                dtr = dtFilter.NewRow
-                dtr("Anzeige") = "Plan Datum"
-                dtr("key") = "DWG_Datum"
-                dtr("tbsize") = 90
-                dtr("txtsize") = 70
-                dtFilter.Rows.Add(dtr)
+                row = dtFilter.NewRow
+                row("Anzeige") = "Plan Datum"
+                row("key") = "DWG_Datum"
+                row("tbsize") = 90
+                row("txtsize") = 70
+                dtFilter.Rows.Add(row)
             End If
             If Not Me.m_ActiveFilterValues.ContainsKey("DWG_Anmerkungen") Then
-                dtr = dtFilter.NewRow
+                row = dtFilter.NewRow
                 If PropertyService.Get(Of String)("RKVView.Costumer", "") = "LORVEMEX" Then
-                    dtr("Anzeige") = "Planbeschreibung"
+                    row("Anzeige") = "Planbeschreibung"
                 Else
-                    dtr("Anzeige") = "Anmerkung"
+                    row("Anzeige") = "Anmerkung"
                 End If
-                dtr("key") = "DWG_Anmerkungen"
-                dtr("tbsize") = 100
-                dtr("txtsize") = 70
-                dtFilter.Rows.Add(dtr)
+                row("key") = "DWG_Anmerkungen"
+                row("tbsize") = 100
+                row("txtsize") = 70
+                dtFilter.Rows.Add(row)
             End If
             If Not Me.m_ActiveFilterValues.ContainsKey("Bearbeiter") Then
-                dtr = dtFilter.NewRow
-                dtr("Anzeige") = "CAD-Projektsbetreuer"
-                dtr("key") = "Bearbeiter"
-                dtr("tbsize") = 50
-                dtr("txtsize") = 125
-                dtFilter.Rows.Add(dtr)
+                row = dtFilter.NewRow
+                row("Anzeige") = "CAD-Projektsbetreuer"
+                row("key") = "Bearbeiter"
+                row("tbsize") = 50
+                row("txtsize") = 125
+                dtFilter.Rows.Add(row)
             End If
             If Not Me.m_ActiveFilterValues.ContainsKey("Wirtschaftskoerper") Then
-                dtr = dtFilter.NewRow
-                dtr("Anzeige") = "Wirtschaftskörper"
-                dtr("key") = "Wirtschaftskoerper"
+                row = dtFilter.NewRow
+                row("Anzeige") = "Wirtschaftskörper"
+                row("key") = "Wirtschaftskoerper"
 
-                dtr("tbsize") = 120
-                dtr("txtsize") = 105
-                dtFilter.Rows.Add(dtr)
+                row("tbsize") = 120
+                row("txtsize") = 105
+                dtFilter.Rows.Add(row)
             End If
             If Not Me.m_ActiveFilterValues.ContainsKey("Adresse") Then
-                dtr = dtFilter.NewRow
-                dtr("Anzeige") = "Adresse"
-                dtr("key") = "Adresse"
-                dtr("tbsize") = 120
-                dtr("txtsize") = 70
-                dtFilter.Rows.Add(dtr)
+                row = dtFilter.NewRow
+                row("Anzeige") = "Adresse"
+                row("key") = "Adresse"
+                row("tbsize") = 120
+                row("txtsize") = 70
+                dtFilter.Rows.Add(row)
             End If
             If Not Me.m_ActiveFilterValues.ContainsKey("Objekttyp") Then
-                dtr = dtFilter.NewRow
-                dtr("Anzeige") = "Objekttyp"
-                dtr("key") = "Objekttyp"
-                dtr("tbsize") = 100
-                dtr("txtsize") = 70
-                dtFilter.Rows.Add(dtr)
+                row = dtFilter.NewRow
+                row("Anzeige") = "Objekttyp"
+                row("key") = "Objekttyp"
+                row("tbsize") = 100
+                row("txtsize") = 70
+                dtFilter.Rows.Add(row)
             End If
             If Not Me.m_ActiveFilterValues.ContainsKey("KGNR") Then
-                dtr = dtFilter.NewRow
-                dtr("Anzeige") = "Katestralgemeindenr."
-                dtr("key") = "KGNR"
-                dtr("tbsize") = 50
-                dtr("txtsize") = 105
-                dtFilter.Rows.Add(dtr)
+                row = dtFilter.NewRow
+                row("Anzeige") = "Katestralgemeindenr."
+                row("key") = "KGNR"
+                row("tbsize") = 50
+                row("txtsize") = 105
+                dtFilter.Rows.Add(row)
             End If
             If Not Me.m_ActiveFilterValues.ContainsKey("EZNR") Then
-                dtr = dtFilter.NewRow
-                dtr("Anzeige") = "Einzahlnr."
-                dtr("key") = "EZNR"
-                dtr("tbsize") = 50
-                dtr("txtsize") = 65
-                dtFilter.Rows.Add(dtr)
+                row = dtFilter.NewRow
+                row("Anzeige") = "Einzahlnr."
+                row("key") = "EZNR"
+                row("tbsize") = 50
+                row("txtsize") = 65
+                dtFilter.Rows.Add(row)
             End If
             If Not Me.m_ActiveFilterValues.ContainsKey("GSTNR") Then
-                dtr = dtFilter.NewRow
-                dtr("Anzeige") = "Grundstücksnr."
-                dtr("key") = "GSTNR"
-                dtr("tbsize") = 50
-                dtr("txtsize") = 80
-                dtFilter.Rows.Add(dtr)
+                row = dtFilter.NewRow
+                row("Anzeige") = "Grundstücksnr."
+                row("key") = "GSTNR"
+                row("tbsize") = 50
+                row("txtsize") = 80
+                dtFilter.Rows.Add(row)
             End If
             cbFilter.DisplayMember = "Anzeige"
             cbFilter.ValueMember = "key"
@@ -358,10 +358,10 @@ Public Class ucSearchScanplaene
             Else
                 dt = m_datasource.RunQuery(tsql)
                 Dim deleteRows As New ArrayList
-                For Each dtr As DataRow In dt.Rows
+                For Each row As DataRow In dt.Rows
                     Try
-                        If DRARALIOSecurityProvider.GetInheritedSecPolicyProjectDependend(ProvidedName, dtr("DWG_PRJNUMMER")).AllowRead = False Then
-                            deleteRows.Add(dtr)
+                        If DRARALIOSecurityProvider.GetInheritedSecPolicyProjectDependend(ProvidedName, row("DWG_PRJNUMMER")).AllowRead = False Then
+                            deleteRows.Add(row)
                         End If
                     Catch ex As Exception
 
@@ -369,18 +369,18 @@ Public Class ucSearchScanplaene
                 Next
                 ' Rows are removed in a second loop because removing them from dt.Rows inside the
                 ' For Each over the same collection would break the enumeration.
-                For Each dtr As DataRow In deleteRows
-                    dt.Rows.Remove(dtr)
+                For Each row As DataRow In deleteRows
+                    dt.Rows.Remove(row)
                 Next
             End If
-            For Each dtr As DataRow In dt.Rows
-                If Not IsDBNull(dtr("objcafm")) Then
-                    If dtr("objcafm") <> String.Empty Then
-                        dtr("objcafm") = FMPerson.PNRs2Names(m_datasource, dtr("objcafm"), ";")
+            For Each row As DataRow In dt.Rows
+                If Not IsDBNull(row("objcafm")) Then
+                    If row("objcafm") <> String.Empty Then
+                        row("objcafm") = FMPerson.PNRs2Names(m_datasource, row("objcafm"), ";")
                     End If
                 End If
-                If dtr("ext").ToString = String.Empty Then
-                    dtr("ext") = "dwf"
+                If row("ext").ToString = String.Empty Then
+                    row("ext") = "dwf"
                 End If
             Next
             ' The processor filter runs in memory, after LoadDG has turned the personnel numbers
@@ -388,17 +388,17 @@ Public Class ucSearchScanplaene
             ' case-insensitive substring check.
             If tbearbeiter <> String.Empty Then
                 Dim deleteRows As New ArrayList
-                For Each dtr As DataRow In dt.Rows
+                For Each row As DataRow In dt.Rows
                     Try
-                        If dtr("objcafm").ToString.ToLower.Contains(tbearbeiter.ToLower) = False Then
-                            deleteRows.Add(dtr)
+                        If row("objcafm").ToString.ToLower.Contains(tbearbeiter.ToLower) = False Then
+                            deleteRows.Add(row)
                         End If
                     Catch ex As Exception
 
                     End Try
                 Next
-                For Each dtr As DataRow In deleteRows
-                    dt.Rows.Remove(dtr)
+                For Each row As DataRow In deleteRows
+                    dt.Rows.Remove(row)
                 Next
             End If
 
@@ -447,13 +447,13 @@ Public Class ucSearchScanplaene
             ' grid.
             If cbFilter.Text = "Adresse" OrElse cbFilter.Text = "Objekttyp" OrElse cbFilter.Text = "Katestralgemeindenr." OrElse cbFilter.Text = "Einzahlnr." OrElse cbFilter.Text = "Grundstücksnr." Then
                 Dim cell As New DataGridViewTextBoxCell
-                Dim scol As New DataGridViewColumn(cell)
-                scol.DataPropertyName = cbFilter.SelectedItem.Row("key")
-                scol.HeaderText = cbFilter.Text
-                scol.Name = "col" & cbFilter.SelectedValue
+                Dim filterColumn As New DataGridViewColumn(cell)
+                filterColumn.DataPropertyName = cbFilter.SelectedItem.Row("key")
+                filterColumn.HeaderText = cbFilter.Text
+                filterColumn.Name = "col" & cbFilter.SelectedValue
                 ' The column is inserted before the last column, so colFill always stays at the
                 ' right edge.
-                dgScanplaene.Columns.Insert(Me.dgScanplaene.Columns.Count - 1, scol)
+                dgScanplaene.Columns.Insert(Me.dgScanplaene.Columns.Count - 1, filterColumn)
             End If
             LoadCbFilter()
         Else
@@ -494,19 +494,19 @@ Public Class ucSearchScanplaene
 
 
     Private Sub cmdImport_Click(sender As Object, e As EventArgs) Handles cmdImport.Click
-        Dim fi As New FImport(m_datasource, m_pluginmanager)
+        Dim importForm As New FImport(m_datasource, m_pluginmanager)
         ' The dialog is placed near the parent's bottom-right corner. For example, with the parent
         ' at (100,100), size 800×600, and the dialog 400×300: X = 100 + 800 − 600 = 300 and Y =
         ' 100 + 600 − 450 − 100 = 150.
-        fi.Location = New Point(Parent.Location.X + Parent.Width - 3 * fi.Width / 2, Parent.Location.Y + Parent.Height - (3 * fi.Height / 2) - 100)
+        importForm.Location = New Point(Parent.Location.X + Parent.Width - 3 * importForm.Width / 2, Parent.Location.Y + Parent.Height - (3 * importForm.Height / 2) - 100)
 
-        fi.StartPosition = FormStartPosition.Manual
-        If fi.ShowDialog = Windows.Forms.DialogResult.OK Then
+        importForm.StartPosition = FormStartPosition.Manual
+        If importForm.ShowDialog = Windows.Forms.DialogResult.OK Then
             ' The grid is reloaded only when the import dialog confirms with OK. The reload has no
             ' criteria, so any active filters are not applied.
             LoadDG("", "", "")
         End If
-        fi.Dispose()
+        importForm.Dispose()
     End Sub
 
 
@@ -694,7 +694,7 @@ Public Class ucSearchScanplaene
         End If
     End Sub
 
-    Private Sub dg_CellContextMenuStripNeeded(sender As Object, e As DataGridViewCellContextMenuStripNeededEventArgs) Handles dgScanplaene.CellContextMenuStripNeeded
+    Private Sub dgScanplaene_CellContextMenuStripNeeded(sender As Object, e As DataGridViewCellContextMenuStripNeededEventArgs) Handles dgScanplaene.CellContextMenuStripNeeded
         ' The column under the mouse is stored so the text search in the menu knows which column
         ' to scan.
         Me.cmsSuche.Tag = e.ColumnIndex
@@ -705,13 +705,13 @@ Public Class ucSearchScanplaene
     Private Sub SuchenInhaltDGscanplaene(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles tstb.KeyPress
         If e.KeyChar = vbCr Then
 
-            SearchInColumnLiegID(cmsSuche.Tag, tstb.Text)
+            SearchInColumn(cmsSuche.Tag, tstb.Text)
             tstb.Text = ""
             cmsSuche.Visible = False
             e.Handled = True
         End If
     End Sub
-    Private Sub SearchInColumnLiegID(ByVal ColIndex As Integer, ByVal Pattern As String)
+    Private Sub SearchInColumn(ByVal ColIndex As Integer, ByVal Pattern As String)
         ' A menu opened on a row header has no column to search.
         If ColIndex < 0 Then Return
 
@@ -735,7 +735,7 @@ Public Class ucSearchScanplaene
 
 
     Private Sub chkOnTop_CheckedChanged(sender As System.Object, e As System.EventArgs) Handles chkOnTop.CheckedChanged
-        If Me.ParentForm Is Nothing = False Then
+        If Me.ParentForm IsNot Nothing Then
             Me.ParentForm.TopMost = chkOnTop.Checked
         End If
 
@@ -768,16 +768,16 @@ Public Class ucSearchScanplaene
 
 
             For Each dgr As DataGridViewRow In dgScanplaene.Rows
-                Dim drv As DataRow = CType(dgr.DataBoundItem, DataRowView).Row
+                Dim row As DataRow = CType(dgr.DataBoundItem, DataRowView).Row
                 ' The key uses the same "<prjnummer>-<nummer>" format as the scan node dictionary.
                 ' PlanAv stays empty when no node or no DWF file is known.
-                Dim key As String = drv("DWG_PRJNummer") & "-" & drv("DWG_Nummer")
+                Dim key As String = row("DWG_PRJNummer") & "-" & row("DWG_Nummer")
                 If m_ScanNodes.ContainsKey(key) Then
 
-                    Dim sn As cScanTreeNode = m_ScanNodes.Item(key)
-                    If Not sn.RootDir = String.Empty Then
-                        If Not sn.DWFFile Is Nothing Then
-                            drv("PlanAv") = IO.File.Exists(sn.DWFFile)
+                    Dim scanNode As cScanTreeNode = m_ScanNodes.Item(key)
+                    If Not scanNode.RootDir = String.Empty Then
+                        If Not scanNode.DWFFile Is Nothing Then
+                            row("PlanAv") = IO.File.Exists(scanNode.DWFFile)
                         End If
                     End If
                 End If
@@ -817,19 +817,19 @@ Public Class ucSearchScanplaene
     ''' property directory. Otherwise it returns False and leaves fileName unchanged.
     ''' </summary>
     Private Function GetFileNameCheckIfExists(Row As DataGridViewRow, ByRef fileName As String) As Boolean
-        Dim lieg As String = ""
-        Dim planfile As String = ""
+        Dim planKey As String
+        Dim planfile As String
 
         ' The key is "<DWG_PRJNummer>-<DWG_Nummer>", and the directory lookup below uses only its
         ' first six characters. For example, "123456-07" looks up "123456". A match is found only
         ' when the property ID is exactly six characters long.
-        lieg = Row.Cells(colPRJNummer.Name).Value & "-" & Row.Cells(colDwgNummer.Name).Value
+        planKey = Row.Cells(colPRJNummer.Name).Value & "-" & Row.Cells(colDwgNummer.Name).Value
 
         'Pfad-Check in m_LiegDirs
-        If m_LiegDirs.ContainsKey(Mid(lieg, 1, 6)) Then
+        If m_LiegDirs.ContainsKey(Mid(planKey, 1, 6)) Then
             ''Liegpfad
-            planfile = m_LiegDirs.Item(Mid(lieg, 1, 6)).FullName & "\" & Infrastructure_Settings.Setting_FOLDER_PLANARCHIV & "\" & Infrastructure_Settings.Setting_FOLDER_SCANPLAENE & "\" & lieg
-            ' The file is looked up as <property dir>\<plan archive>\<scan folder>\<lieg>.<ext>,
+            planfile = m_LiegDirs.Item(Mid(planKey, 1, 6)).FullName & "\" & Infrastructure_Settings.Setting_FOLDER_PLANARCHIV & "\" & Infrastructure_Settings.Setting_FOLDER_SCANPLAENE & "\" & planKey
+            ' The file is looked up as <property dir>\<plan archive>\<scan folder>\<planKey>.<ext>,
             ' first with the extension stored in the row.
             If System.IO.File.Exists(planfile & "." & Row.Cells("colext").Value) Then
                 fileName = planfile & "." & Row.Cells("colext").Value

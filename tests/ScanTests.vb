@@ -43,7 +43,7 @@ Public Class ScanTests
             Assert.Equal("Anna Berger", rows(0)("objcafm"))
             Assert.Equal("2 Ergebnisse", uc.lbCount.Text)
             ' the menu's text search opened on a row header has no column and finds nothing
-            TestHost.CallPrivate(uc, "dg_CellContextMenuStripNeeded", uc.dgScanplaene, New DataGridViewCellContextMenuStripNeededEventArgs(-1, 0))
+            TestHost.CallPrivate(uc, "dgScanplaene_CellContextMenuStripNeeded", uc.dgScanplaene, New DataGridViewCellContextMenuStripNeededEventArgs(-1, 0))
             uc.tstb.Text = "*"
             TestHost.CallPrivate(uc, "SuchenInhaltDGscanplaene", uc.tstb, New KeyPressEventArgs(ChrW(13)))
             uc.chkShowInaktive.Checked = True
@@ -125,7 +125,7 @@ Public Class ScanTests
                 f.tbImport.Text = src
                 f.cmdImport.PerformClick()
                 Assert.Equal("Bitte wählen Sie eine Liegenschaft aus", h.Messages.Last())
-                Dim list = CType(TestHost.Field(f, "m_ListOfPDFs"), IList)
+                Dim list = CType(TestHost.Field(f, "m_ImportFiles"), IList)
                 For Each p In CType(TestHost.CallPrivate(f, "getFiletypes", src, TestHost.Field(f, "m_SearchPattern")), Stack)
                     list.Add(p)
                 Next
