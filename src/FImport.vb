@@ -12,17 +12,17 @@ Public Class FileInfoComparer
     ''' Orders FileInfo by name only. Equal names from different folders compare as 0.
     ''' </summary>
     Public Function Compare(ByVal x As Object, ByVal y As Object) As Integer Implements System.Collections.IComparer.Compare
-        Dim tempInt As Integer
+        Dim result As Integer
         Dim fi1 As FileInfo = CType(x, FileInfo)
         Dim fi2 As FileInfo = CType(y, FileInfo)
         If fi1.Name > fi2.Name Then
-            tempInt = 1
+            result = 1
         ElseIf fi1.Name < fi2.Name Then
-            tempInt = -1
+            result = -1
         ElseIf fi1.Name = fi2.Name Then
-            tempInt = 0
+            result = 0
         End If
-        Return tempInt
+        Return result
     End Function
 
 End Class
@@ -34,15 +34,15 @@ Public Class FileInfoComparerGeneric
     ''' Same name-only ordering as FileInfoComparer, typed for FileInfo.
     ''' </summary>
     Public Function Compare(ByVal fi1 As FileInfo, ByVal fi2 As FileInfo) As Integer Implements IComparer(Of FileInfo).Compare
-        Dim tempInt As Integer
+        Dim result As Integer
         If fi1.Name > fi2.Name Then
-            tempInt = 1
+            result = 1
         ElseIf fi1.Name < fi2.Name Then
-            tempInt = -1
+            result = -1
         ElseIf fi1.Name = fi2.Name Then
-            tempInt = 0
+            result = 0
         End If
-        Return tempInt
+        Return result
     End Function
 End Class
 
@@ -53,7 +53,7 @@ Public Class FImport
     ''' Full paths of every matched file (PDF and JPEG) from the last folder choice. Import copies
     ''' this list, so files added to the folder later are not imported.
     ''' </summary>
-    Private m_ListOfPDFs As New List(Of String)
+    Private m_ImportFiles As New List(Of String)
     Private m_DialogResult As DialogResult = DialogResult.Cancel
 
     ''' <summary>
@@ -76,16 +76,12 @@ Public Class FImport
     Private Sub LoadComboLieg()
         Try
             'Liegenschaft aus den Infos der ID's holen
-            'Liegenschaft aus den Infos der ID's holen
             Dim tmpDataTable As DataTable
             tmpDataTable = BLL.FMLiegenschaftsLayer.GetAlleLiegenschaften(m_ds, "Wirtschaftskoerper")
             cbLiegenschaft.DisplayMember = "WirtMitLiegID"
             cbLiegenschaft.ValueMember = "liegid"
 
-            Dim ValueMember As String = "liegid"
-            Dim DisplayMember As String = "WirtMitLiegID"
-            Dim Text As String = "Bitte wählen Sie eine Liegenschaft aus"
-            BLL.FMCommon.InsertLeerzeileToDatatable(tmpDataTable, ValueMember, DisplayMember, Text)
+            BLL.FMCommon.InsertLeerzeileToDatatable(tmpDataTable, "liegid", "WirtMitLiegID", "Bitte wählen Sie eine Liegenschaft aus")
             cbLiegenschaft.DataSource = tmpDataTable
         Catch ex As Exception
             LogHandler.ShowError(GetType(FImport), "Fehler beim Befüllen der Auswahlbox " & ex.Message, ex)
@@ -102,17 +98,17 @@ Public Class FImport
             If folderBrowser.ShowDialog = Windows.Forms.DialogResult.OK Then
                 tbImport.Text = folderBrowser.SelectedPath
                 ' Reset so a second folder choice does not add to the previous list.
-                m_ListOfPDFs.Clear()
+                m_ImportFiles.Clear()
                 tbInfo.Text = ""
 
                 ' Only files directly in the chosen folder. DirSearch covers subfolders only, so
                 ' both calls are needed to list everything exactly once.
                 Dim stackInfo As Stack = getFiletypes(tbImport.Text, m_SearchPattern)
 
-                Dim erg As Object
-                For Each erg In stackInfo
-                    m_ListOfPDFs.Add(erg.ToString)
-                    tbInfo.Text &= erg.ToString & vbCrLf
+                Dim foundFile As Object
+                For Each foundFile In stackInfo
+                    m_ImportFiles.Add(foundFile.ToString)
+                    tbInfo.Text &= foundFile.ToString & vbCrLf
                 Next
                 Dim dir As DirectoryInfo = New DirectoryInfo(tbImport.Text)
 
@@ -135,10 +131,10 @@ Public Class FImport
             For Each subDir In subDirs
 
                 Dim stackInfo As Stack = getFiletypes(subDir.FullName, m_SearchPattern)
-                Dim erg As Object
-                For Each erg In stackInfo
-                    m_ListOfPDFs.Add(erg.ToString)
-                    tbInfo.Text &= erg.ToString & vbCrLf
+                Dim foundFile As Object
+                For Each foundFile In stackInfo
+                    m_ImportFiles.Add(foundFile.ToString)
+                    tbInfo.Text &= foundFile.ToString & vbCrLf
                 Next
 
                 DirSearch(subDir)
@@ -161,11 +157,11 @@ Public Class FImport
         Dim pattern As String
         For Each pattern In args
 
-            Dim erg As FileInfo
+            Dim foundFile As FileInfo
             ' A three-letter extension pattern also matches longer extensions starting with it,
             ' e.g. "*.pdf" matches ".pdfx".
-            For Each erg In di.GetFiles(pattern)
-                myStack.Push(erg.FullName)
+            For Each foundFile In di.GetFiles(pattern)
+                myStack.Push(foundFile.FullName)
 
             Next
         Next
@@ -183,13 +179,13 @@ Public Class FImport
                 'überprüfen, ob überhaupt eine Liegenschaft ausgewählt wurde
                 If Me.cbLiegenschaft.SelectedValue <> "-1" Then
                     'Pfad zum Liegenschaftspfad holen
-                    Dim strLiegenschaftspfad As String = CStr((m_PluginManager.QueryInformation(CStr("liegpath:" & cbLiegenschaft.SelectedValue), "FMS Baum", "ThemeReportFiles")))
+                    Dim strLiegenschaftspfad As String = CStr(m_PluginManager.QueryInformation("liegpath:" & cbLiegenschaft.SelectedValue, "FMS Baum", "ThemeReportFiles"))
                     ' Nothing means no path is configured for this property.
                     If strLiegenschaftspfad IsNot Nothing Then
 
                         If MsgBox("Wollen Sie die Scanpläne importieren?", MsgBoxStyle.Question Or vbYesNo) = MsgBoxResult.Yes Then
-                            If m_ListOfPDFs.Count > 0 Then
-                                For Each strFilename As String In m_ListOfPDFs
+                            If m_ImportFiles.Count > 0 Then
+                                For Each strFilename As String In m_ImportFiles
                                     'neue Dwg_nummer holen
                                     Dim newNummer As String = GetNextNumberTDWG(CStr(Me.cbLiegenschaft.SelectedValue))
                                     If newNummer Is Nothing Then Exit For
@@ -213,17 +209,17 @@ Public Class FImport
                                         ' inserted, and the loop goes on with the next file.
                                         System.IO.File.Copy(strFilename, strScanPlanPfad)
                                         InfoText &= "File von " & strFilename & " nach " & strScanPlanPfad & " kopiert" & vbCrLf
-                                        Dim InsertUpateManager As New BLL.InsertUpateManager(m_ds, "t_Dwg")
+                                        Dim insertManager As New BLL.InsertUpateManager(m_ds, "t_Dwg")
 
-                                        InsertUpateManager.AddDataParameter("DWG_PRJNummer", Me.cbLiegenschaft.SelectedValue)
-                                        InsertUpateManager.AddDataParameter("DWG_Nummer", newNummer)
+                                        insertManager.AddDataParameter("DWG_PRJNummer", Me.cbLiegenschaft.SelectedValue)
+                                        insertManager.AddDataParameter("DWG_Nummer", newNummer)
                                         ' Stored without the dot: ".pdf" becomes "pdf".
-                                        InsertUpateManager.AddDataParameter("ext", System.IO.Path.GetExtension(strFilename).ToString.TrimStart("."c))
-                                        InsertUpateManager.AddDataParameter("importDateiname", System.IO.Path.GetFileName(strFilename))
+                                        insertManager.AddDataParameter("ext", System.IO.Path.GetExtension(strFilename).ToString.TrimStart("."c))
+                                        insertManager.AddDataParameter("importDateiname", System.IO.Path.GetFileName(strFilename))
                                         ' A row that cannot be stored takes its copied file back
                                         ' out, so the number stays free for the next import.
                                         Try
-                                            InsertUpateManager.PerformInsert()
+                                            insertManager.PerformInsert()
                                         Catch
                                             System.IO.File.Delete(strScanPlanPfad)
                                             Throw
