@@ -167,7 +167,7 @@ Partial Public Class fmsTree
 		trvFav.SelectedNode = trvFav.GetNodeAt(e.X, e.Y)
 	End Sub
 
-	Private Sub cmnuPlanNode_Opening(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles cmsNodeLink.Opening
+	Private Sub cmsNodeLink_Opening(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles cmsNodeLink.Opening
 
 	End Sub
 
@@ -191,7 +191,7 @@ Partial Public Class fmsTree
 
 	Private Sub tsmiImWebÖffnen_Click(sender As ToolStripMenuItem, e As EventArgs) Handles tsmiImWebÖffnen.Click
 		Dim Link As String = FMFmsTree.GetWebPlanLink(TORTERIO.XMLStructure.XMLProject.ActiveProject.DefaultDataSource, CInt(trvFMS.SelectedNode.Name))
-		If Not (IsDBNull(Link)) AndAlso Not String.IsNullOrWhiteSpace(Link) Then Process.Start(Link)
+		If Not String.IsNullOrWhiteSpace(Link) Then Process.Start(Link)
 	End Sub
 
 
@@ -202,8 +202,8 @@ Partial Public Class fmsTree
 		f.Dispose()
 	End Sub
 
-	Private Sub cmnuPlanNode_Opening_1(sender As Object, e As CancelEventArgs) Handles cmnuPlanNode.Opening
-		Dim cn As ContextMenuStrip = CType(sender, ContextMenuStrip)
+	Private Sub cmnuPlanNode_Opening(sender As Object, e As CancelEventArgs) Handles cmnuPlanNode.Opening
+		Dim planMenu As ContextMenuStrip = CType(sender, ContextMenuStrip)
 		Dim selectedNode As TreeNode = Me.trvFMS.SelectedNode
 
 		If selectedNode IsNot Nothing AndAlso TypeOf selectedNode Is cFMSTreeNode Then
@@ -213,7 +213,7 @@ Partial Public Class fmsTree
 			' Kart FF 25 + Kart FF 42 (#8358 + #8367) DWF Historie des Dokumentencontainers im Kontextmenü anzeigen
 			Dim mnuDWF As ToolStripMenuItem = Nothing
 			If classId = TORTERIO.BLL.FmsTreeNodes.FMSClassIds.DokumentenContainer AndAlso m_NodesByHistorie.ContainsKey(node.RKVId) Then
-				For Each i As ToolStripItem In cn.Items
+				For Each i As ToolStripItem In planMenu.Items
 					If TypeOf i Is ToolStripMenuItem AndAlso i.Name = "mnuDWFHistorie" Then
 						mnuDWF = CType(i, ToolStripMenuItem)
 						Exit For
@@ -223,19 +223,19 @@ Partial Public Class fmsTree
 				If mnuDWF Is Nothing Then
 					mnuDWF = New System.Windows.Forms.ToolStripMenuItem("DWF Historie")
 					mnuDWF.Name = "mnuDWFHistorie"
-					cn.Items.Add(mnuDWF)
+					planMenu.Items.Add(mnuDWF)
 				Else
 					mnuDWF.DropDownItems.Clear()
 				End If
 
-				For Each KP As KeyValuePair(Of String, TreeNode) In m_NodesByHistorie(node.RKVId)
-					Dim menuItem As New System.Windows.Forms.ToolStripMenuItem(KP.Key)
-					menuItem.Tag = New NodeAndFilePath(KP.Value, CStr(KP.Value.Tag))
+				For Each historyEntry As KeyValuePair(Of String, TreeNode) In m_NodesByHistorie(node.RKVId)
+					Dim menuItem As New System.Windows.Forms.ToolStripMenuItem(historyEntry.Key)
+					menuItem.Tag = New NodeAndFilePath(historyEntry.Value, CStr(historyEntry.Value.Tag))
 					AddHandler menuItem.Click, AddressOf GeschossMenuItem_Click
 					mnuDWF.DropDownItems.Add(menuItem)
 				Next
 			Else
-				For Each i As ToolStripItem In cn.Items
+				For Each i As ToolStripItem In planMenu.Items
 					If TypeOf i Is ToolStripMenuItem AndAlso i.Name = "mnuDWFHistorie" Then
 						mnuDWF = CType(i, ToolStripMenuItem)
 						mnuDWF.DropDownItems.Clear()
@@ -271,7 +271,7 @@ Partial Public Class fmsTree
 			m_FillTreeThread.Priority = ThreadPriority.Lowest
 			m_FillTreeThread.Start()
 		Catch ex As Exception
-			TORTERIO.LogHandler.ShowError(GetType(fmsTree), CStr(TORTERIO.Localization.ResourceManager.Instance.GetResource("TORTERIO.fmsTree.MessageTextError$FillTree")), CStr(TORTERIO.Localization.ResourceManager.Instance.GetResource("TORTERIO.Common.MessageTextError$ERROR_TITLE_1")), ex)
+			TORTERIO.LogHandler.ShowError(GetType(fmsTree), TORTERIO.Localization.ResourceManager.Instance.GetResource("TORTERIO.fmsTree.MessageTextError$FillTree"), TORTERIO.Localization.ResourceManager.Instance.GetResource("TORTERIO.Common.MessageTextError$ERROR_TITLE_1"), ex)
 		End Try
 	End Function
 

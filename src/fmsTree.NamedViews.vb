@@ -1,4 +1,3 @@
-Imports GarlaRen.Main
 Imports TORTERIO.XMLStructure
 Imports TORTERIO.PlugInLib
 
@@ -11,27 +10,27 @@ Partial Public Class fmsTree
     ''' folder and returns False, and any exception also returns False.
     ''' </summary>
     Private Function DeserializeFavorites() As Boolean
-        Dim ms_bwf As System.IO.FileStream = Nothing
+        Dim favStream As System.IO.FileStream = Nothing
         Dim rc = False
         Try
-            Dim ms_bf As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter()
+            Dim formatter As New System.Runtime.Serialization.Formatters.Binary.BinaryFormatter()
             ' The binder decides which types the stored stream may resolve to, so every type
             ' written into favorites.bin must be resolvable through it.
-            ms_bf.Binder = New FMSTreeBinder
-            Dim fms_path = System.IO.Path.Combine(PlugInManager.AppDataPath, "FMSBaum\")
-            Dim fms_file As String = System.IO.Path.Combine(fms_path, "favorites.bin")
-            If Not System.IO.Directory.Exists(fms_path) Then
-                System.IO.Directory.CreateDirectory(fms_path)
+            formatter.Binder = New FMSTreeBinder
+            Dim favPath = System.IO.Path.Combine(PlugInManager.AppDataPath, "FMSBaum\")
+            Dim favFile As String = System.IO.Path.Combine(favPath, "favorites.bin")
+            If Not System.IO.Directory.Exists(favPath) Then
+                System.IO.Directory.CreateDirectory(favPath)
             End If
-            If System.IO.File.Exists(fms_file) Then
-                ms_bwf = New System.IO.FileStream(fms_file, IO.FileMode.Open, IO.FileAccess.Read)
+            If System.IO.File.Exists(favFile) Then
+                favStream = New System.IO.FileStream(favFile, IO.FileMode.Open, IO.FileAccess.Read)
                 ' The file must hold an ArrayList whose elements are TreeNodes. Other content
                 ' throws and ends in the catch block.
-                Dim nodes As ArrayList = DirectCast(ms_bf.Deserialize(ms_bwf), ArrayList)
+                Dim nodes As ArrayList = DirectCast(formatter.Deserialize(favStream), ArrayList)
                 ' The file is released before the tree is touched, so it is not held open while
                 ' nodes are added.
-                ms_bwf.Close()
-                ms_bwf.Dispose()
+                favStream.Close()
+                favStream.Dispose()
                 trvFav.SuspendLayout()
                 For Each node As TreeNode In nodes
                     trvFav.Nodes.Add(node)
@@ -40,9 +39,9 @@ Partial Public Class fmsTree
                 rc = True
             End If
         Catch ex As Exception
-            If ms_bwf IsNot Nothing Then
-                ms_bwf.Close()
-                ms_bwf.Dispose()
+            If favStream IsNot Nothing Then
+                favStream.Close()
+                favStream.Dispose()
             End If
         End Try
         Return rc
@@ -50,9 +49,9 @@ Partial Public Class fmsTree
 
     Private Sub mnuGetView_OnClick(ByVal sender As Object, ByVal e As System.EventArgs)
         Try
-            Dim ix_node As TORTERIO.BLL.FmsTreeNodes.cFMSTreeNode = DirectCast(m_OpenedNode, TORTERIO.BLL.FmsTreeNodes.cFMSTreeNode)
+            Dim openedNode As TORTERIO.BLL.FmsTreeNodes.cFMSTreeNode = DirectCast(m_OpenedNode, TORTERIO.BLL.FmsTreeNodes.cFMSTreeNode)
             ' Nodes with a negative ID are skipped silently, with no update and no message.
-            If ix_node.ID >= 0 Then
+            If openedNode.ID >= 0 Then
                 m_DataSource.OpenConnection()
                 ' View 0 is stored as its bottom-left corner plus its extent. For example, Left
                 ' 100, Right 250, Bottom 40 and Top 120 give X=100, Y=40, DX=150 and DY=80.
@@ -65,15 +64,15 @@ Partial Public Class fmsTree
                 ' ClassId. "obj" does the same with the first 10 characters.
                 Select Case mnuName
                     Case "plan"
-                        lCmd.CommandText = "Update fmsProject SET X=@x, Y=@y, DX=@dx, DY=@dy WHERE ID=" & ix_node.ID
+                        lCmd.CommandText = "Update fmsProject SET X=@x, Y=@y, DX=@dx, DY=@dy WHERE ID=" & openedNode.ID
                     Case "lieg"
                         lCmd.CommandText = "Update fmsProject SET X=@x, Y=@y, DX=@dx, DY=@dy WHERE left(RKV_KEY,6)=@rkv AND ClassId=@classid"
                         ' RKVId must have at least 6 characters (10 for "obj"). Otherwise
                         ' Substring throws and the error message is shown instead.
-                        rkvKey = ix_node.RKVId.Substring(0, 6)
+                        rkvKey = openedNode.RKVId.Substring(0, 6)
                     Case "obj"
                         lCmd.CommandText = "Update fmsProject SET X=@x, Y=@y, DX=@dx, DY=@dy WHERE left(RKV_KEY,10)=@rkv AND ClassId=@classid"
-                        rkvKey = ix_node.RKVId.Substring(0, 10)
+                        rkvKey = openedNode.RKVId.Substring(0, 10)
                 End Select
 
                 lCmd.Parameters.Add(m_DataSource.GetNewParameter("x", vw.Left))
@@ -84,7 +83,7 @@ Partial Public Class fmsTree
                 ' just the four coordinates.
                 If rkvKey IsNot Nothing Then
                     lCmd.Parameters.Add(m_DataSource.GetNewParameter("rkv", rkvKey))
-                    lCmd.Parameters.Add(m_DataSource.GetNewParameter("classid", ix_node.Values("CLASSID")))
+                    lCmd.Parameters.Add(m_DataSource.GetNewParameter("classid", openedNode.Values("CLASSID")))
                 End If
                 lCmd.ExecuteNonQuery()
                 MsgBox(TORTERIO.Localization.ResourceManager.Instance.GetResource("TORTERIO.fmsTree.MessageTextError$mnuGetView_OnClick"), MsgBoxStyle.Information, TORTERIO.Localization.ResourceManager.Instance.GetResource("TORTERIO.Common.MessageTextError$mnuGetView_OnClick_" & "TITLE"))
@@ -110,7 +109,7 @@ Partial Public Class fmsTree
                     If TypeOf node Is TORTERIO.BLL.FmsTreeNodes.cFMSTreeNode AndAlso node.Nodes.Count = 0 Then
                         Dim ftn As TORTERIO.BLL.FmsTreeNodes.cFMSTreeNode = DirectCast(node, TORTERIO.BLL.FmsTreeNodes.cFMSTreeNode)
                         Select Case CInt(ftn.Values("CLASSID"))
-                            Case 4, 10, 11, 12
+                            Case FMSClassIds.Geschossplan, FMSClassIds.Aussenanlageplan, FMSClassIds.Schnitt, FMSClassIds.Ansicht
                                 ' The edit menus are attached only when writing is allowed, so
                                 ' read-only users get no menu to change views.
                                 If m_SecPolicy.AllowWrite Then
@@ -127,9 +126,9 @@ Partial Public Class fmsTree
                                             ftn.DefaultView = vn
                                             For Each fav As TreeNode In trvFav.Nodes
                                                 If TypeOf fav Is TORTERIO.BLL.FmsTreeNodes.cFMSTreeNode Then
-                                                    Dim favxix As TORTERIO.BLL.FmsTreeNodes.cFMSTreeNode = DirectCast(fav, TORTERIO.BLL.FmsTreeNodes.cFMSTreeNode)
-                                                    If favxix.ID = ftn.ID Then
-                                                        favxix.DefaultView = vn
+                                                    Dim favNode As TORTERIO.BLL.FmsTreeNodes.cFMSTreeNode = DirectCast(fav, TORTERIO.BLL.FmsTreeNodes.cFMSTreeNode)
+                                                    If favNode.ID = ftn.ID Then
+                                                        favNode.DefaultView = vn
                                                     End If
                                                 End If
                                             Next
@@ -176,30 +175,30 @@ Partial Public Class fmsTree
                                     tn.Name = dirInf.FullName
                                     tn.SelectedImageKey = tn.ImageKey
                                     For Each r As DataRow In docRows
-                                        Dim restr As String = r.Item("name") & "." & r.Item("ext")
-                                        Dim ftr As TreeNode
+                                        Dim docFileName As String = r.Item("name") & "." & r.Item("ext")
+                                        Dim docNode As TreeNode
                                         ' The title is Bezeichnung, with " - (AZ)" appended only
                                         ' when AZ is not empty. For example, "Plan" with AZ "A7"
                                         ' gives "Plan - (A7)".
                                         Dim title As String = r.Item("Bezeichnung") & IIf(r.Item("AZ").ToString = String.Empty, "", " - (" & r.Item("AZ") & ")")
                                         ' A child whose Name already equals name.ext only gets its
                                         ' text replaced, keeping its existing tag and image.
-                                        If tn.Nodes.ContainsKey(restr) Then
-                                            ftr = tn.Nodes(restr)
-                                            ftr.Text = title
+                                        If tn.Nodes.ContainsKey(docFileName) Then
+                                            docNode = tn.Nodes(docFileName)
+                                            docNode.Text = title
                                         Else
-                                            ftr = tn.Nodes.Add(title)
+                                            docNode = tn.Nodes.Add(title)
                                             ' The dummy base name "x." means only the extension
                                             ' drives the icon lookup.
-                                            ftr.ImageKey = GetFileImgKey("x." & r.Item("ext"))
+                                            docNode.ImageKey = GetFileImgKey("x." & r.Item("ext"))
 
-                                            ftr.SelectedImageKey = ftr.ImageKey
+                                            docNode.SelectedImageKey = docNode.ImageKey
                                             ' Rows with a docid are tagged "DocID:<id>". Others
                                             ' carry the file path built from Path, Name and ext.
                                             If Not IsDBNull(r.Item("docid")) Then
-                                                ftr.Tag = "DocID:" & r.Item("docid")
+                                                docNode.Tag = "DocID:" & r.Item("docid")
                                             Else
-                                                ftr.Tag = IO.Path.Combine(r.Item("Path").ToString, r.Item("Name").ToString) & "." & r.Item("ext")
+                                                docNode.Tag = IO.Path.Combine(r.Item("Path").ToString, r.Item("Name").ToString) & "." & r.Item("ext")
                                             End If
                                         End If
 
@@ -239,10 +238,10 @@ Partial Public Class fmsTree
     End Sub
 
     Private Sub mnuNVAddView_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuNVAddView.Click
-        Dim nvf As New FNameViewAdd
-        If nvf.ShowDialog = System.Windows.Forms.DialogResult.OK Then
-            Dim viewName As String = nvf.txtName.Text
-            Dim viewDesc As String = nvf.txtDesc.Text
+        Dim viewDialog As New FNameViewAdd
+        If viewDialog.ShowDialog = System.Windows.Forms.DialogResult.OK Then
+            Dim viewName As String = viewDialog.txtName.Text
+            Dim viewDesc As String = viewDialog.txtDesc.Text
             Dim level As TORTERIO.BLL.FmsTreeNodes.cFMSTreeNode = DirectCast(trvFMS.SelectedNode, TORTERIO.BLL.FmsTreeNodes.cFMSTreeNode)
             ' A new named view starts with zero coordinates until "set view" stores the current
             ' extent. The selected node must be a cFMSTreeNode.
@@ -273,8 +272,8 @@ Partial Public Class fmsTree
                     End If
                     For Each fav As TreeNode In trvFav.Nodes
                         If TypeOf fav Is TORTERIO.BLL.FmsTreeNodes.cFMSTreeNode Then
-                            Dim favxix As TORTERIO.BLL.FmsTreeNodes.cFMSTreeNode = DirectCast(fav, TORTERIO.BLL.FmsTreeNodes.cFMSTreeNode)
-                            If favxix.ID = ftn.ID Then favxix.DefaultView = ftn.DefaultView
+                            Dim favNode As TORTERIO.BLL.FmsTreeNodes.cFMSTreeNode = DirectCast(fav, TORTERIO.BLL.FmsTreeNodes.cFMSTreeNode)
+                            If favNode.ID = ftn.ID Then favNode.DefaultView = ftn.DefaultView
                         End If
                     Next
 

@@ -32,16 +32,16 @@ Partial Public Class fmsTree
                     ' This query is deferred, so the Count call and the index below each scan all
                     ' of m_Nodes again. Only the first plan whose PlanTyp equals the new value is
                     ' highlighted.
-                    Dim FMSTreeNodes = From key In m_Nodes.Keys Select node = m_Nodes(key) Where TypeOf node Is cPlanNode AndAlso CType(node, cPlanNode).PlanTyp = e.NewValue
+                    Dim planNodes = From key In m_Nodes.Keys Select node = m_Nodes(key) Where TypeOf node Is cPlanNode AndAlso CType(node, cPlanNode).PlanTyp = e.NewValue
                     ' The old highlight is cleared before the lookup. If no plan matches, no node
                     ' stays highlighted.
                     If m_OpenedNode IsNot Nothing Then
                         m_OpenedNode.BackColor = System.Drawing.Color.White
                     End If
                     m_OpenedNode = Nothing
-                    If FMSTreeNodes.Count > 0 Then
-                        Dim FMSPlanNode As cFMSTreeNode = FMSTreeNodes(0)
-                        m_OpenedNode = FMSPlanNode
+                    If planNodes.Count > 0 Then
+                        Dim planNode As cFMSTreeNode = planNodes(0)
+                        m_OpenedNode = planNode
                         m_OpenedNode.EnsureVisible()
                         m_OpenedNode.BackColor = TORTERIO.TORTERIO_Theming.Theming.CurrentTheme.AccentColorBabyLight
 
@@ -52,20 +52,20 @@ Partial Public Class fmsTree
                         ' Parent nodes are found by prefixes of the plan's RKVId: 6 characters for
                         ' the property, 10 for the building and 14 for the floor. A shorter id, or
                         ' a prefix with no node, leaves the default text in place.
-                        If FMSPlanNode.RKVId.Length >= 6 Then
-                            Dim fmsLiegenschaftsNodes = From key In m_Nodes.Keys Select node = m_Nodes(key) Where TypeOf node Is cLiegenschaftNode AndAlso CType(node, cLiegenschaftNode).RKVId = FMSPlanNode.RKVId.Substring(0, 6)
+                        If planNode.RKVId.Length >= 6 Then
+                            Dim fmsLiegenschaftsNodes = From key In m_Nodes.Keys Select node = m_Nodes(key) Where TypeOf node Is cLiegenschaftNode AndAlso CType(node, cLiegenschaftNode).RKVId = planNode.RKVId.Substring(0, 6)
                             If Not fmsLiegenschaftsNodes Is Nothing AndAlso fmsLiegenschaftsNodes.Count > 0 Then
                                 lieg = fmsLiegenschaftsNodes.First.Text
                             End If
                         End If
-                        If FMSPlanNode.RKVId.Length >= 10 Then
-                            Dim fmsObjektNodes = From key In m_Nodes.Keys Select node = m_Nodes(key) Where TypeOf node Is cObjektNode AndAlso CType(node, cObjektNode).RKVId = FMSPlanNode.RKVId.Substring(0, 10)
+                        If planNode.RKVId.Length >= 10 Then
+                            Dim fmsObjektNodes = From key In m_Nodes.Keys Select node = m_Nodes(key) Where TypeOf node Is cObjektNode AndAlso CType(node, cObjektNode).RKVId = planNode.RKVId.Substring(0, 10)
                             If Not fmsObjektNodes Is Nothing AndAlso fmsObjektNodes.Count > 0 Then
                                 obj = fmsObjektNodes.First.Text
                             End If
                         End If
-                        If FMSPlanNode.RKVId.Length >= 14 Then
-                            Dim fmsGeschossNodes = From key In m_Nodes.Keys Select node = m_Nodes(key) Where TypeOf node Is cGeschossNode AndAlso CType(node, cGeschossNode).RKVId = FMSPlanNode.RKVId.Substring(0, 14)
+                        If planNode.RKVId.Length >= 14 Then
+                            Dim fmsGeschossNodes = From key In m_Nodes.Keys Select node = m_Nodes(key) Where TypeOf node Is cGeschossNode AndAlso CType(node, cGeschossNode).RKVId = planNode.RKVId.Substring(0, 14)
                             If Not fmsGeschossNodes Is Nothing AndAlso fmsGeschossNodes.Count > 0 Then
                                 geschoss = fmsGeschossNodes.First.Text
                             End If
@@ -73,7 +73,7 @@ Partial Public Class fmsTree
 
                         ' An empty result means the plan has no DWF file. The FileInfo and the
                         ' last-change date below are only set when a path came back.
-                        Dim dwfFile As String = CStr(PlugInManager.QueryInformation("rkvid:" & FMSPlanNode.RKVId, "FMS Baum", "fmstree"))
+                        Dim dwfFile As String = CStr(PlugInManager.QueryInformation("rkvid:" & planNode.RKVId, "FMS Baum", "fmstree"))
                         Dim dwfInfo As System.IO.FileInfo = Nothing
                         If dwfFile <> String.Empty Then
                             dwfInfo = New FileInfo(dwfFile)
@@ -86,20 +86,20 @@ Partial Public Class fmsTree
                         TORTERIO.SessionService.Set(GetType(fmsTree).ToString, "RKVView_Print_PlkCurrent_Objekt", obj)
                         TORTERIO.SessionService.Set(GetType(fmsTree).ToString, "RKVView_Print_PlkCurrent_Geschoss", geschoss)
                         TORTERIO.SessionService.Set(GetType(fmsTree).ToString, "RKVView_Print_PlkCurrent_Bearbeiter", DRARALIOSecurityProvider.CurrentUser.Name)
-                        TORTERIO.SessionService.Set(GetType(fmsTree).ToString, "RKVView_Print_PlkCurrent_LiegID", Strings.Left(FMSPlanNode.RKVId, 6))
+                        TORTERIO.SessionService.Set(GetType(fmsTree).ToString, "RKVView_Print_PlkCurrent_LiegID", Strings.Left(planNode.RKVId, 6))
                         TORTERIO.SessionService.Set(GetType(fmsTree).ToString, "RKVView_Print_PlkCurrent_DWFName", System.IO.Path.GetFileName(dwfFile))
                         TORTERIO.SessionService.Set(GetType(fmsTree).ToString, "RKVView_Print_PlkCurrent_DWGPath", TORTERIO.XMLStructure.XMLDocument.XMLDoc.CurrentXMLDoc.DWGPath)
                         If dwfFile <> String.Empty Then TORTERIO.SessionService.Set(GetType(fmsTree).ToString, "RKVView_Print_PlkCurrent_DWFLetzteAenderung", dwfInfo.LastWriteTime.Date) Else TORTERIO.SessionService.Set(GetType(fmsTree).ToString, "RKVView_Print_PlkCurrent_DWFLetzteAenderung", Nothing)
 
 
                         ' Adresse Liegenschaft
-                        sdcLiegenschaftData = TORTERIO.BLL.FMLiegenschaftsLayer.GetLiegDaten(m_DataSource, Strings.Left(FMSPlanNode.RKVId, 6))
+                        sdcLiegenschaftData = TORTERIO.BLL.FMLiegenschaftsLayer.GetLiegDaten(m_DataSource, Strings.Left(planNode.RKVId, 6))
                         ' The address is built as "wirtschaftskoerper strasse, ort", for example
                         ' "Name Street 1, Town". It is not set when no property row is found.
                         If sdcLiegenschaftData IsNot Nothing Then TORTERIO.SessionService.Set(GetType(fmsTree).ToString, "RKVView_Print_PlkCurrent_Adresse", sdcLiegenschaftData.Item("wirtschaftskoerper") & " " & sdcLiegenschaftData.Item("strasse") & ", " & sdcLiegenschaftData.Item("ort"))
 
                         ' Objektname holen (bei Garagen zum Beispiel ist der Name 'Garage fuer Haus A7')
-                        sObjektname = TORTERIO.BLL.FMObjektLayer.GetObjektDaten(m_DataSource, FMSPlanNode.RKVId, False)
+                        sObjektname = TORTERIO.BLL.FMObjektLayer.GetObjektDaten(m_DataSource, planNode.RKVId, False)
                         TORTERIO.SessionService.Set(GetType(fmsTree).ToString, "RKVView_Print_PlkCurrent_Objektname", sObjektname)
 
                         'Plandarstellungsart wird auf alle Fälle auf paldaieno (paldaustein ohne Name) gestellt. Paldaibez (paldaustein mit Name) muss erst durch den unterscheidungsworkflow festgelegt werden.
@@ -324,7 +324,7 @@ Partial Public Class fmsTree
                 Dim targetNode As cFMSTreeNode = trvFMS.GetNodeAt(trvFMS.PointToClient(New Point(e.X, e.Y)))
                 If targetNode Is Nothing Then targetNode = trvFMS.TopNode
                 If Not targetNode Is Nothing Then
-                    With CType(targetNode, cFMSTreeNode)
+                    With targetNode
                         Dim targetID As Integer = .ID
                         ' The dialog is prefilled as a new property entry under the target node.
                         ' The user can still change the id and the name.
@@ -357,7 +357,7 @@ Partial Public Class fmsTree
                             ' root.
                             If targetNode.Nodes.Count > 0 Then
                                 For Each treenode As TreeNode In targetNode.Nodes
-                                    If TypeOf treenode Is cFMSTreeNode AndAlso CType(treenode, cFMSTreeNode).ClassId = 2 _
+                                    If TypeOf treenode Is cFMSTreeNode AndAlso CType(treenode, cFMSTreeNode).ClassId = FMSClassIds.Liegenschaft _
                                         AndAlso CType(treenode, cFMSTreeNode).RKVId IsNot String.Empty Then
                                         rootpath = System.IO.Path.GetDirectoryName(CStr(m_PluginManager.QueryInformation(CType(treenode, cFMSTreeNode).RKVId, "FMS Baum", "ThemeReportFiles")))
                                         Exit For

@@ -26,40 +26,40 @@ Partial Public Class fmsTree
             Call m_DataSource.OpenConnection()
             ' Prefix match: with RkvId "AB1" the length is 3, so keys "AB1" and "AB12" both
             ' match. Single quotes are doubled so they stay inside the SQL literal.
-            Dim DTz As DataTable = m_DataSource.RunQuery("SELECT * FROM fmsProject WHERE Left(RKV_KEY," & RkvId.Length & ")='" & Replace(RkvId, "'", "''") & "' AND ClassId=" & ClassId)
-            For Each rowz As DataRow In DTz.Rows
+            Dim projectRows As DataTable = m_DataSource.RunQuery("SELECT * FROM fmsProject WHERE Left(RKV_KEY," & RkvId.Length & ")='" & Replace(RkvId, "'", "''") & "' AND ClassId=" & ClassId)
+            For Each row As DataRow In projectRows.Rows
                 ' ViewExsists answers with the view ID (above 0) when the view exists, -2 when
                 ' no row exists, and -1 when the query failed.
-                Dim ViewId As Integer = ViewExsists(rowz.Item("ID"), "$$STD$$")
+                Dim ViewId As Integer = ViewExsists(row.Item("ID"), "$$STD$$")
                 ' The row ID is used as the node key; True searches every level of trvFMS, not
                 ' just the roots.
-                Dim iee As TreeNode() = trvFMS.Nodes.Find(rowz.Item("ID"), True)
-                Dim VN As cFMSViewNode = Nothing
-                ' On -1 neither branch runs, so VN stays Nothing and the nodes below get their
+                Dim treeNodes As TreeNode() = trvFMS.Nodes.Find(row.Item("ID"), True)
+                Dim viewNode As cFMSViewNode = Nothing
+                ' On -1 neither branch runs, so viewNode stays Nothing and the nodes below get their
                 ' DefaultView set to Nothing.
                 If ViewId > 0 Then
                     SetViewCoords(ViewId, X, Y, DX, DY)
-                    VN = New cFMSViewNode(ViewId, rowz.Item("ID"), ViewName, Desc, X, Y, DX, DY)
+                    viewNode = New cFMSViewNode(ViewId, row.Item("ID"), ViewName, Desc, X, Y, DX, DY)
                 ElseIf ViewId = -2 Then
-                    VN = AddViewNode(rowz.Item("ID"), ViewName, Desc, X, Y, DX, DY)
+                    viewNode = AddViewNode(row.Item("ID"), ViewName, Desc, X, Y, DX, DY)
                 Else
 
                 End If
-                If Not (iee Is Nothing) Then
-                    If iee.Length > 0 Then
-                        For Each nde As TreeNode In iee
+                If Not (treeNodes Is Nothing) Then
+                    If treeNodes.Length > 0 Then
+                        For Each nde As TreeNode In treeNodes
                             If TypeOf nde Is cFMSTreeNode Then
-                                CType(nde, cFMSTreeNode).DefaultView = VN
+                                CType(nde, cFMSTreeNode).DefaultView = viewNode
                             End If
                         Next
                     End If
                 End If
 
                 ' Only the top level of trvFav is walked. Every cFMSTreeNode there with this
-                ' row's ID receives VN.
-                For Each dnde As TreeNode In trvFav.Nodes
-                    If TypeOf dnde Is cFMSTreeNode AndAlso CType(dnde, cFMSTreeNode).ID = CInt(rowz.Item("ID")) Then
-                        CType(dnde, cFMSTreeNode).DefaultView = VN
+                ' row's ID receives viewNode.
+                For Each favNode As TreeNode In trvFav.Nodes
+                    If TypeOf favNode Is cFMSTreeNode AndAlso CType(favNode, cFMSTreeNode).ID = CInt(row.Item("ID")) Then
+                        CType(favNode, cFMSTreeNode).DefaultView = viewNode
                     End If
                 Next
             Next
@@ -158,7 +158,7 @@ Partial Public Class fmsTree
     End Sub
 
     Private Sub tsbHelp_Click(sender As Object, e As EventArgs) Handles tsbHelp.Click
-        TORTERIO.PlugInLib.PlugInManager.ShowHelp(Me, CType("ms-its:hilfesystem.chm::/fms-baum.chm::/fmsbaum.htm#FMSBaumUeberschrift", Object))
+        TORTERIO.PlugInLib.PlugInManager.ShowHelp(Me, "ms-its:hilfesystem.chm::/fms-baum.chm::/fmsbaum.htm#FMSBaumUeberschrift")
     End Sub
 
     Private Sub tsbFmsProject_Click(sender As Object, e As EventArgs) Handles tsbFmsProject.Click
@@ -192,34 +192,34 @@ Partial Public Class fmsTree
                 Dim xmlDoc As ISHGDocument = XMLDocument.XMLDoc.CurrentXMLDoc.GraphDoc
                 If CType(xmlDoc.SelectedObjects, ArrayList).Count = 1 Then
                     If TypeOf xmlDoc.SelectedObjects(0) Is ISHGBase Then
-                        Dim gbase As ISHGBase = CType(xmlDoc.SelectedObjects(0), ISHGBase)
-                        If Not gbase.AttachedObjects Is Nothing AndAlso Not (CType(gbase.AttachedObjects, TORTERIOGraphNode).ThemeFieldValColl Is Nothing) Then
-                            Dim node As TORTERIOGraphNode = CType(gbase.AttachedObjects, TORTERIOGraphNode)
-                            Dim tnde As cFMSTreeNode = Nothing
+                        Dim graphObject As ISHGBase = CType(xmlDoc.SelectedObjects(0), ISHGBase)
+                        If Not graphObject.AttachedObjects Is Nothing AndAlso Not (CType(graphObject.AttachedObjects, TORTERIOGraphNode).ThemeFieldValColl Is Nothing) Then
+                            Dim node As TORTERIOGraphNode = CType(graphObject.AttachedObjects, TORTERIOGraphNode)
+                            Dim foundNode As cFMSTreeNode = Nothing
                             ' The object's own RKVId is tried first, with Nothing treated as
                             ' "". Otherwise the first theme field value that is a known RKV
                             ' key is used, in the collection's key order.
-                            If m_NodesByRKVId.ContainsKey(If(gbase.RKVId, "")) Then
-                                tnde = m_NodesByRKVId(If(gbase.RKVId, ""))
+                            If m_NodesByRKVId.ContainsKey(If(graphObject.RKVId, "")) Then
+                                foundNode = m_NodesByRKVId(If(graphObject.RKVId, ""))
                             Else
                                 For Each ky As String In node.ThemeFieldValColl.Keys
                                     If m_NodesByRKVId.ContainsKey(If(node.ThemeFieldValColl(ky), "")) Then
-                                        tnde = m_NodesByRKVId(If(node.ThemeFieldValColl(ky), ""))
+                                        foundNode = m_NodesByRKVId(If(node.ThemeFieldValColl(ky), ""))
                                         Exit For
                                     End If
                                 Next
                             End If
-                            If Not (tnde Is Nothing) Then
+                            If Not (foundNode Is Nothing) Then
                                 Dim cmnu As ContextMenuStrip
                                 cmnu = CType(e.ExtensionPoint, ContextMenuStrip)
                                 cmnu.Items.Add(New ToolStripSeparator)
                                 ' Adding by text to a menu's item collection creates a
                                 ' ToolStripMenuItem, and this assignment and the cast in
                                 ' AddItems2Menu rely on that.
-                                Dim tMnuItem As ToolStripMenuItem = cmnu.Items.Add(tnde.Text)
-                                tMnuItem.Name = tnde.Name
-                                tMnuItem.Image = IconFromNode(tnde)
-                                AddItems2Menu(tMnuItem, tnde)
+                                Dim tMnuItem As ToolStripMenuItem = cmnu.Items.Add(foundNode.Text)
+                                tMnuItem.Name = foundNode.Name
+                                tMnuItem.Image = IconFromNode(foundNode)
+                                AddItems2Menu(tMnuItem, foundNode)
                             End If
                         End If
                     End If
@@ -269,13 +269,13 @@ Partial Public Class fmsTree
     ''' </summary>
     Private Sub AddItems2Menu(tMnuItem As ToolStripMenuItem, Node As TreeNode)
         For Each nde As TreeNode In Node.Nodes
-            Dim TSmI As ToolStripItem = tMnuItem.DropDownItems.Add(nde.Text)
-            TSmI.Name = nde.Name
-            TSmI.Image = IconFromNode(nde)
-            TSmI.Tag = nde
-            AddHandler TSmI.Click, AddressOf OnRKVViewContextMenuItemClicked
+            Dim menuItem As ToolStripItem = tMnuItem.DropDownItems.Add(nde.Text)
+            menuItem.Name = nde.Name
+            menuItem.Image = IconFromNode(nde)
+            menuItem.Tag = nde
+            AddHandler menuItem.Click, AddressOf OnRKVViewContextMenuItemClicked
             If nde.Nodes.Count > 0 Then
-                AddItems2Menu(CType(TSmI, ToolStripMenuItem), nde)
+                AddItems2Menu(CType(menuItem, ToolStripMenuItem), nde)
             End If
         Next
     End Sub
