@@ -9,17 +9,17 @@ Public Class NodeCollectionSorter
         parent.Nodes.CopyTo(nodes, 0)
 
         ' Make a list from the array.
-        Dim node_list As New List(Of TreeNode)
-        node_list.AddRange(nodes)
+        Dim nodeList As New List(Of TreeNode)
+        nodeList.AddRange(nodes)
 
         ' // Sort the list.
-        node_list.Sort(New TreeNodeComparer)
+        nodeList.Sort(New TreeNodeComparer)
 
         ' // Clear the parent's node collection.
         parent.Nodes.Clear()
 
         ' // Re-add the sorted child nodes.
-        parent.Nodes.AddRange(node_list.ToArray())
+        parent.Nodes.AddRange(nodeList.ToArray())
     End Sub
 
     Private Class TreeNodeComparer

@@ -48,8 +48,8 @@ Partial Public Class fmsTree
 
             ' Checked before any connection is opened, so this exit needs no CloseConnection.
             If FOptions.LiegRootPath = String.Empty OrElse Not Directory.Exists(FOptions.LiegRootPath) Then
-                Dim ex2 As New InvalidOperationException("Der Projektgrundpfad oder die Einstellung für das FMS-Baum Grundverzeichnis sind nicht korrekt.")
-                Me.Invoke(m_DelFillTreeThreadCompleted, Me, New AsyncCompletedEventArgs(ex2, True, Nothing))
+                Dim pathError As New InvalidOperationException("Der Projektgrundpfad oder die Einstellung für das FMS-Baum Grundverzeichnis sind nicht korrekt.")
+                Me.Invoke(m_DelFillTreeThreadCompleted, Me, New AsyncCompletedEventArgs(pathError, True, Nothing))
                 Exit Sub
             End If
 
@@ -65,7 +65,7 @@ Partial Public Class fmsTree
 
             ReportTreeProgress("FMS Baum wird aufgebaut - Abfragen des Datenbankservers...", 60)
 
-            Dim tdtFMS As DataTable
+            Dim projectTable As DataTable
 
             Query = "SELECT fmsProject.*, T_LIEGENSCHAFT.SapNr,t_liegenschaft.eigentuemer,T_LIEGENSCHAFT.DORIS_LINK,obj.eigentuemer as eigentuemerobjekt" & vbCrLf
             Query &= "FROM fmsProject" & vbCrLf
@@ -85,15 +85,15 @@ Partial Public Class fmsTree
             End If
             Query &= "ORDER BY fmsProject.NAMESORT" & vbCrLf
 
-            tdtFMS = m_DataSource.RunQuery(Query)
+            projectTable = m_DataSource.RunQuery(Query)
 
             ' Only group levels above 100 are filtered. Rows with parentID 0 stay even without
             ' read permission. If the policy lookup fails, the row is logged and kept.
             If m_SecPolicy.GroupLevel > 100 Then
                 ' Rows are collected first and removed after the loop, because removing from
-                ' tdtFMS.Rows while enumerating it would throw.
+                ' projectTable.Rows while enumerating it would throw.
                 Dim removeRows As New ArrayList
-                For Each row As Data.DataRow In tdtFMS.Rows
+                For Each row As Data.DataRow In projectTable.Rows
                     Try
                         Dim policy As DRARALIOSecurityPolicy = DRARALIOSecurityProvider.GetInheritedSecPolicyProjectDependend(Me.ProvidedName, row("RKV_KEY"))
 
@@ -107,15 +107,15 @@ Partial Public Class fmsTree
                     End Try
                 Next
                 For Each row As Data.DataRow In removeRows
-                    tdtFMS.Rows.Remove(row)
+                    projectTable.Rows.Remove(row)
                 Next
-                m_dtFMS = tdtFMS
+                m_dtFMS = projectTable
             Else
-                m_dtFMS = tdtFMS
+                m_dtFMS = projectTable
             End If
 
 
-            m_dtFMS = tdtFMS
+            m_dtFMS = projectTable
             For Each myRow As DataRow In m_dtFMS.Rows
                 Dim myNode As New cFMSTreeNode(CType(myRow.Item("ID"), Integer), CType(myRow.Item("ParentID"), Integer), myRow, CType(myRow.Item("RKV_KEY"), String))
 

@@ -195,25 +195,25 @@ Partial Public Class fmsTree
             If directories IsNot Nothing AndAlso directories.Length > 0 Then
                 ' Folders come before files, and each group is sorted by name at every level.
                 Array.Sort(directories)
-                For Each wdir As String In directories
-                    Dim nNode As TreeNode = ParentNode.Nodes.Add(Path.GetFileName(wdir.TrimEnd("\"c)))
+                For Each subDir As String In directories
+                    Dim nNode As TreeNode = ParentNode.Nodes.Add(Path.GetFileName(subDir.TrimEnd("\"c)))
                     nNode.ImageKey = "dir"
                     nNode.SelectedImageKey = "dir"
                     ' Folder nodes carry their full path in Name. File nodes carry it in Tag and
                     ' show the name without extension.
-                    nNode.Name = Path.GetFullPath(wdir)
+                    nNode.Name = Path.GetFullPath(subDir)
                     ' Eine Ebene tiefer suchen  
-                    EnumGBMProjSubDirs(nNode, wdir)
+                    EnumGBMProjSubDirs(nNode, subDir)
                 Next
             End If
             Dim files As String() = Directory.GetFiles(DirName)
             If files IsNot Nothing AndAlso files.Length > 0 Then
                 Array.Sort(files)
-                For Each wdatei As String In files
-                    Dim nNode As TreeNode = ParentNode.Nodes.Add(Path.GetFileNameWithoutExtension(wdatei))
-                    nNode.ImageKey = GetFileImgKey(wdatei)
+                For Each fileName As String In files
+                    Dim nNode As TreeNode = ParentNode.Nodes.Add(Path.GetFileNameWithoutExtension(fileName))
+                    nNode.ImageKey = GetFileImgKey(fileName)
                     nNode.SelectedImageKey = nNode.ImageKey
-                    nNode.Tag = wdatei
+                    nNode.Tag = fileName
                 Next
             End If
         Catch ex As Exception
@@ -227,21 +227,21 @@ Partial Public Class fmsTree
             Dim directories As New List(Of DirectoryInfo)
             directories.AddRange(LiegDir.GetDirectories)
             directories.Sort(New DirectoryInfoComparerGeneric)
-            For Each info2 As DirectoryInfo In directories
-                If info2.Name = Infrastructure_Settings.Setting_FOLDER_PLANARCHIV Then
+            For Each liegSubDir As DirectoryInfo In directories
+                If liegSubDir.Name = Infrastructure_Settings.Setting_FOLDER_PLANARCHIV Then
                     'Subordner des Planarchivs
-                    Dim plaFiles() As FileInfo = info2.GetFiles
-                    Dim plaDirectories() As DirectoryInfo = info2.GetDirectories
+                    Dim plaFiles() As FileInfo = liegSubDir.GetFiles
+                    Dim plaDirectories() As DirectoryInfo = liegSubDir.GetDirectories
                     Dim nPlanArchivNode As New TORTERIO.BLL.FmsTreeNodes.cFMSPlanFolderNode
-                    nPlanArchivNode.Name = info2.Name
-                    nPlanArchivNode.Text = info2.Name
+                    nPlanArchivNode.Name = liegSubDir.Name
+                    nPlanArchivNode.Text = liegSubDir.Name
                     Node.Nodes.Add(nPlanArchivNode)
                     nPlanArchivNode.ImageKey = "dir"
                     ' Name ends up as the full path, replacing the folder name set above.
-                    nPlanArchivNode.Name = info2.FullName
+                    nPlanArchivNode.Name = liegSubDir.FullName
                     nPlanArchivNode.SelectedImageKey = nPlanArchivNode.ImageKey
-                    For Each subInfo2 As DirectoryInfo In plaDirectories
-                        If subInfo2.Name = Infrastructure_Settings.Setting_FOLDER_BESTANDSPLAENE Then
+                    For Each archiveSubDir As DirectoryInfo In plaDirectories
+                        If archiveSubDir.Name = Infrastructure_Settings.Setting_FOLDER_BESTANDSPLAENE Then
                             Dim nodes() As TreeNode = GetFMSNodesByRKVId(Node.RKVId)
                             Dim tmpNode As TORTERIO.BLL.FmsTreeNodes.cFMSTreeNode = Nothing
 
@@ -277,36 +277,36 @@ Partial Public Class fmsTree
                             Dim nBestplanNode As TreeNode = Nothing
                             If Not nodes Is Nothing Then
                                 nBestplanNode = New TORTERIO.BLL.FmsTreeNodes.cFMSPlanFolderNode
-                                nBestplanNode.Name = subInfo2.Name
-                                nBestplanNode.Text = subInfo2.Name
+                                nBestplanNode.Name = archiveSubDir.Name
+                                nBestplanNode.Text = archiveSubDir.Name
                                 nPlanArchivNode.Nodes.Add(nBestplanNode)
                                 nBestplanNode.ImageKey = "dir"
                                 nBestplanNode.SelectedImageKey = nBestplanNode.ImageKey
-                                nBestplanNode.Name = subInfo2.FullName
-                                For Each fmsNote As TORTERIO.BLL.FmsTreeNodes.cFMSTreeNode In nodes
+                                nBestplanNode.Name = archiveSubDir.FullName
+                                For Each fmsTreeNode As TORTERIO.BLL.FmsTreeNodes.cFMSTreeNode In nodes
                                     ' Mode 1 treats a stored DWF name that is not an existing path
                                     ' as relative to the stock plan folder. If it is not found
                                     ' there either, the node gets the not-found icon.
-                                    If fmsNote.DWFFile <> String.Empty AndAlso Not File.Exists(fmsNote.DWFFile) Then
+                                    If fmsTreeNode.DWFFile <> String.Empty AndAlso Not File.Exists(fmsTreeNode.DWFFile) Then
                                         ' Versuchen lokalen Speicher zu berücksichtigen Modus 1:
-                                        Dim localFileName As String = Path.Combine(subInfo2.FullName, fmsNote.DWFFile)
+                                        Dim localFileName As String = Path.Combine(archiveSubDir.FullName, fmsTreeNode.DWFFile)
                                         If File.Exists(localFileName) Then
-                                            fmsNote.SetDWFFile(localFileName)
+                                            fmsTreeNode.SetDWFFile(localFileName)
                                         Else
-                                            fmsNote.ImageKey = "dwf_notfound"
-                                            fmsNote.SelectedImageKey = fmsNote.ImageKey
+                                            fmsTreeNode.ImageKey = "dwf_notfound"
+                                            fmsTreeNode.SelectedImageKey = fmsTreeNode.ImageKey
                                         End If
-                                    ElseIf My.Settings.TryFindPlanByRKVId AndAlso fmsNote.DWFFile = String.Empty Then
+                                    ElseIf My.Settings.TryFindPlanByRKVId AndAlso fmsTreeNode.DWFFile = String.Empty Then
                                         ' Modus 2: Planbezeichnungen sind wie die RKV_ID aufgebaut:
                                         '  Die DWFs liegen im Bestandsplanverzeichnis
                                         '  Platzhalter Scheme ist 324103-W01-VK1
                                         '  [LiegId]-[Blattnummer]-[Planart 1 Zeichen]
-                                        Dim localFileName As String = Path.Combine(subInfo2.FullName, fmsNote.RKVId.Replace("-", "_") & ".dwf")
+                                        Dim localFileName As String = Path.Combine(archiveSubDir.FullName, fmsTreeNode.RKVId.Replace("-", "_") & ".dwf")
                                         If (File.Exists(localFileName)) Then
-                                            fmsNote.SetDWFFile(localFileName)
-                                        ElseIf (fmsNote.RKVId.Length >= 14) Then
-                                            localFileName = Path.Combine(subInfo2.FullName, Strings.Left(fmsNote.RKVId, 6) & "_" & Strings.Right(fmsNote.RKVId, 3) & ".dwf")
-                                            If (File.Exists(localFileName)) Then fmsNote.SetDWFFile(localFileName)
+                                            fmsTreeNode.SetDWFFile(localFileName)
+                                        ElseIf (fmsTreeNode.RKVId.Length >= 14) Then
+                                            localFileName = Path.Combine(archiveSubDir.FullName, Strings.Left(fmsTreeNode.RKVId, 6) & "_" & Strings.Right(fmsTreeNode.RKVId, 3) & ".dwf")
+                                            If (File.Exists(localFileName)) Then fmsTreeNode.SetDWFFile(localFileName)
                                         End If
                                     End If
 
@@ -314,36 +314,36 @@ Partial Public Class fmsTree
                                     ' property nor this node go under that node first. Only those
                                     ' still without a parent end up below the stock plan folder,
                                     ' so these two steps must stay in this order.
-                                    If (m_Nodes.ContainsKey(fmsNote.PID) AndAlso Not m_Nodes(fmsNote.PID).IsLiegId AndAlso Not m_Nodes(fmsNote.PID).Equals(Node)) Then
-                                        m_Nodes(fmsNote.PID).Nodes.Add(fmsNote)
+                                    If (m_Nodes.ContainsKey(fmsTreeNode.PID) AndAlso Not m_Nodes(fmsTreeNode.PID).IsLiegId AndAlso Not m_Nodes(fmsTreeNode.PID).Equals(Node)) Then
+                                        m_Nodes(fmsTreeNode.PID).Nodes.Add(fmsTreeNode)
                                     End If
-                                    If fmsNote.Parent Is Nothing Then
-                                        nBestplanNode.Nodes.Add(fmsNote)
+                                    If fmsTreeNode.Parent Is Nothing Then
+                                        nBestplanNode.Nodes.Add(fmsTreeNode)
 
-                                        fmsNote.Exclude = False
+                                        fmsTreeNode.Exclude = False
                                     End If
                                 Next
 
                             End If
-                            ReadSubFolders(subInfo2, nPlanArchivNode, nBestplanNode, "*.dwf", True)
+                            ReadSubFolders(archiveSubDir, nPlanArchivNode, nBestplanNode, "*.dwf", True)
 
-                        ElseIf subInfo2.Name = Infrastructure_Settings.Setting_FOLDER_PROJEKTSPLAENE Then
+                        ElseIf archiveSubDir.Name = Infrastructure_Settings.Setting_FOLDER_PROJEKTSPLAENE Then
                             Dim nPlanNode As TreeNode = Nothing
                             ' Only a non-empty folder gets a node. Its content is deferred behind
                             ' a placeholder that carries the folder path.
-                            If subInfo2.GetFiles("*.*").Length > 0 OrElse subInfo2.GetDirectories().Length > 0 Then
+                            If archiveSubDir.GetFiles("*.*").Length > 0 OrElse archiveSubDir.GetDirectories().Length > 0 Then
                                 nPlanNode = New TORTERIO.BLL.FmsTreeNodes.cFMSPlanFolderNode
                                 nPlanNode.Name = "__TORTERIO_PROJEKTSPLAENE"
-                                nPlanNode.Text = subInfo2.Name
+                                nPlanNode.Text = archiveSubDir.Name
                                 nPlanArchivNode.Nodes.Add(nPlanNode)
                                 nPlanNode.ImageKey = "dir"
-                                nPlanNode.Name = subInfo2.FullName
+                                nPlanNode.Name = archiveSubDir.FullName
                                 nPlanNode.SelectedImageKey = nPlanNode.ImageKey
-                                nPlanNode.Nodes.Add(New TORTERIO.BLL.FmsTreeNodes.cFMSDummyNode With {.Tag = "PROJEKTSPLAENE", .Tag2 = subInfo2.FullName})
+                                nPlanNode.Nodes.Add(New TORTERIO.BLL.FmsTreeNodes.cFMSDummyNode With {.Tag = "PROJEKTSPLAENE", .Tag2 = archiveSubDir.FullName})
                             End If
 
 
-                        ElseIf subInfo2.Name = Infrastructure_Settings.Setting_FOLDER_SCANPLAENE Then
+                        ElseIf archiveSubDir.Name = Infrastructure_Settings.Setting_FOLDER_SCANPLAENE Then
                             'ScanOrdner -> RKV ID ist nicht im Ordnernamen erhalten, sondern 1. 6 Zeichen des Dateinamen. Spezielle Suche aufrufen
                             Dim liegId As String = Node.RKVId.Substring(0, 6)
                             'Alle Scan Baumpunkte nach laden die zur LiegID gehören
@@ -352,27 +352,27 @@ Partial Public Class fmsTree
                                 ' The scan folder node appears only when scan records exist for
                                 ' this property, so scan files without records are not shown.
                                 Dim nPlanNode As TORTERIO.BLL.FmsTreeNodes.cFMSPlanFolderNode = New TORTERIO.BLL.FmsTreeNodes.cFMSPlanFolderNode
-                                nPlanNode.Name = subInfo2.Name
-                                nPlanNode.Text = subInfo2.Name
+                                nPlanNode.Name = archiveSubDir.Name
+                                nPlanNode.Text = archiveSubDir.Name
                                 nPlanArchivNode.Nodes.Add(nPlanNode)
                                 nPlanNode.ImageKey = "dir"
-                                nPlanNode.Name = subInfo2.FullName
+                                nPlanNode.Name = archiveSubDir.FullName
                                 nPlanNode.SelectedImageKey = nPlanNode.ImageKey
-                                FillPlanScans(subInfo2.FullName, liegId, nPlanNode)
+                                FillPlanScans(archiveSubDir.FullName, liegId, nPlanNode)
                             End If
 
                         Else 'eventuell noch auf Verzeichnis, für Anlagen, Bilder,... anpassen
-                            Dim docFiles() As FileInfo = subInfo2.GetFiles("*.*")
+                            Dim docFiles() As FileInfo = archiveSubDir.GetFiles("*.*")
                             Dim nPlanNode As TreeNode = Nothing
-                            Dim exclude As String = CStr(TORTERIO.PropertyService.Get(Of String)("RKVView.FMSTree.ExcludeExtensions", ""))
-                            Dim hiddenExtension As String = CStr(TORTERIO.PropertyService.Get(Of String)("RKVView.FMSTree.HiddenExtensions", ""))
+                            Dim exclude As String = TORTERIO.PropertyService.Get(Of String)("RKVView.FMSTree.ExcludeExtensions", "")
+                            Dim hiddenExtension As String = TORTERIO.PropertyService.Get(Of String)("RKVView.FMSTree.HiddenExtensions", "")
                             If docFiles IsNot Nothing AndAlso docFiles.Length > 0 Then
                                 nPlanNode = New TORTERIO.BLL.FmsTreeNodes.cFMSPlanFolderNode
-                                nPlanNode.Name = subInfo2.Name
-                                nPlanNode.Text = subInfo2.Name
+                                nPlanNode.Name = archiveSubDir.Name
+                                nPlanNode.Text = archiveSubDir.Name
                                 nPlanArchivNode.Nodes.Add(nPlanNode)
                                 nPlanNode.ImageKey = "dir"
-                                nPlanNode.Name = subInfo2.FullName
+                                nPlanNode.Name = archiveSubDir.FullName
                                 nPlanNode.SelectedImageKey = nPlanNode.ImageKey
                                 Array.Sort(docFiles, New FileInfoComparer)
                                 For Each fi In docFiles
@@ -404,8 +404,8 @@ Partial Public Class fmsTree
                             ' Like without wildcards is an exact, case-sensitive match, so only
                             ' ".lnk" in lower case is listed. Shortcuts get the folder icon.
                             If fi.Extension Like ".lnk" Then
-                                Dim exclude As String = CStr(TORTERIO.PropertyService.Get(Of String)("RKVView.FMSTree.ExcludeExtensions", ""))
-                                Dim hiddenExtension As String = CStr(TORTERIO.PropertyService.Get(Of String)("RKVView.FMSTree.HiddenExtensions", ""))
+                                Dim exclude As String = TORTERIO.PropertyService.Get(Of String)("RKVView.FMSTree.ExcludeExtensions", "")
+                                Dim hiddenExtension As String = TORTERIO.PropertyService.Get(Of String)("RKVView.FMSTree.HiddenExtensions", "")
                                 Dim ext As String = Path.GetExtension(fi.FullName)
                                 If (exclude = String.Empty OrElse Not exclude.Contains(ext & ";")) Then
 
@@ -421,13 +421,13 @@ Partial Public Class fmsTree
                             End If
                         Next
                     End If
-                ElseIf Not info2.Name.ToLower.Contains("(a)") AndAlso Not IsDirectoryEmptyFileRecursive(info2) Then
+                ElseIf Not liegSubDir.Name.ToLower.Contains("(a)") AndAlso Not IsDirectoryEmptyFileRecursive(liegSubDir) Then
                     '"(A)" für Anlagenverzeichnisse
-                    Dim chid2 As TreeNode = Node.Nodes.Add(info2.Name)
-                    chid2.ImageKey = "dir"
-                    chid2.Name = info2.FullName
-                    chid2.SelectedImageKey = chid2.ImageKey
-                    chid2.Nodes.Add(New TORTERIO.BLL.FmsTreeNodes.cFMSDummyNode With {.Tag = "OTHER", .Tag2 = info2.FullName})
+                    Dim childNode As TreeNode = Node.Nodes.Add(liegSubDir.Name)
+                    childNode.ImageKey = "dir"
+                    childNode.Name = liegSubDir.FullName
+                    childNode.SelectedImageKey = childNode.ImageKey
+                    childNode.Nodes.Add(New TORTERIO.BLL.FmsTreeNodes.cFMSDummyNode With {.Tag = "OTHER", .Tag2 = liegSubDir.FullName})
                 End If
             Next
 

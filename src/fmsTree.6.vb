@@ -348,9 +348,9 @@ Partial Public Class fmsTree
                 If System.IO.Path.GetExtension(CType(e.Node, BLL.FmsTreeNodes.cFMSTreeNodeBase).DWFFile) = ".dwf" Then
                     OpenDrawing(e.Node, CType(e.Node, BLL.FmsTreeNodes.cFMSTreeNodeBase).DWFFile)
                 ElseIf System.IO.Path.GetExtension(CType(e.Node, BLL.FmsTreeNodes.cFMSTreeNodeBase).DWFFile) = ".pdf" Then
-                    Dim zoom As New System.Diagnostics.Process
-                    zoom.StartInfo.FileName = CType(e.Node, BLL.FmsTreeNodes.cFMSTreeNodeBase).DWFFile
-                    zoom.Start()
+                    Dim fileProcess As New System.Diagnostics.Process
+                    fileProcess.StartInfo.FileName = CType(e.Node, BLL.FmsTreeNodes.cFMSTreeNodeBase).DWFFile
+                    fileProcess.Start()
                 End If
             ElseIf TypeOf e.Node Is TreeNode AndAlso Not e.Node.Tag Is Nothing Then
                 If System.IO.File.Exists(e.Node.Tag) Then
@@ -366,9 +366,9 @@ Partial Public Class fmsTree
                             node.RKVId = "PDFAnzeigeGrafik"
                             TORTERIO.SessionService.Set(GetType(fmsTree).ToString, "FMSTree_SelectedNode", node)
                         Else
-                            Dim zoom As New System.Diagnostics.Process
-                            zoom.StartInfo.FileName = e.Node.Tag
-                            zoom.Start()
+                            Dim fileProcess As New System.Diagnostics.Process
+                            fileProcess.StartInfo.FileName = e.Node.Tag
+                            fileProcess.Start()
                         End If
                     End If
                 ElseIf e.Node.Tag.ToString.StartsWith("DocID:") Then
@@ -389,13 +389,13 @@ Partial Public Class fmsTree
                 End If
                 SetView(CType(e.Node, BLL.FmsTreeNodes.cFMSViewNode))
             ElseIf TypeOf e.Node Is BLL.FmsTreeNodes.cFMSTreeLinkNode Then
-                Dim cFMSTreeLinkNode As BLL.FmsTreeNodes.cFMSTreeLinkNode = CType(e.Node, BLL.FmsTreeNodes.cFMSTreeLinkNode)
+                Dim linkNode As BLL.FmsTreeNodes.cFMSTreeLinkNode = CType(e.Node, BLL.FmsTreeNodes.cFMSTreeLinkNode)
                 ' The exact type-name test excludes subclasses. A subclass with a "Verweis"
                 ' expression runs its expression instead.
-                If cFMSTreeLinkNode.GetType.Name = "cFMSTreeLinkNode" AndAlso cFMSTreeLinkNode.Expression.StartsWith("Verweis") Then
-                    TORTERIO.SessionService.Set(GetType(fmsTree).ToString, "FMSTree_SelectedNode", cFMSTreeLinkNode)
+                If linkNode.GetType.Name = "cFMSTreeLinkNode" AndAlso linkNode.Expression.StartsWith("Verweis") Then
+                    TORTERIO.SessionService.Set(GetType(fmsTree).ToString, "FMSTree_SelectedNode", linkNode)
                 Else
-                    cFMSTreeLinkNode.RunExpression()
+                    linkNode.RunExpression()
                 End If
             End If
         Catch ex As Exception

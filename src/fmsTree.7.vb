@@ -67,48 +67,48 @@ Partial Public Class fmsTree
     End Sub
     Private Sub trvFMS_KeyDown(sender As Object, e As KeyEventArgs) Handles trvFMS.KeyDown
         If (e.KeyCode = Keys.Add Or e.KeyCode = Keys.Subtract) AndAlso Not trvFMS.SelectedNode Is Nothing Then
-            Dim TestNode As TreeNode = trvFMS.SelectedNode
+            Dim selectedNode As TreeNode = trvFMS.SelectedNode
             ' This compares type names, not types, so only nodes whose runtime type is named
             ' exactly cScanTreeNode can be reordered.
-            If TestNode.GetType().Name = GetType(cScanTreeNode).Name Then
-                Dim Liegid As String = TestNode.Parent.Text
-                Dim ParentNode As TreeNode = TestNode.Parent
+            If selectedNode.GetType().Name = GetType(cScanTreeNode).Name Then
+                Dim Liegid As String = selectedNode.Parent.Text
+                Dim ParentNode As TreeNode = selectedNode.Parent
                 SuspendLayout()
                 If e.KeyCode = Keys.Add Then
 
                     ' Moving up: the previous sibling is taken out, which shifts this node down by
-                    ' one, and TestNode.Index is read again after that. At index 3, the sibling at
+                    ' one, and selectedNode.Index is read again after that. At index 3, the sibling at
                     ' 2 is removed, the node drops to 2, and the sibling goes back in at 3, after
                     ' it.
-                    If Not TestNode.Index = 0 Then
-                        Dim TempNode As TreeNode = ParentNode.Nodes(TestNode.Index - 1)
-                        ParentNode.Nodes.RemoveAt(TestNode.Index - 1)
-                        ParentNode.Nodes.Insert(TestNode.Index + 1, TempNode)
+                    If Not selectedNode.Index = 0 Then
+                        Dim TempNode As TreeNode = ParentNode.Nodes(selectedNode.Index - 1)
+                        ParentNode.Nodes.RemoveAt(selectedNode.Index - 1)
+                        ParentNode.Nodes.Insert(selectedNode.Index + 1, TempNode)
                     End If
                 Else
                     ' Moving down: the next sibling is taken out and inserted at this node's
                     ' index, so it lands in front. At index 3, the sibling at 4 moves to 3 and the
                     ' node ends up at 4.
-                    If Not TestNode.Index = TestNode.Parent.Nodes.Count - 1 Then
-                        Dim TempNode As TreeNode = ParentNode.Nodes(TestNode.Index + 1)
-                        ParentNode.Nodes.RemoveAt(TestNode.Index + 1)
-                        ParentNode.Nodes.Insert(TestNode.Index, TempNode)
+                    If Not selectedNode.Index = selectedNode.Parent.Nodes.Count - 1 Then
+                        Dim TempNode As TreeNode = ParentNode.Nodes(selectedNode.Index + 1)
+                        ParentNode.Nodes.RemoveAt(selectedNode.Index + 1)
+                        ParentNode.Nodes.Insert(selectedNode.Index, TempNode)
                     End If
                 End If
                 ResumeLayout(False)
                 ' Keeps the moved node selected so repeated key presses keep moving the same plan.
-                trvFMS.SelectedNode = TestNode
+                trvFMS.SelectedNode = selectedNode
                 Try
                     m_DataSource.OpenConnection()
                     ' Every sibling gets its sort key rewritten from its new position, one-based
                     ' and padded to three digits: index 0 gives "001", index 11 gives "012". The
                     ' loop variable casts each sibling, so all of them must be cScanTreeNode.
                     For Each subNode As cScanTreeNode In ParentNode.Nodes
-                        Dim OraCommand As IDbCommand = m_DataSource.Connection.CreateCommand
+                        Dim updateCmd As IDbCommand = m_DataSource.Connection.CreateCommand
                         ' Single quotes are doubled so the values fit inside SQL string literals.
-                        OraCommand.CommandText = "UPDATE t_dwg set rkv_view_namesort='" & (subNode.Index + 1).ToString.PadLeft(3, "0") & "' where dwg_prjnummer='" & Replace(subNode.LiegId, "'", "''") & "' AND dwg_Nummer='" & Replace(subNode.PlanNr, "'", "''") & "'"
-                        OraCommand.ExecuteNonQuery()
-                        OraCommand.Dispose()
+                        updateCmd.CommandText = "UPDATE t_dwg set rkv_view_namesort='" & (subNode.Index + 1).ToString.PadLeft(3, "0") & "' where dwg_prjnummer='" & Replace(subNode.LiegId, "'", "''") & "' AND dwg_Nummer='" & Replace(subNode.PlanNr, "'", "''") & "'"
+                        updateCmd.ExecuteNonQuery()
+                        updateCmd.Dispose()
                     Next
                     m_DataSource.CloseConnection()
                 Catch ex As Exception
@@ -183,73 +183,73 @@ Partial Public Class fmsTree
     ''' exception object instead of throwing, so callers must check the type of the result.
     ''' </summary>
     Public Overrides Function QueryInformation(ByVal Key As String, ByVal Queried As String, ByVal sender As String) As Object
-        Dim ToRet As Object
+        Dim result As Object
         If Key.ToLower = "nodes" Then
             If Me.m_TreeDataDeserialized OrElse Me.m_TreeDataBuilt Then
                 ' "nodes" returns a fresh read of the disk cache, not the live tree nodes.
-                ToRet = DeserializeTreeData()
+                result = DeserializeTreeData()
             Else
-                ToRet = New InvalidOperationException("FMS Baum kann keine gültigen Informationen liefern, da der Lesevorgang noch nicht abgeschlossen wurde!")
+                result = New InvalidOperationException("FMS Baum kann keine gültigen Informationen liefern, da der Lesevorgang noch nicht abgeschlossen wurde!")
             End If
         ElseIf Key.ToLower Like "dwf:*" Then
             For Each Node As cFMSTreeNode In m_Nodes.Values
                 If ("dwf:" & Node.DWFFile).ToLower = Key.ToLower Then
-                    ToRet = Node.Text
+                    result = Node.Text
                     GoTo cont
                 End If
             Next
-            ToRet = String.Empty
+            result = String.Empty
         ElseIf Key.ToLower Like "dwf_node:*" Then
             For Each Node As cFMSTreeNode In m_Nodes.Values
                 ' A key also matches on file name alone, so the first node in dictionary order
                 ' with the same file name is returned.
                 If ("dwf_node:" & Node.DWFFile).ToLower = Key.ToLower OrElse System.IO.Path.GetFileName(Key).ToLower = System.IO.Path.GetFileName(Node.DWFFile).ToLower Then
-                    ToRet = Node
+                    result = Node
                     GoTo cont
                 End If
             Next
-            ToRet = Nothing
+            result = Nothing
         ElseIf Key.ToLower Like "dwf_fullpath:*" Then
             For Each Node As cFMSTreeNode In m_Nodes.Values
                 If ("dwf_fullpath:" & Node.DWFFile).ToLower = Key.ToLower Then
-                    ToRet = Node
+                    result = Node
                     GoTo cont
                 End If
             Next
-            ToRet = Nothing
+            result = Nothing
         ElseIf Key.ToLower Like "rkvid:*" Then
             ' rkvid lookups walk the live tree rather than m_Nodes.
             Dim Node As cFMSTreeNode = FindNodeByRkvId(Key.ToLower.Replace("rkvid:", ""), trvFMS.Nodes)
             If Not Node Is Nothing Then
-                ToRet = Node.DWFFile
+                result = Node.DWFFile
             Else
-                ToRet = String.Empty
+                result = String.Empty
             End If
         ElseIf Key.ToLower Like "liegid:*" Then
             ' Only the prefix is matched case-insensitively. The rest keeps its original case for
             ' the dictionary lookup.
             Dim strLiegId As String = Key.Substring("liegid:".Length)
             If Not m_NodesByLiegId.ContainsKey(strLiegId) Then GoTo contParams
-            ToRet = m_NodesByLiegId.Item(strLiegId)
+            result = m_NodesByLiegId.Item(strLiegId)
         ElseIf Key.ToLower Like "liegpath:*" Then
             Dim strLiegId As String = Key.Substring("liegpath:".Length)
             If Not m_LiegDirs.ContainsKey(strLiegId) Then GoTo contParams
-            ToRet = m_LiegDirs.Item(strLiegId).FullName
+            result = m_LiegDirs.Item(strLiegId).FullName
         Else
             ' A key without a known prefix is taken as a LiegId and answered with its folder path.
             If m_LiegDirs.ContainsKey(Key) Then
-                ToRet = m_LiegDirs.Item(Key).FullName
+                result = m_LiegDirs.Item(Key).FullName
             Else
-                ToRet = Nothing
+                result = Nothing
             End If
         End If
         ' This return must stay above the labels. Otherwise every branch would fall through and
-        ' reset ToRet to Nothing.
-        Return ToRet
+        ' reset result to Nothing.
+        Return result
 contParams:
-        ToRet = Nothing
+        result = Nothing
 cont:
-        Return ToRet
+        Return result
     End Function
     ''' <summary>
     ''' Depth-first search returning the first match. The children of a matching node are not
@@ -302,13 +302,13 @@ cont:
     End Sub
 
     Private Sub tspConfig_Click(sender As Object, e As EventArgs) Handles tspConfig.Click
-        Dim Dlg As New FOptions
-        Dlg.ShowDialog(Me)
+        Dim optionsDialog As New FOptions
+        optionsDialog.ShowDialog(Me)
     End Sub
 
     Private Sub tsbRKVUeber_Click(sender As Object, e As EventArgs) Handles tsbRKVUeber.Click
-        Dim DLG As New FRKVCopy(m_LiegDirs, m_DataSource)
-        DLG.ShowDialog(DirectCast(Me.ParentForm, System.Windows.Forms.IWin32Window))
+        Dim copyDialog As New FRKVCopy(m_LiegDirs, m_DataSource)
+        copyDialog.ShowDialog(Me.ParentForm)
     End Sub
 
     ''' <summary>
@@ -438,7 +438,7 @@ cont:
 
     Private Sub trvFav_DragEnter(sender As Object, e As DragEventArgs) Handles trvFav.DragEnter
         If e.AllowedEffect = DragDropEffects.Link Then
-            Dim test As String() = e.Data.GetFormats()
+            Dim formats As String() = e.Data.GetFormats()
             If e.Data.GetDataPresent(GetType(cFMSTreeNode)) Then
                 e.Effect = DragDropEffects.Link
             End If

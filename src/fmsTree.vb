@@ -1,7 +1,5 @@
 Imports System.IO
 Imports TORTERIO.XMLStructure.TORTERIODataSource.Collections
-Imports IDSM = TORTERIO.BLL.TORTERIODataShareMisc
-Imports MngDoc7 = TORTERIO.BLL.TORTERIOMngDocs
 Imports System.Collections.Generic
 Imports TORTERIO.BLL.FmsTreeNodes
 Imports TORTERIO.XMLStructure
