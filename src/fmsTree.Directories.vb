@@ -253,7 +253,7 @@ Partial Public Class fmsTree
                                 ' ClassId 12 also pulls in the nodes under the "-A" id, and 11
                                 ' those under "-S". tmpNode has a single class, so at most one of
                                 ' the two branches adds.
-                                If (Not tmpNode Is Nothing AndAlso tmpNode.ClassId = 12) Then
+                                If (Not tmpNode Is Nothing AndAlso tmpNode.ClassId = FMSClassIds.Ansicht) Then
                                     ' Needs an RKVId of at least six characters; otherwise
                                     ' Substring throws and the whole folder scan ends in the log
                                     ' entry below.
@@ -266,7 +266,7 @@ Partial Public Class fmsTree
                                         objectNodes.CopyTo(nodes, nodes.Length - objectNodes.Length)
                                     End If
                                 End If
-                                If (Not tmpNode Is Nothing AndAlso tmpNode.ClassId = 11) Then
+                                If (Not tmpNode Is Nothing AndAlso tmpNode.ClassId = FMSClassIds.Schnitt) Then
                                     Dim objectNodes = GetFMSNodesByRKVId(Node.RKVId.Substring(0, 6) & "-S")
                                     If Not objectNodes Is Nothing Then
                                         ReDim Preserve nodes(nodes.Length + objectNodes.Length - 1)
@@ -524,7 +524,7 @@ Partial Public Class fmsTree
     Private Sub UpdateLiegObjRootDir(node As TORTERIO.BLL.FmsTreeNodes.cFMSTreeNode, liegRootDir As String)
         ' Only ClassId 2 and 3 store a root folder path in DWF. The database is written only when
         ' the path differs ignoring case, and the node is updated only after that write.
-        If node.ClassId = 2 OrElse node.ClassId = 3 Then
+        If node.ClassId = FMSClassIds.Liegenschaft OrElse node.ClassId = FMSClassIds.Objekt Then
             If liegRootDir.ToLower <> node.DWFFile.ToLower Then
                 Dim ins As New BLL.InsertUpateManager(m_DataSource, "fmsProject")
                 ins.AddDataParameter("DWF", liegRootDir)

@@ -265,7 +265,7 @@ Partial Public Class fmsTree
                                 myNode.Nodes.Remove(planScans)
                             End If
                             m_Nodes.Item(myNode.PID).Nodes.Add(myNode)
-                        ElseIf myNode.ClassId = 30 OrElse Not myNode.RKVId Like "??????-*" AndAlso Not myNode.RKVId Like "P#####-*" Then
+                        ElseIf myNode.ClassId = FMSClassIds.Org_Knoten OrElse Not myNode.RKVId Like "??????-*" AndAlso Not myNode.RKVId Like "P#####-*" Then
                             m_Nodes.Item(myNode.PID).Nodes.Add(myNode)
                         Else
                             myNode.Exclude = True

@@ -303,7 +303,7 @@ Partial Public Class fmsTree
         End If
         ' The exact type name excludes subclasses of cFMSTreeNode. After the first selection, only
         ' ClassId 2 nodes are published to the session.
-        If e.Node.GetType.Name = "cFMSTreeNode" AndAlso CType(e.Node, BLL.FmsTreeNodes.cFMSTreeNode).ClassId = 2 Then
+        If e.Node.GetType.Name = "cFMSTreeNode" AndAlso CType(e.Node, BLL.FmsTreeNodes.cFMSTreeNode).ClassId = FMSClassIds.Liegenschaft Then
             TORTERIO.SessionService.Set(GetType(fmsTree).ToString, "FMSTree_SelectedNode", e.Node)
         End If
     End Sub
