@@ -35,7 +35,7 @@ Partial Class ucLabelTextbox
         Me.lblEintrag.Name = "lblEintrag"
         Me.lblEintrag.Size = New System.Drawing.Size(39, 13)
         Me.lblEintrag.TabIndex = 0
-        Me.lblEintrag.Text = "lblEintrag"
+        Me.lblEintrag.Text = "Label1"
         '
         'txtvalue
         '
